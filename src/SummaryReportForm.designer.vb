@@ -1,0 +1,243 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class SummaryReportForm
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(SummaryReportForm))
+        Me.MSF = New System.Windows.Forms.DataGridView()
+        Me.Column1 = New System.Windows.Forms.DataGridViewTextBoxColumn()
+        Me.butDisESI = New System.Windows.Forms.Button()
+        Me.butDisDetails = New System.Windows.Forms.Button()
+        Me.Label12 = New System.Windows.Forms.Label()
+        Me.cmDate = New System.Windows.Forms.DateTimePicker()
+        Me.ButtonClose = New System.Windows.Forms.Button()
+        Me.ButtonPrint = New System.Windows.Forms.Button()
+        Me.PrintDocument1 = New System.Drawing.Printing.PrintDocument()
+        Me.PP1 = New System.Windows.Forms.PrintPreviewDialog()
+        Me.Button1 = New System.Windows.Forms.Button()
+        Me.ButExcel = New System.Windows.Forms.Button()
+        Me.butDisPF = New System.Windows.Forms.Button()
+        Me.butDisPT = New System.Windows.Forms.Button()
+        Me.butDisLeaveBonusAdv = New System.Windows.Forms.Button()
+        Me.butDisAddSal = New System.Windows.Forms.Button()
+        Me.butDisLWF = New System.Windows.Forms.Button()
+        CType(Me.MSF, System.ComponentModel.ISupportInitialize).BeginInit()
+        Me.SuspendLayout()
+        '
+        'MSF
+        '
+        Me.MSF.ColumnHeadersHeightSizeMode = System.Windows.Forms.DataGridViewColumnHeadersHeightSizeMode.AutoSize
+        Me.MSF.Columns.AddRange(New System.Windows.Forms.DataGridViewColumn() {Me.Column1})
+        Me.MSF.Location = New System.Drawing.Point(12, 12)
+        Me.MSF.Name = "MSF"
+        Me.MSF.Size = New System.Drawing.Size(1001, 540)
+        Me.MSF.TabIndex = 28
+        '
+        'Column1
+        '
+        Me.Column1.HeaderText = "Column1"
+        Me.Column1.Name = "Column1"
+        Me.Column1.Width = 200
+        '
+        'butDisESI
+        '
+        Me.butDisESI.Location = New System.Drawing.Point(1022, 141)
+        Me.butDisESI.Name = "butDisESI"
+        Me.butDisESI.Size = New System.Drawing.Size(142, 30)
+        Me.butDisESI.TabIndex = 52
+        Me.butDisESI.Text = "ESI"
+        Me.butDisESI.UseVisualStyleBackColor = True
+        '
+        'butDisDetails
+        '
+        Me.butDisDetails.Location = New System.Drawing.Point(1022, 105)
+        Me.butDisDetails.Name = "butDisDetails"
+        Me.butDisDetails.Size = New System.Drawing.Size(142, 30)
+        Me.butDisDetails.TabIndex = 51
+        Me.butDisDetails.Text = "Salary"
+        Me.butDisDetails.UseVisualStyleBackColor = True
+        '
+        'Label12
+        '
+        Me.Label12.AutoSize = True
+        Me.Label12.Location = New System.Drawing.Point(1019, 9)
+        Me.Label12.Name = "Label12"
+        Me.Label12.Size = New System.Drawing.Size(114, 18)
+        Me.Label12.TabIndex = 46
+        Me.Label12.Text = "For the Month"
+        '
+        'cmDate
+        '
+        Me.cmDate.CustomFormat = "MMM/yyyy"
+        Me.cmDate.Format = System.Windows.Forms.DateTimePickerFormat.Custom
+        Me.cmDate.Location = New System.Drawing.Point(1022, 30)
+        Me.cmDate.MinDate = New Date(2010, 1, 1, 0, 0, 0, 0)
+        Me.cmDate.Name = "cmDate"
+        Me.cmDate.Size = New System.Drawing.Size(142, 26)
+        Me.cmDate.TabIndex = 45
+        Me.cmDate.Value = New Date(2019, 5, 8, 0, 0, 0, 0)
+        '
+        'ButtonClose
+        '
+        Me.ButtonClose.Location = New System.Drawing.Point(1022, 522)
+        Me.ButtonClose.Name = "ButtonClose"
+        Me.ButtonClose.Size = New System.Drawing.Size(142, 30)
+        Me.ButtonClose.TabIndex = 53
+        Me.ButtonClose.Text = "Close"
+        Me.ButtonClose.UseVisualStyleBackColor = True
+        '
+        'ButtonPrint
+        '
+        Me.ButtonPrint.Location = New System.Drawing.Point(1022, 373)
+        Me.ButtonPrint.Name = "ButtonPrint"
+        Me.ButtonPrint.Size = New System.Drawing.Size(142, 30)
+        Me.ButtonPrint.TabIndex = 54
+        Me.ButtonPrint.Text = "Print"
+        Me.ButtonPrint.UseVisualStyleBackColor = True
+        Me.ButtonPrint.Visible = False
+        '
+        'PrintDocument1
+        '
+        '
+        'PP1
+        '
+        Me.PP1.AutoScrollMargin = New System.Drawing.Size(0, 0)
+        Me.PP1.AutoScrollMinSize = New System.Drawing.Size(0, 0)
+        Me.PP1.ClientSize = New System.Drawing.Size(400, 300)
+        Me.PP1.Document = Me.PrintDocument1
+        Me.PP1.Enabled = True
+        Me.PP1.Icon = CType(resources.GetObject("PP1.Icon"), System.Drawing.Icon)
+        Me.PP1.Name = "PP1"
+        Me.PP1.Visible = False
+        '
+        'Button1
+        '
+        Me.Button1.Location = New System.Drawing.Point(1213, 177)
+        Me.Button1.Name = "Button1"
+        Me.Button1.Size = New System.Drawing.Size(80, 26)
+        Me.Button1.TabIndex = 55
+        Me.Button1.Text = "Button1"
+        Me.Button1.UseVisualStyleBackColor = True
+        Me.Button1.Visible = False
+        '
+        'ButExcel
+        '
+        Me.ButExcel.Location = New System.Drawing.Point(1022, 409)
+        Me.ButExcel.Name = "ButExcel"
+        Me.ButExcel.Size = New System.Drawing.Size(142, 30)
+        Me.ButExcel.TabIndex = 56
+        Me.ButExcel.Text = "Excel"
+        Me.ButExcel.UseVisualStyleBackColor = True
+        '
+        'butDisPF
+        '
+        Me.butDisPF.Location = New System.Drawing.Point(1022, 177)
+        Me.butDisPF.Name = "butDisPF"
+        Me.butDisPF.Size = New System.Drawing.Size(142, 30)
+        Me.butDisPF.TabIndex = 57
+        Me.butDisPF.Text = "PF"
+        Me.butDisPF.UseVisualStyleBackColor = True
+        '
+        'butDisPT
+        '
+        Me.butDisPT.Location = New System.Drawing.Point(1022, 213)
+        Me.butDisPT.Name = "butDisPT"
+        Me.butDisPT.Size = New System.Drawing.Size(142, 30)
+        Me.butDisPT.TabIndex = 58
+        Me.butDisPT.Text = "PT"
+        Me.butDisPT.UseVisualStyleBackColor = True
+        '
+        'butDisLeaveBonusAdv
+        '
+        Me.butDisLeaveBonusAdv.Location = New System.Drawing.Point(1022, 249)
+        Me.butDisLeaveBonusAdv.Name = "butDisLeaveBonusAdv"
+        Me.butDisLeaveBonusAdv.Size = New System.Drawing.Size(142, 30)
+        Me.butDisLeaveBonusAdv.TabIndex = 59
+        Me.butDisLeaveBonusAdv.Text = "LeaveBonusAdv"
+        Me.butDisLeaveBonusAdv.UseVisualStyleBackColor = True
+        '
+        'butDisAddSal
+        '
+        Me.butDisAddSal.Location = New System.Drawing.Point(1022, 285)
+        Me.butDisAddSal.Name = "butDisAddSal"
+        Me.butDisAddSal.Size = New System.Drawing.Size(142, 30)
+        Me.butDisAddSal.TabIndex = 60
+        Me.butDisAddSal.Text = "Add Salary"
+        Me.butDisAddSal.UseVisualStyleBackColor = True
+        '
+        'butDisLWF
+        '
+        Me.butDisLWF.Location = New System.Drawing.Point(1019, 321)
+        Me.butDisLWF.Name = "butDisLWF"
+        Me.butDisLWF.Size = New System.Drawing.Size(142, 30)
+        Me.butDisLWF.TabIndex = 61
+        Me.butDisLWF.Text = "LWF Amt Rep"
+        Me.butDisLWF.UseVisualStyleBackColor = True
+        '
+        'SummaryReportForm
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(9.0!, 18.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.BackColor = System.Drawing.Color.FromArgb(CType(CType(192, Byte), Integer), CType(CType(255, Byte), Integer), CType(CType(255, Byte), Integer))
+        Me.ClientSize = New System.Drawing.Size(1370, 749)
+        Me.Controls.Add(Me.butDisLWF)
+        Me.Controls.Add(Me.butDisAddSal)
+        Me.Controls.Add(Me.butDisLeaveBonusAdv)
+        Me.Controls.Add(Me.butDisPT)
+        Me.Controls.Add(Me.butDisPF)
+        Me.Controls.Add(Me.ButExcel)
+        Me.Controls.Add(Me.Button1)
+        Me.Controls.Add(Me.ButtonPrint)
+        Me.Controls.Add(Me.ButtonClose)
+        Me.Controls.Add(Me.butDisESI)
+        Me.Controls.Add(Me.butDisDetails)
+        Me.Controls.Add(Me.Label12)
+        Me.Controls.Add(Me.cmDate)
+        Me.Controls.Add(Me.MSF)
+        Me.Font = New System.Drawing.Font("Verdana", 11.25!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
+        Me.Margin = New System.Windows.Forms.Padding(4)
+        Me.Name = "SummaryReportForm"
+        Me.Text = "Salary, ESI, PF, PT, BonusAmt Summary Monthlywise Details"
+        Me.WindowState = System.Windows.Forms.FormWindowState.Maximized
+        CType(Me.MSF, System.ComponentModel.ISupportInitialize).EndInit()
+        Me.ResumeLayout(False)
+        Me.PerformLayout()
+
+    End Sub
+    Friend WithEvents MSF As System.Windows.Forms.DataGridView
+    Friend WithEvents Column1 As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents butDisESI As System.Windows.Forms.Button
+    Friend WithEvents butDisDetails As System.Windows.Forms.Button
+    Friend WithEvents Label12 As System.Windows.Forms.Label
+    Friend WithEvents cmDate As System.Windows.Forms.DateTimePicker
+    Friend WithEvents ButtonClose As System.Windows.Forms.Button
+    Friend WithEvents ButtonPrint As System.Windows.Forms.Button
+    Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
+    Friend WithEvents PP1 As System.Windows.Forms.PrintPreviewDialog
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents ButExcel As System.Windows.Forms.Button
+    Friend WithEvents butDisPF As System.Windows.Forms.Button
+    Friend WithEvents butDisPT As System.Windows.Forms.Button
+    Friend WithEvents butDisLeaveBonusAdv As System.Windows.Forms.Button
+    Friend WithEvents butDisAddSal As System.Windows.Forms.Button
+    Friend WithEvents butDisLWF As System.Windows.Forms.Button
+End Class
