@@ -13,7 +13,7 @@ Public Class EmpForm
 
     Private Sub ButNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButNew.Click
         essNoVar = ""
-        ClearTxtControls(Me, CtrlType.tSERIAL, Nothing)
+        ClearTxtControls(Me, CtrlType.TextBox, Nothing)
         ' New entries start the PF No with a fixed prefix; the rest is typed after it.
         Text20.Text = "KN/13723/"
         Text0.Focus()
@@ -153,7 +153,7 @@ Public Class EmpForm
         essNoVar = DG1.CurrentRow.Cells(1).Value
         StrVar = DG1.CurrentRow.Cells(0).Value
         unitVar = DG1.CurrentRow.Cells(2).Value
-        ClearTxtControls(Me, CtrlType.tSERIAL, Nothing)
+        ClearTxtControls(Me, CtrlType.TextBox, Nothing)
         ComSalScheme.Text = ""
         DisFindRec()
         ButNew.Enabled = True
@@ -251,7 +251,7 @@ Public Class EmpForm
         Else
             ' No row found: fields are cleared but the typed ESS no is kept, so a new record can
             ' be entered for it.
-            ClearTxtControls(Me, CtrlType.tSERIAL, Nothing)
+            ClearTxtControls(Me, CtrlType.TextBox, Nothing)
             Text0.Text = essNoVar
         End If
     End Sub

@@ -5,7 +5,7 @@ Public Class SalSchemeForm
     Dim ModifyVar As String = ""
     Private Sub ButNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButNew.Click
         ModifyVar = ""
-        ClearTxtControls(Me, CtrlType.TextBoxType, Nothing)
+        ClearTxtControls(Me, CtrlType.TextBox, Nothing)
         Text0.Focus()
         ButNew.Enabled = False
         ButSave.Enabled = True
@@ -118,7 +118,7 @@ Public Class SalSchemeForm
         ' Cells(0) is SName because disRecords selects SName first. ModifyVar keeps it for Modify
         ' and Delete.
         ModifyVar = CStr(DG1.CurrentRow.Cells(0).Value)
-        ClearTxtControls(Me, CtrlType.TextBoxType, Nothing)
+        ClearTxtControls(Me, CtrlType.TextBox, Nothing)
         If Conn.State = ConnectionState.Open Then Conn.Close()
         Conn.Open()
         Dim cmd As New SqlCommand("select * from SalSchemeTab where SName=@SName", Conn)
@@ -143,7 +143,7 @@ Public Class SalSchemeForm
             ButModify.Enabled = True
             ButDelete.Enabled = True
         Else
-            ClearTxtControls(Me, CtrlType.TextBoxType, Nothing)
+            ClearTxtControls(Me, CtrlType.TextBox, Nothing)
 
         End If
 

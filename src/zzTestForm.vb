@@ -1,0 +1,3 @@
+Public Class zzTestForm
+
+End Class
