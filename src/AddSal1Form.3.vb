@@ -112,7 +112,7 @@ Partial Public Class AddSal1Form
             .HeaderText = "FineAmt"
         End With
         With MSF.Columns(9)
-            .Width = 0
+            .Width = .MinimumWidth
             .HeaderText = ""
         End With
 
@@ -141,11 +141,11 @@ Partial Public Class AddSal1Form
             .HeaderText = "WOAmt"
         End With
         With MSF.Columns(16)
-            .Width = 0
+            .Width = .MinimumWidth
             .HeaderText = "Allowance"
         End With
         With MSF.Columns(17)
-            .Width = 0
+            .Width = .MinimumWidth
             .HeaderText = "LeaveWage"
         End With
         With MSF.Columns(18)
@@ -173,11 +173,11 @@ Partial Public Class AddSal1Form
             .HeaderText = "ESI"
         End With
         With MSF.Columns(24)
-            .Width = 0
+            .Width = .MinimumWidth
             .HeaderText = "PT"
         End With
         With MSF.Columns(25)
-            .Width = 0
+            .Width = .MinimumWidth
             .HeaderText = "TDS"
         End With
         With MSF.Columns(26)
@@ -185,7 +185,7 @@ Partial Public Class AddSal1Form
             .HeaderText = "Total"
         End With
         With MSF.Columns(27)
-            .Width = 0
+            .Width = .MinimumWidth
             .HeaderText = ""
         End With
         With MSF.Columns(28)

@@ -106,7 +106,7 @@ Partial Public Class AddSal2Form
             .HeaderText = "FineAmt"
         End With
         With MSF.Columns(9)
-            .Width = 0
+            .Width = .MinimumWidth
             .HeaderText = ""
         End With
         With MSF.Columns(10)
@@ -134,11 +134,11 @@ Partial Public Class AddSal2Form
             .HeaderText = "WOAmt"
         End With
         With MSF.Columns(16)
-            .Width = 0
+            .Width = .MinimumWidth
             .HeaderText = "Allowance"
         End With
         With MSF.Columns(17)
-            .Width = 0
+            .Width = .MinimumWidth
             .HeaderText = "LeaveWage"
         End With
         With MSF.Columns(18)
@@ -166,11 +166,11 @@ Partial Public Class AddSal2Form
             .HeaderText = "ESI"
         End With
         With MSF.Columns(24)
-            .Width = 0
+            .Width = .MinimumWidth
             .HeaderText = "PT"
         End With
         With MSF.Columns(25)
-            .Width = 0
+            .Width = .MinimumWidth
             .HeaderText = "TDS"
         End With
         With MSF.Columns(26)
@@ -178,7 +178,7 @@ Partial Public Class AddSal2Form
             .HeaderText = "Total"
         End With
         With MSF.Columns(27)
-            .Width = 0
+            .Width = .MinimumWidth
             .HeaderText = ""
         End With
         With MSF.Columns(28)

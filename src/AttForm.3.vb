@@ -149,16 +149,16 @@ Partial Public Class AttForm
     ''' </summary>
     Sub MsfInit1()
         With MSF.Columns(7)
-            .Width = 0
+            .Width = .MinimumWidth
             .HeaderText = ""
         End With
 
         With MSF.Columns(8)
-            .Width = 0
+            .Width = .MinimumWidth
             .HeaderText = ""
         End With
         With MSF.Columns(9)
-            .Width = 0
+            .Width = .MinimumWidth
             .HeaderText = ""
         End With
         With MSF.Columns(10)
@@ -187,13 +187,13 @@ Partial Public Class AttForm
             .HeaderText = "WOAmt"
         End With
         With MSF.Columns(16)
-            .Width = 0
+            .Width = .MinimumWidth
             .HeaderText = "Allowance"
 
 
         End With
         With MSF.Columns(17)
-            .Width = 0
+            .Width = .MinimumWidth
             .HeaderText = "LeaveWage"
         End With
         With MSF.Columns(18)
@@ -224,11 +224,11 @@ Partial Public Class AttForm
             .HeaderText = "ESI"
         End With
         With MSF.Columns(24)
-            .Width = 0
+            .Width = .MinimumWidth
             .HeaderText = "PT"
         End With
         With MSF.Columns(25)
-            .Width = 0
+            .Width = .MinimumWidth
             .HeaderText = "TDS"
         End With
         With MSF.Columns(26)
@@ -238,7 +238,7 @@ Partial Public Class AttForm
 
 
         With MSF.Columns(27)
-            .Width = 0
+            .Width = .MinimumWidth
             .HeaderText = ""
         End With
 

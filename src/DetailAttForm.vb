@@ -80,7 +80,7 @@ Public Class DetailAttForm
 
         For I = 4 To 10
             column = MSF.Columns(I)
-            column.Width = 0
+            column.Width = column.MinimumWidth
         Next
 
         For I = 11 To 41

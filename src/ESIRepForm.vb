@@ -93,14 +93,14 @@ Public Class ESIRepForm
         column.HeaderText = "Total"
 
         column = MSF.Columns(8)
-        column.Width = 0
+        column.Width = column.MinimumWidth
         column.HeaderText = "TotalSal"
 
         column = MSF.Columns(9)
         column.Width = 140
         column.HeaderText = "Unit"
         column = MSF.Columns(10)
-        column.Width = 0
+        column.Width = column.MinimumWidth
         column.HeaderText = "Amt UnCover"
         column = MSF.Columns(11)
         column.Width = 80

@@ -68,7 +68,7 @@ Public Class EmpDetEntryForm
         col = MSF.Columns(10)
         ' Column 10 is hidden and holds the "x" edit marker. Save writes back only rows carrying
         ' that marker, so this column must stay free of data.
-        col.Width = 0
+        col.Width = col.MinimumWidth
         col.HeaderText = ""
         col = MSF.Columns(11)
         col.Width = 100

@@ -69,7 +69,7 @@ Public Class PTRepForm
 
         With MSF.Columns(0)
             ' Zero width hides PT No in the grid, while print and export still read cell 0.
-            .Width = 0
+            .Width = .MinimumWidth
             .HeaderText = "PT No"
             .DefaultCellStyle.BackColor = Color.LightGray
         End With
