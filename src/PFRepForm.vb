@@ -174,10 +174,10 @@ Public Class PFRepForm
                 MSF.Rows(I).Cells(10).Value = DR1(1).ToString
             Loop
             If Conn02.State = ConnectionState.Open Then Conn02.Close()
-            ' Basic is worked back from the rounded employee share. For example, if PFempPerVar is
-            ' 12, a PF of 1,800 gives a Basic of 15,000.
+            ' Basic is worked back from the rounded employee share. For example, with PFempPerVar
+            ' 0.12, a PF of 1,800 gives a Basic of 15,000.
             Pay = Math.Round(DR("PF"), 0)
-            Pay = (Pay / PFempPerVar) * 100
+            Pay = Pay / PFempPerVar
             MSF.Rows(I).Cells(1).Value = DR(0).ToString
             MSF.Rows(I).Cells(2).Value = DR(1).ToString
             MSF.Rows(I).Cells(3).Value = Math.Round(DR("wDays"), 2)

@@ -1,0 +1,197 @@
+Imports System.Reflection
+Imports MiniExcelLibs
+Imports PayrollMng
+
+' Form T1 and the monthly PF, ESI, PT, Bonus, Insurance and NFH reports, read from salaries saved
+' as the salary windows save them: March 2021 for units U1 (area North) and U2 (South), and
+' February 2021 for one employee.
+Public Class ReportTests1
+    Public Sub New()
+        FreshDatabase()
+        Admin(TestDatabase, "insert into Customer(custNo, cName, uArea) values ('U1', 'Unit One', 'North'), ('U2', 'Unit Two', 'South')")
+        Admin(TestDatabase, "insert into EmpMain(ESSNo, eName, fName, dob, doj, Basic, BonusAmt, PFNo, ESINo, HDFCNo, Unit, eDes, Active, ICICIRefNo, Gender, InsAmt, PolicyNo, NewPFNo) values " &
+              "('E1', 'Ram Kumar', 'Sita Ram', '', '2020-01-01', 10000, 833, 'PF1', 'ESI1', 'AC1', 'U1', 'Guard', 'YES', 'R1', 'M', 100, 'POL1', 'UAN1'), " &
+              "('E2', 'Anil Das', 'Mohan Das', '', '2020-02-01', 10000, 833, 'PF2', 'ESI2', 'AC2', 'U1', 'Helper', 'YES', 'R2', 'M', 0, '', 'UAN2'), " &
+              "('E3', 'Lata Devi', 'Hari Lal', '', '2020-03-01', 8000, 667, 'PF3', 'ESI3', 'AC3', 'U2', 'Sweeper', 'YES', 'R3', 'F', 50, 'POL3', 'UAN3')")
+        Admin(TestDatabase, "insert into AttnSal(aMonth, EssNo, eName, Unit, wDays, salNo, Basic, TotalE, PF, PFComp, ESI, ESIComp, PT, TotalD, FinalSal, LBAmt, NFHAmt, InsAmt) values " &
+              "('2021-03-01', 'E1', 'Ram Kumar', 'U1', 31, 1, 10000, 10000, 1200, 1300, 75, 325, 200, 1575, 8425, 833, 350, 100), " &
+              "('2021-03-01', 'E2', 'Anil Das', 'U1', 15.5, 1, 5000, 5000, 600, 650, 37.5, 162.5, 0, 637.5, 4362.5, 417, 0, 0), " &
+              "('2021-03-01', 'E3', 'Lata Devi', 'U2', 20, 1, 8000, 8000, 960, 1040, 60, 260, 150, 1220, 6780, 667, 280, 50), " &
+              "('2021-02-01', 'E1', 'Ram Kumar', 'U1', 28, 1, 10000, 10000, 1200, 1300, 75, 325, 200, 1575, 8425, 833, 300, 100)")
+    End Sub
+
+    ' Shows form f for March 2021 and unit, as the user picks them.
+    Private Shared Function Opened(Of T As Form)(ByVal f As T, ByVal unit As String) As T
+        f.Show()
+        CType(f.Controls.Find("cmDate", True)(0), DateTimePicker).Value = New Date(2021, 3, 1)
+        f.Controls.Find("Combo1", True)(0).Text = unit
+        Return f
+    End Function
+
+    Private Shared Function Grid(ByVal f As Form) As List(Of String())
+        Dim msf As DataGridView = f.Controls.Find("MSF", True)(0)
+        Return msf.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(If(c.Value, "") & "")).ToArray()).ToList()
+    End Function
+
+    Private Shared Function Sheet(ByVal name As String) As List(Of IDictionary(Of String, Object))
+        Dim path As String = AppDomain.CurrentDomain.BaseDirectory & name
+        Return MiniExcel.Query(path, useHeaderRow:=False).Cast(Of IDictionary(Of String, Object)).ToList()
+    End Function
+
+    Private Shared Sub Leave(ByVal c As Control)
+        GetType(Control).GetMethod("OnLeave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+    End Sub
+
+    Private Shared Function Page() As String
+        Return IO.File.ReadAllText("htmlfile.htm")
+    End Function
+
+    <Fact>
+    Public Sub PFDetailsDisplayWorksBasicBackFromTheEmployeeShare()
+        Dim f = Opened(New PFRepForm, "U1")
+        f.butDisDetails.PerformClick()
+        Dim g = Grid(f)
+        Assert.Equal({"PF1", "E1", "Ram Kumar", "31", "10000", "1200", "1300", "2500", "10000"}, g(0).Take(9).ToArray())
+        Assert.Equal("UAN1", g(0)(10))
+        Assert.Equal({"PF2", "E2", "Anil Das", "15.5", "5000", "600", "650", "1250", "5000"}, g(1).Take(9).ToArray())
+        Assert.Equal({"Total", "", "15000", "1800", "1950", "3750", "15000"}, g(3).Skip(2).Take(7).ToArray())
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PFDetailsPrintWritesThePageAndOpensIt()
+        Dim f = Opened(New PFRepForm, "U1")
+        f.butDisDetails.PerformClick()
+        IO.File.Delete("htmlfile.htm")
+        f.ButtonPrint.PerformClick()
+        Dim html As String = Page()
+        Assert.Contains("PF MONTHLY STATEMENT", html)
+        Assert.Contains("Month  03/2021", html)
+        Assert.Contains("<tr> <td width=15% align=left>PF1</td><td  align=left>E1</td><td  align=left>Ram Kumar</td><td align=right>31</td><td align=right>10000</td><td  align=right>1200</td><td  align=right>1300</td><td  align=right>2500</td></tr>", html)
+        Assert.Contains("<td  align=left>Total</td><td align=right>0</td><td align=right>15000</td>", html)
+        Assert.Empty(Messages)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PFDetailsAreaRefillsUnitsAndDisAllListsEveryUnit()
+        Dim f = Opened(New PFRepForm, "")
+        f.Combo2.Text = "South"
+        Leave(f.Combo2)
+        Assert.Equal({"U2"}, f.Combo1.Items.Cast(Of Object).Select(Function(o) o.ToString()).ToArray())
+        f.butDisAll.PerformClick()
+        Dim g = Grid(f)
+        Assert.Equal({"E1", "E2", "E3"}, g.Take(3).Select(Function(r) r(1)).ToArray())
+        Assert.Equal({"U1", "U1", "U2"}, g.Take(3).Select(Function(r) r(9)).ToArray())
+        Assert.Equal({"Total", "", "23000", "2760", "2990", "5750", "23000"}, g(4).Skip(2).Take(7).ToArray())
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PFDetailsExcelHoldsTheGrid()
+        Dim f = Opened(New PFRepForm, "U1")
+        f.butDisDetails.PerformClick()
+        f.ButExcel.PerformClick()
+        Dim s = Sheet("eagleExcelSheet.xlsx")
+        Assert.Equal("PF No", s(0)("A"))
+        Assert.Equal("UAN No", s(0)("K"))
+        Assert.Equal("E1", s(1)("B"))
+        Assert.Equal(10000.0, CDbl(s(1)("E")))
+        Assert.Equal("Total", s(4)("C"))
+        Assert.Equal(1800.0, CDbl(s(4)("F")))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ESIDetailsDisplayPrintAndExcel()
+        Dim f = Opened(New ESIRepForm, "U1")
+        f.butDisDetails.PerformClick()
+        Dim g = Grid(f)
+        Assert.Equal({"ESI1", "E1", "Ram Kumar", "31", "10000", "75", "325", "400"}, g(0).Take(8).ToArray())
+        Assert.Equal({"ESI2", "E2", "Anil Das", "15.5", "5000", "38", "162", "200"}, g(1).Take(8).ToArray())
+        Assert.Equal({"Total", "", "", "113", "487", "600"}, g(3).Skip(2).Take(6).ToArray())
+        f.ButtonPrint.PerformClick()
+        Assert.Contains("ESI MONTHLY STATEMENT", Page())
+        Assert.Contains("<td  align=left>E2</td><td  align=left>Anil Das</td><td align=right>16</td><td align=right>5000</td><td  align=right>38</td>", Page())
+        f.ButExcel.PerformClick()
+        Dim s = Sheet("contosoExcelSheet.xlsx")
+        Assert.Equal("ESI1", s(1)("A"))
+        Assert.Equal(75.0, CDbl(s(1)("F")))
+        f.butDisAll.PerformClick()
+        Assert.Equal({"E1", "E2", "E3", ""}, Grid(f).Take(4).Select(Function(r) r(1)).ToArray())
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PTDetailsListsOnlyPTPayersWithTotals()
+        Dim f = Opened(New PTRepForm, "U1")
+        f.butDisDetails.PerformClick()
+        Dim g = Grid(f)
+        Assert.Equal({"", "E1", "Ram Kumar", "31", "8425", "200"}, g(0).Take(6).ToArray())
+        Assert.Equal({"", "", "Total", "", "8425", "200"}, g(2).Take(6).ToArray())
+        f.ButtonPrint.PerformClick()
+        Assert.Contains("PT MONTHLY STATEMENT", Page())
+        Assert.Contains("<td colspan=3  align=left>Ram Kumar</td><td align=right>31</td><td align=right>8425</td><td  align=right>200</td>", Page())
+        f.ButExcel.PerformClick()
+        Assert.Equal(200.0, CDbl(Sheet("ReportExcelSheet.xlsx")(1)("F")))
+        f.butDisAll.PerformClick()
+        g = Grid(f)
+        Assert.Equal({"E1", "E3", ""}, g.Take(3).Select(Function(r) r(1)).ToArray())
+        Assert.Equal({"Total", "", "15205", "350"}, g(3).Skip(2).Take(4).ToArray())
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub BonusDisplayListsTheMonthsBonusWithTotal()
+        Dim f = Opened(New AdvAmtPaidForm, "U1")
+        f.butDisDetails.PerformClick()
+        Dim g = Grid(f)
+        Assert.Equal({"1", "E1", "Ram Kumar", "U1", "833", "31", "833", "", "AC1", "R1"}, g(0))
+        Assert.Equal({"2", "E2", "Anil Das", "U1", "833", "16", "417", "", "AC2", "R2"}, g(1))
+        Assert.Equal("Total", g(3)(2))
+        Assert.Equal("1250", g(3)(6))
+        f.ButtonPrint.PerformClick()
+        Assert.Contains("Monthly Statement of Advances Paid", Page())
+        Assert.Contains("<td  align=left>Anil Das</td>", Page())
+        f.ButExcel.PerformClick()
+        Assert.Equal(417.0, CDbl(Sheet("eagleExcelSheet.xlsx")(2)("G")))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub InsuranceReportListsPolicyAmounts()
+        Dim f = Opened(New InsPolicyRepForm, "U1")
+        f.butDisDetails.PerformClick()
+        Dim g = Grid(f)
+        Assert.Equal({"E1", "Ram Kumar", "U1", "POL1", "100"}, g(0))
+        Assert.Equal({"", "", "Total", "", "100"}, g(2))
+        f.butDisAll.PerformClick()
+        g = Grid(f)
+        Assert.Equal({"E3", "Lata Devi", "U2", "POL3", "50"}, g(1))
+        Assert.Equal("150", g(3)(4))
+        f.ButExcel.PerformClick()
+        Assert.Equal("POL3", Sheet("eagleExcelSheet.xlsx")(2)("D"))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub NFHAmountSumsEachUnitOverTheDateRange()
+        Dim f As New NFHForm
+        f.Show()
+        f.FromDate.Value = New Date(2021, 2, 1)
+        f.ToDate.Value = New Date(2021, 3, 31)
+        f.butDisDetails.PerformClick()
+        Dim g = Grid(f)
+        Assert.Equal({"U1", "650"}, g(0))
+        Assert.Equal({"U2", "280"}, g(1))
+        Assert.Equal({"Total", "930"}, g(3))
+        f.ButExcel.PerformClick()
+        Dim s = Sheet("eagleExcelSheet.xlsx")
+        Assert.Equal("Unit Name", s(0)("A"))
+        Assert.Equal(650.0, CDbl(s(1)("B")))
+        f.FromDate.Value = New Date(2021, 3, 1)
+        f.butDisDetails.PerformClick()
+        Assert.Equal({"U1", "350"}, Grid(f)(0))
+        f.Close()
+    End Sub
+End Class
