@@ -194,4 +194,66 @@ Public Class ReportTests1
         Assert.Equal({"U1", "350"}, Grid(f)(0))
         f.Close()
     End Sub
+
+    <Fact>
+    Public Sub FormT1GeneratesSavesDisplaysAndPrintsTheMarks()
+        Dim f = Opened(New DetailAttForm, "U1")
+        f.butDisDetails.PerformClick()
+        Dim g = Grid(f)
+        Assert.Equal({"E2", "Anil Das", "Helper", "15.5"}, g(0).Take(4).ToArray())
+        Assert.Equal({"E1", "Ram Kumar", "Guard", "31"}, g(1).Take(4).ToArray())
+        f.butGenerate.PerformClick()
+        g = Grid(f)
+        Assert.Equal(16, g(0).Skip(11).Count(Function(c) c = "P"))
+        Assert.All(g(1).Skip(11).Take(31), Sub(c) Assert.Contains(c, {"P", "W"}))
+        Dim w = Enumerable.Range(0, 31).Where(Function(d) g(1)(11 + d) = "W").ToList()
+        Assert.Equal(Enumerable.Range(0, w.Count).Select(Function(n) w(0) + 7 * n), w)
+        f.ButSave.PerformClick()
+        Assert.Equal({"Record Saved"}, Messages)
+        Dim saved = Rows("select essNo, wDays, slNo, d1 || d2 || d31, Rem1 from DetailAttTab where aMonth = '2021-03-01' order by slNo")
+        Assert.Equal({"E2", "E1"}, saved.Select(Function(r) CStr(r(0))).ToArray())
+        Assert.Equal(15.5D, saved(0)(1))
+        Assert.Equal(g(1)(11) & g(1)(12) & g(1)(41), saved(1)(3))
+        f.Button2.PerformClick()
+        f.butSaveDis.PerformClick()
+        Assert.Equal(g.Take(2).Select(Function(r) String.Join(",", r.Take(2)) & String.Join(",", r.Skip(11).Take(31))), Grid(f).Take(2).Select(Function(r) String.Join(",", r.Take(2)) & String.Join(",", r.Skip(11).Take(31))))
+        IO.File.Delete("htmlfile.htm")
+        f.butUnitPrint.PerformClick()
+        Dim html As String = Page()
+        Assert.Contains("<B> Form T </B>", html)
+        Assert.Contains("Mar/2021", html)
+        Assert.Contains("<td align=left valign=top>2</td><td align=left valign=top>E1</td><td align=left valign=top>Ram Kumar<br>Sita Ram </td><td align=left valign=top>M</td><td align=left valign=top>Gu </td>", html)
+        Assert.Contains("<td align=right valign=top>10000</td><td align=center valign=top>" & g(1)(11) & "</td>", html)
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub FormT1FillsClearsAndMarksTheCurrentRow()
+        Dim f = Opened(New DetailAttForm, "U1")
+        f.cmDate.Value = New Date(2021, 4, 1)
+        Admin(TestDatabase, "update AttnSal set aMonth = '2021-04-01' where aMonth = '2021-03-01'")
+        f.butDisDetails.PerformClick()
+        f.Button1.PerformClick()
+        Assert.All(Grid(f).Take(2), Sub(r) Assert.Equal(Enumerable.Repeat("P", 31), r.Skip(11).Take(31)))
+        f.Button2.PerformClick()
+        Assert.All(Grid(f).Take(2), Sub(r) Assert.Equal(Enumerable.Repeat("", 31), r.Skip(11).Take(31)))
+        f.MSF.CurrentCell = f.MSF.Rows(1).Cells(15)
+        f.butFillP.PerformClick()
+        Dim g = Grid(f)
+        Assert.Equal(Enumerable.Repeat("P", 30).Concat({""}), g(1).Skip(11).Take(31))
+        Assert.Equal(Enumerable.Repeat("", 31), g(0).Skip(11).Take(31))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub FormT1EmpDetailsOpensTheEmployeeWindowInTheMainWindow()
+        Dim main As MDIParent1 = PayrollMng.My.MyProject.Forms.MDIParent1
+        main.Show()
+        main.MenuStrip1.Items.Cast(Of ToolStripItem).First(Function(i) i.Text = "Form T1").PerformClick()
+        Dim f As DetailAttForm = PayrollMng.My.MyProject.Forms.DetailAttForm
+        f.Button4.PerformClick()
+        Assert.True(PayrollMng.My.MyProject.Forms.EmpForm.Visible)
+        Assert.Same(main, PayrollMng.My.MyProject.Forms.EmpForm.MdiParent)
+        main.Close()
+    End Sub
 End Class
