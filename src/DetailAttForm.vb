@@ -96,14 +96,10 @@ Public Class DetailAttForm
             Combo1.Focus()
             Exit Sub
         End If
-        ' totDaysVar is the last day column for the month, so a 30-day month gives 40. February in
-        ' a year divisible by 4 gets one more column.
+        ' totDaysVar is the last day column for the month, so a 30-day month gives 40. mDays gives
+        ' February 29 days in a year divisible by 4, the year it reads from CurrentYearVar.
+        CurrentYearVar = cmDate.Value.Year
         totDaysVar = mDays(cmDate.Value.Month) + 10
-        If cmDate.Value.Month = 2 Then
-            If cmDate.Value.Year Mod 4 = 0 Then
-                totDaysVar = totDaysVar + 1
-            End If
-        End If
         Call MsfInit()
         ' The picker is moved to day 1, so later Save, Display and Print use the same month as
         ' this load.
@@ -127,12 +123,8 @@ Public Class DetailAttForm
         End While
     End Sub
     Private Sub butGenerate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butGenerate.Click
+        CurrentYearVar = cmDate.Value.Year
         totDaysVar = mDays(cmDate.Value.Month) + 10
-        If cmDate.Value.Month = 2 Then
-            If cmDate.Value.Year Mod 4 = 0 Then
-                totDaysVar = totDaysVar + 1
-            End If
-        End If
         For I = 0 To MSF.RowCount - 1
             ' rNo is a Long, so the Rnd value is rounded to 0 or 1 when it is stored. The first
             ' weekly off then falls at offset 0 or at cNo Mod 7.
@@ -436,6 +428,7 @@ Public Class DetailAttForm
 
     Private Sub butFillP_Click(ByVal sender As Object, ByVal e As EventArgs) Handles butFillP.Click
         '=============Fill -P- Staring from Selected Column============================
+        CurrentYearVar = cmDate.Value.Year
         K = mDays(Me.cmDate.Value.Month)
         rnoVar = MSF.CurrentCell.RowIndex
         ' Only the current row is filled, for days 1 to mDays of the month. Cells that already

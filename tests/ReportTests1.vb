@@ -152,7 +152,7 @@ Public Class ReportTests1
         Assert.Equal("1250", g(3)(6))
         f.ButtonPrint.PerformClick()
         Assert.Contains("Monthly Statement of Advances Paid", Page())
-        Assert.Contains("<td  align=left>Anil Das</td>", Page())
+        Assert.Contains("<td  align=left>Anil Das</td><td  align=left>U1</td><td align=right>16</td><td align=right>833</td><td  align=right>417</td>", Page())
         f.ButExcel.PerformClick()
         Assert.Equal(417.0, CDbl(Sheet("eagleExcelSheet.xlsx")(2)("G")))
         f.Close()
@@ -242,6 +242,24 @@ Public Class ReportTests1
         Dim g = Grid(f)
         Assert.Equal(Enumerable.Repeat("P", 30).Concat({""}), g(1).Skip(11).Take(31))
         Assert.Equal(Enumerable.Repeat("", 31), g(0).Skip(11).Take(31))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub FormT1MarksOnlyTheDaysOfFebruary()
+        Admin(TestDatabase, "insert into AttnSal(aMonth, EssNo, eName, Unit, wDays, salNo) values ('2024-02-01', 'E1', 'Ram Kumar', 'U1', 29, 1)")
+        Dim f = Opened(New DetailAttForm, "U1")
+        f.cmDate.Value = New Date(2024, 2, 1)
+        f.butDisDetails.PerformClick()
+        f.butGenerate.PerformClick()
+        Dim g = Grid(f)
+        Assert.All(g(0).Skip(11).Take(29), Sub(c) Assert.Contains(c, {"P", "W"}))
+        Assert.Equal({"", ""}, g(0).Skip(40).Take(2))
+        f.cmDate.Value = New Date(2021, 2, 1)
+        f.butDisDetails.PerformClick()
+        f.MSF.CurrentCell = f.MSF.Rows(0).Cells(11)
+        f.butFillP.PerformClick()
+        Assert.Equal(Enumerable.Repeat("P", 28).Concat({"", "", ""}), Grid(f)(0).Skip(11).Take(31))
         f.Close()
     End Sub
 
