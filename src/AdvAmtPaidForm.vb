@@ -244,8 +244,8 @@ Public Class AdvAmtPaidForm
             StrVar = StrVar & "<tr> <td align=left>" & MSF.Rows(n1Var).Cells(1).Value & "</td>"
             StrVar = StrVar & "<td  align=left>" & MSF.Rows(n1Var).Cells(2).Value & "</td>"
             StrVar = StrVar & "<td  align=left>" & Microsoft.VisualBasic.Left(MSF.Rows(n1Var).Cells(3).Value & "", 25) & "</td>"
-            StrVar = StrVar & "<td align=right>" & MSF.Rows(n1Var).Cells(4).Value & "</td>"
             StrVar = StrVar & "<td align=right>" & MSF.Rows(n1Var).Cells(5).Value & "</td>"
+            StrVar = StrVar & "<td align=right>" & MSF.Rows(n1Var).Cells(4).Value & "</td>"
             StrVar = StrVar & "<td  align=right>" & MSF.Rows(n1Var).Cells(6).Value & "</td>" & vbCrLf
             n1Var = n1Var + 1
             If n1Var Mod 45 = 0 Then
