@@ -38,9 +38,13 @@ Public Class ReportTests1
         Return MiniExcel.Query(path, useHeaderRow:=False).Cast(Of IDictionary(Of String, Object)).ToList()
     End Function
 
-    Private Shared Sub Leave(ByVal c As Control)
+    ' The units listed after the area is chosen and left.
+    Private Shared Function Units(ByVal f As Form, ByVal area As String) As String()
+        Dim c As Control = f.Controls.Find("Combo2", True)(0)
+        c.Text = area
         GetType(Control).GetMethod("OnLeave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
-    End Sub
+        Return CType(f.Controls.Find("Combo1", True)(0), ComboBox).Items.Cast(Of Object).Select(Function(o) o.ToString()).ToArray()
+    End Function
 
     Private Shared Function Page() As String
         Return IO.File.ReadAllText("htmlfile.htm")
@@ -76,9 +80,8 @@ Public Class ReportTests1
     <Fact>
     Public Sub PFDetailsAreaRefillsUnitsAndDisAllListsEveryUnit()
         Dim f = Opened(New PFRepForm, "")
-        f.Combo2.Text = "South"
-        Leave(f.Combo2)
-        Assert.Equal({"U2"}, f.Combo1.Items.Cast(Of Object).Select(Function(o) o.ToString()).ToArray())
+        Assert.Equal({"U2"}, Units(f, "South"))
+        Assert.Equal({"U1", "U2"}, Units(f, "ALL"))
         f.butDisAll.PerformClick()
         Dim g = Grid(f)
         Assert.Equal({"E1", "E2", "E3"}, g.Take(3).Select(Function(r) r(1)).ToArray())
@@ -105,6 +108,7 @@ Public Class ReportTests1
     <Fact>
     Public Sub ESIDetailsDisplayPrintAndExcel()
         Dim f = Opened(New ESIRepForm, "U1")
+        Assert.Equal({"U1"}, Units(f, "North"))
         f.butDisDetails.PerformClick()
         Dim g = Grid(f)
         Assert.Equal({"ESI1", "E1", "Ram Kumar", "31", "10000", "75", "325", "400"}, g(0).Take(8).ToArray())
@@ -125,6 +129,7 @@ Public Class ReportTests1
     <Fact>
     Public Sub PTDetailsListsOnlyPTPayersWithTotals()
         Dim f = Opened(New PTRepForm, "U1")
+        Assert.Equal({"U1"}, Units(f, "North"))
         f.butDisDetails.PerformClick()
         Dim g = Grid(f)
         Assert.Equal({"", "E1", "Ram Kumar", "31", "8425", "200"}, g(0).Take(6).ToArray())
@@ -144,6 +149,7 @@ Public Class ReportTests1
     <Fact>
     Public Sub BonusDisplayListsTheMonthsBonusWithTotal()
         Dim f = Opened(New AdvAmtPaidForm, "U1")
+        Assert.Equal({"U1"}, Units(f, "North"))
         f.butDisDetails.PerformClick()
         Dim g = Grid(f)
         Assert.Equal({"1", "E1", "Ram Kumar", "U1", "833", "31", "833", "", "AC1", "R1"}, g(0))
@@ -161,6 +167,7 @@ Public Class ReportTests1
     <Fact>
     Public Sub InsuranceReportListsPolicyAmounts()
         Dim f = Opened(New InsPolicyRepForm, "U1")
+        Assert.Equal({"U1"}, Units(f, "North"))
         f.butDisDetails.PerformClick()
         Dim g = Grid(f)
         Assert.Equal({"E1", "Ram Kumar", "U1", "POL1", "100"}, g(0))
