@@ -82,11 +82,16 @@ Public Class ReportTests1
         Dim f = Opened(New PFRepForm, "")
         Assert.Equal({"U2"}, Units(f, "South"))
         Assert.Equal({"U1", "U2"}, Units(f, "ALL"))
+        Admin(TestDatabase, "update AttnSal set DaVda = 500, Conv = 200, FinalSal = 0 where EssNo = 'E3'")
         f.butDisAll.PerformClick()
         Dim g = Grid(f)
         Assert.Equal({"E1", "E2", "E3"}, g.Take(3).Select(Function(r) r(1)).ToArray())
         Assert.Equal({"U1", "U1", "U2"}, g.Take(3).Select(Function(r) r(9)).ToArray())
-        Assert.Equal({"Total", "", "23000", "2760", "2990", "5750", "23000"}, g(4).Skip(2).Take(7).ToArray())
+        Assert.Equal("8700", g(2)(4))
+        Assert.Equal({"Total", "", "23700", "2760", "2990", "5750", "23000"}, g(4).Skip(2).Take(7).ToArray())
+        f.Combo1.Text = "U2"
+        f.butDisDetails.PerformClick()
+        Assert.Equal("Total", Grid(f)(1)(2))
         f.Close()
     End Sub
 
@@ -123,6 +128,15 @@ Public Class ReportTests1
         Assert.Equal(75.0, CDbl(s(1)("F")))
         f.butDisAll.PerformClick()
         Assert.Equal({"E1", "E2", "E3", ""}, Grid(f).Take(4).Select(Function(r) r(1)).ToArray())
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ESIDetailsAddOvertimeAndLeaveOutWashingFromTheWages()
+        Admin(TestDatabase, "update AttnSal set WashingAllowance = 200, WashingWage = 100, adOtAmt = 1000 where EssNo = 'E1'")
+        Dim f = Opened(New ESIRepForm, "U1")
+        f.butDisDetails.PerformClick()
+        Assert.Equal({"10700", "82", "358", "440"}, Grid(f)(0).Skip(4).Take(4).ToArray())
         f.Close()
     End Sub
 
