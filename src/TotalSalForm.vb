@@ -48,7 +48,7 @@ Public Class TotalSalForm
         c.Width = 180
         c.HeaderText = "Bonus Amt"
     End Sub
-    Private Sub butDisDetails_Click(sender As Object, e As EventArgs) Handles butDisDetails.Click
+    Private Sub butDisDetails_Click(sender As Object, e As EventArgs) Handles butDisDetails.Click, butDisAll.Click
         Dim SumVarL As Long, Cmdv As SqlCommand, Drv As SqlDataReader
         Call MsfInit()
         ' The shared connection is closed first so Open never runs on an already open connection.
