@@ -152,7 +152,7 @@ Public Class BonusReportForm
 				TotalVar = TotalVar + MSF.Rows(J).Cells(K).Value
 			Next J
 			' After the loop J equals I + 1, so the totals land on the row below the empty one.
-			MSF.Rows(J).Cells(2).Value = "Total"
+			MSF.Rows(J).Cells(1).Value = "Total"
 			MSF.Rows(J).Cells(K).Value = TotalVar
 		Next K
 	End Sub
@@ -229,9 +229,9 @@ Public Class BonusReportForm
 				MSF.Rows(I).Cells(1).Value = DR2(1).ToString
 			End While
 
-			MSF.Rows(I).Cells(2).Value = DR1(1).ToString
-			MSF.Rows(I).Cells(3).Value = DR1(2).ToString
-			MSF.Rows(I).Cells(4).Value = DR1(3).ToString
+			MSF.Rows(I).Cells(2).Value = DR1(0).ToString
+			MSF.Rows(I).Cells(3).Value = DR1(1).ToString
+			MSF.Rows(I).Cells(4).Value = DR1(2).ToString
 			' Reader names are matched without regard to case, so "wDays1" finds the column
 			' aliased wdays1.
 			MSF.Rows(I).Cells(5).Value = Math.Round(DR1("Total1"), 0)

@@ -254,9 +254,9 @@ Public Class ESIPeriodwiseForm
                     MSF.Rows(I).Cells(0).Value = DR.Item("ESINo").ToString()
                     MSF.Rows(I).Cells(1).Value = DR.Item("Unit").ToString()
                     MSF.Rows(I).Cells(2).Value = DR.Item("eName").ToString()
-                    ' Cell 3 holds the whole range's day sum until the per-month pass overwrites
-                    ' it with the first month's days, when that month has a row.
-                    MSF.Rows(I).Cells(3).Value = DR11.Item(0).ToString()
+                    ' Cell 25 holds the whole range's day sum until the row totals overwrite it
+                    ' with the six months' days.
+                    MSF.Rows(I).Cells(25).Value = DR11.Item(0).ToString()
                     MSF.Rows(I).Cells(30).Value = DR.Item("EsiHosp").ToString()
                     MSF.Rows(I).Cells(31).Value = DR.Item("EssNo").ToString()
                     MSF.Rows(I).Cells(32).Value = DR.Item("fName").ToString()
@@ -320,7 +320,7 @@ Public Class ESIPeriodwiseForm
         For K = 3 To 28
             ESIDaysVar = 0
             For J = 0 To n1Var
-                ' Blank cells add as zero. Cell 3 may hold text from ToString, which is converted
+                ' Blank cells add as zero. Cell 25 may hold text from ToString, which is converted
                 ' to a number here.
                 ESIDaysVar = ESIDaysVar + MSF.Rows(J).Cells(K).Value
             Next J
@@ -370,7 +370,7 @@ Public Class ESIPeriodwiseForm
 
     ''' <summary>
     ''' Same steps as butDisDetails, but over every employee, with each employee's own unit as the
-    ''' key. Here cell 3 starts as the rounded sum.
+    ''' key. Here cell 25 starts as the rounded sum.
     ''' </summary>
     Private Sub butDisAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butDisAll.Click
 
@@ -407,7 +407,7 @@ Public Class ESIPeriodwiseForm
                     MSF.Rows(I).Cells(0).Value = DR.Item("ESINo").ToString()
                     MSF.Rows(I).Cells(1).Value = DR.Item("Unit").ToString()
                     MSF.Rows(I).Cells(2).Value = DR.Item("eName").ToString()
-                    MSF.Rows(I).Cells(3).Value = Math.Round(DR11.Item(0), 0)
+                    MSF.Rows(I).Cells(25).Value = Math.Round(DR11.Item(0), 0)
                     MSF.Rows(I).Cells(30).Value = DR.Item("EsiHosp").ToString()
                     MSF.Rows(I).Cells(31).Value = DR.Item("EssNo").ToString()
                     MSF.Rows(I).Cells(32).Value = DR.Item("fName").ToString()

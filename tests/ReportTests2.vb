@@ -5,7 +5,7 @@ Imports PayrollMng
 ' Sal, ESI, PF Summary, Empwise Salary and Master List, over salaries saved for Jan to Mar 2020 as
 ' Attn and Salary calculates them (rates: E1 Basic 10000, HRA 2000, bonus 833 a month, paid in
 ' March; E2 Basic 15000, HRA 3000, one extra OT day in January; E3 Basic 8000 and an additional
-' sheet of 1000 in March).
+' sheet of 1000 in March). Employee entry saves every employee with a leaving date.
 Public Class ReportTests2
     Private Main As MDIParent1
 
@@ -13,9 +13,9 @@ Public Class ReportTests2
         FreshDatabase()
         Admin(TestDatabase, "insert into Customer (custNo, cName, uArea, otcaldays) values ('U1', 'North Mill', 'NORTH', '0'), ('U2', 'South Mill', 'SOUTH', '0');" &
             "insert into EmpMain (ESSNo, eName, fName, doj, dol, Unit, PFNo, ESINo, HDFCNo, ICICIRefNo, EsiHosp, eDes) values " &
-            "('E1', 'Ram Kumar', 'Raja', '2020-01-10', null, 'U1', 'PF1', 'ESI1', 'AC1', 'R1', 'H1', 'Fitter')," &
+            "('E1', 'Ram Kumar', 'Raja', '2020-01-10', '2020-05-05', 'U1', 'PF1', 'ESI1', 'AC1', 'R1', 'H1', 'Fitter')," &
             "('E2', 'Sita Devi', 'Mani', '2019-05-01', '2020-03-20', 'U1', 'PF2', 'ESI2', 'AC2', 'R2', 'H1', 'Helper')," &
-            "('E3', 'John Paul', 'Paul', '2018-07-01', null, 'U2', 'PF3', 'ESI3', 'AC3', 'R3', 'H2', 'Guard');" &
+            "('E3', 'John Paul', 'Paul', '2018-07-01', '2019-01-01', 'U2', 'PF3', 'ESI3', 'AC3', 'R3', 'H2', 'Guard');" &
             "insert into AttnSal (aMonth, EssNo, eName, Unit, salNo, wDays, exOtwdays, Basic, HRA, TotalE, PF, PFComp, ESI, ESIComp, PT, LWFAmt, TotalD, FinalSal, LBAmt, BonusPaidAmt, adOtAmt) values " &
             "('2020-01-01', 'E1', 'Ram Kumar', 'U1', 1, 31, 0, 10000, 2000, 12000, 1200, 1300, 90, 390, 0, 0, 1290, 10710, 833, 0, 0)," &
             "('2020-02-01', 'E1', 'Ram Kumar', 'U1', 1, 29, 0, 10000, 2000, 12000, 1200, 1300, 90, 390, 0, 0, 1290, 10710, 833, 0, 0)," &
@@ -40,6 +40,11 @@ Public Class ReportTests2
         Return g.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(If(c.Value, "") & "")).ToArray()).ToArray()
     End Function
 
+    ' Leaving a box, as when the user tabs out of it.
+    Private Shared Sub Leave(ByVal box As Control)
+        GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {EventArgs.Empty})
+    End Sub
+
     Private Shared Function Page() As String
         Return IO.File.ReadAllText("htmlfile.htm")
     End Function
@@ -50,8 +55,8 @@ Public Class ReportTests2
     End Function
 
     Private Shared Function Cell(ByVal rows As List(Of IDictionary(Of String, Object)), ByVal address As String) As String
-        Dim r As Integer = CInt(address.Substring(1)) - 1
-        Return CStr(rows(r)(address.Substring(0, 1)) & "")
+        Dim letters As String = address.TrimEnd("0123456789".ToCharArray())
+        Return CStr(rows(CInt(address.Substring(letters.Length)) - 1)(letters) & "")
     End Function
 
 
@@ -74,6 +79,202 @@ Public Class ReportTests2
         Dim s = Sheet("PayrollExcelSheet.xlsx")
         Assert.Equal("U1", Cell(s, "A2"))
         Assert.Equal("27152", Cell(s, "C2"))
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub JoinAndLeftListShowTheEmployeesWhoJoinedOrLeftInTheRange()
+        Dim f = Open(Of EmpJoinForm)("Join and Left List")
+        f.FromDate.Value = New Date(2020, 1, 1)
+        f.ToDate.Value = New Date(2020, 3, 31)
+        f.butDisDetails.PerformClick()
+        Assert.Equal({"E1", "Ram Kumar", "Raja", "10/Jan/2020", "05/May/2020"}, Grid(f.MSF)(0))
+        Assert.Equal("", Grid(f.MSF)(1)(0))
+        f.butDisAll.PerformClick()
+        Assert.Equal({"E2", "Sita Devi", "Mani", "01/May/2019", "20/Mar/2020"}, Grid(f.MSF)(0))
+        Assert.Equal("", Grid(f.MSF)(1)(0))
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ESIPeriodwiseShowsSixMonthsOfDaysWagesAndESIPerEmployee()
+        Dim f = Open(Of ESIPeriodwiseForm)("ESI Periodwise")
+        f.Combo2.Text = "NORTH"
+        Leave(f.Combo2)
+        Assert.Equal({"U1"}, f.Combo1.Items.Cast(Of Object).Select(Function(i) CStr(i)).ToArray())
+        f.Combo1.Text = "U1"
+        f.cmDate.Value = New Date(2020, 1, 1)
+        f.butDisDetails.PerformClick()
+        Assert.Equal({"Jan", "Feb", "Mar", "Apr", "May", "Jun"}, {3, 6, 9, 12, 15, 18}.Select(Function(c) f.MSF.Columns(c).HeaderText).ToArray())
+        Dim g = Grid(f.MSF)
+        Assert.Equal({"ESI1", "U1", "Ram Kumar", "31", "12000", "90", "29", "12000", "90", "20", "9945", "58"}, g(0).Take(12).ToArray())
+        ' E2's OT day counts as wage, and its ESI share is not in the saved ESI.
+        Assert.Equal({"ESI2", "U1", "Sita Devi", "31", "18581", "131", "", "", "", "31", "18000", "135"}, g(1).Take(12).ToArray())
+        Assert.Equal({"80", "33945", "238", "424"}, g(0).Skip(25).Take(4).ToArray())
+        Assert.Equal({"142", "70526", "504"}, g(2).Skip(25).Take(3).ToArray())
+        f.butDisAll.PerformClick()
+        g = Grid(f.MSF)
+        Assert.Equal({"ESI3", "U2", "John Paul", "", "", "", "", "", "", "31", "8000", "60"}, g(2).Take(12).ToArray())
+        f.ButtonPrint.PerformClick()
+        Assert.Contains("<td align=left>ESI3</td><td  align=left>U2</td><td align=left>John Paul</td><td align=right>0</td>", Page())
+        f.ButExcel.PerformClick()
+        Dim s = Sheet("PayrollExcelSheet.xlsx")
+        Assert.Equal({"Jan", "ESI3", "8000"}, {Cell(s, "D1"), Cell(s, "A4"), Cell(s, "K4")})
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PFPeriodwiseShowsTheYearFromMarchOfDaysWagesAndPF()
+        Dim f = Open(Of PFPeriodwiseForm)("PF Periodwise")
+        f.Combo2.Text = "ALL"
+        Leave(f.Combo2)
+        Assert.Equal({"U1", "U2"}, f.Combo1.Items.Cast(Of Object).Select(Function(i) CStr(i)).ToArray())
+        f.Combo1.Text = "U1"
+        f.cmDate.Value = New Date(2020, 1, 1)
+        f.butDisDetails.PerformClick()
+        Assert.Equal({"Mar", "Apr", "Feb"}, {3, 6, 36}.Select(Function(c) f.MSF.Columns(c).HeaderText).ToArray())
+        Dim g = Grid(f.MSF)
+        Assert.Equal({"PF1", "U1", "Ram Kumar", "20", "6452", "774", "", "", ""}, g(0).Take(9).ToArray())
+        Assert.Equal({"20", "6452", "774"}, g(0).Skip(45).Take(3).ToArray())
+        Assert.Equal({"31", "15000", "1800"}, g(1).Skip(45).Take(3).ToArray())
+        Assert.Equal({"51", "21452", "2574"}, g(2).Skip(45).Take(3).ToArray())
+        f.butDisAll.PerformClick()
+        Assert.Contains("This will take some time", Messages)
+        g = Grid(f.MSF)
+        Assert.Equal({"PF3", "U2", "John Paul", "31", "8000", "960"}, g(2).Take(6).ToArray())
+        f.ButtonPrint.PerformClick()
+        Assert.Contains("<td align=left>PF3</td><td  align=left>U2</td><td align=left>John Paul</td><td align=right>31</td><td align=right>8000</td><td align=right>960</td>", Page())
+        f.ButExcel.PerformClick()
+        Dim s = Sheet("eagleExcelSheet.xlsx")
+        Assert.Equal({"Mar", "PF3", "960", "82"}, {Cell(s, "D1"), Cell(s, "A4"), Cell(s, "F4"), Cell(s, "AT5")})
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub BonusPeriodwiseShowsSixMonthsOfDaysAndBonusOfThoseWithBonus()
+        Dim f = Open(Of LBPeriodwiseForm)("Bonus Periodwise")
+        f.Combo2.Text = "SOUTH"
+        Leave(f.Combo2)
+        Assert.Equal({"U2"}, f.Combo1.Items.Cast(Of Object).Select(Function(i) CStr(i)).ToArray())
+        f.Combo1.Text = "U1"
+        f.cmDate.Value = New Date(2020, 1, 1)
+        f.butDisDetails.PerformClick()
+        Dim g = Grid(f.MSF)
+        Assert.Equal({"E1", "U1", "Ram Kumar", "31", "833", "0", "29", "833", "0", "20", "537", "0"}, g(0).Take(12).ToArray())
+        Assert.Equal({"80", "2203", "0"}, g(0).Skip(25).Take(3).ToArray())
+        Assert.Equal({"80", "2203", "0"}, g(1).Skip(25).Take(3).ToArray())
+        f.butDisAll.PerformClick()
+        g = Grid(f.MSF)
+        Assert.Equal({"E3", "U2", "John Paul", "", "", "", "", "", "", "31", "666", "0"}, g(1).Take(12).ToArray())
+        Assert.Equal({"111", "2869", "0"}, g(2).Skip(25).Take(3).ToArray())
+        f.ButtonPrint.PerformClick()
+        Assert.Contains("<td align=right>31</td><td align=right>666</td>", Page())
+        f.ButExcel.PerformClick()
+        Dim s = Sheet("reportExcelSheet.xlsx")
+        Assert.Equal({"Jan", "E3", "666"}, {Cell(s, "D1"), Cell(s, "A3"), Cell(s, "K3")})
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub BonusPayslipAndFormCShowTheBonusOfThePeriodAndItsBasic()
+        Dim f = Open(Of BonusReportForm)("Bonus Payslip and Form C")
+        f.Combo1.Text = "U1"
+        f.FromDate.Value = New Date(2020, 1, 1)
+        f.ToDate.Value = New Date(2020, 3, 1)
+        f.butDisDetails.PerformClick()
+        Dim g = Grid(f.MSF)
+        ' The basic is taken back from the bonus at 8.33%: 2203 * 100 / 8.33 = 26446.6.
+        Assert.Equal({"E1", "Ram Kumar", "26447", "2203"}, g(0).Take(4).ToArray())
+        Assert.Equal({"E2", "Sita Devi", "0", "0"}, g(1).Take(4).ToArray())
+        Assert.Equal({"", "Total", "26447", "2203"}, g(3).Take(4).ToArray())
+        f.butDisAll.PerformClick()
+        g = Grid(f.MSF)
+        Assert.Equal({"AC1", "R1", "E1", "Ram Kumar", "U1", "2203", "80", "0"}, g(0))
+        Assert.Equal({"AC2", "R2", "E2", "Sita Devi", "U1", "0", "62", "1"}, g(1))
+        Assert.Equal({"AC3", "R3", "E3", "John Paul", "U2", "666", "31", "0"}, g(2))
+        Assert.Equal({"Total", "2869", "173", "1"}, g(4).Skip(2).Take(1).Concat(g(4).Skip(5)).ToArray())
+        f.ButtonSummary.PerformClick()
+        g = Grid(f.MSF)
+        Assert.Equal({"U1", "26447", "2203"}, g(0))
+        Assert.Equal({"U2", "7995", "666"}, g(1))
+        Assert.Equal({"", "34442", "2869"}, g(3))
+        f.DateTimePicker1.Value = New Date(2020, 4, 10)
+        f.butDisCForm.PerformClick()
+        g = Grid(f.MSF)
+        Assert.Equal({"E1", "Ram Kumar", "", "Yes", "", "80", "26447", "2203", "0", "0", "0", "0", "0", "2203", "2203", "10/Apr/2020"}, g(0).Take(16).ToArray())
+        Assert.Equal("2203", g(3)(14))
+        f.butDisCFormPrint.PerformClick()
+        Assert.Contains("<td  align=right>2203</td><td  align=right>2203</td><td  align=right>10/Apr/2020</td>", Page())
+        f.ButExcel.PerformClick()
+        Dim s = Sheet("eagleExcelSheet.xlsx")
+        Assert.Equal({"E1", "Sita Devi", "2203"}, {Cell(s, "A2"), Cell(s, "B3"), Cell(s, "O5")})
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub SummaryShowsTheMonthsSalaryESIPFPTBonusAdditionalSalaryAndLWF()
+        Dim f = Open(Of SummaryReportForm)("Sal, ESI, PF Summary")
+        f.cmDate.Value = New Date(2020, 3, 1)
+        f.butDisDetails.PerformClick()
+        Assert.Equal({"U1", "24978", "U2", "7960", "", "32938"}, Grid(f.MSF).Take(3).SelectMany(Function(r) r.Take(2)).ToArray())
+        f.butDisESI.PerformClick()
+        Assert.Equal({"U1", "27945", "193", "837", "1030", "0", "0", ""}, Grid(f.MSF)(0))
+        Assert.Equal({"", "36945", "253", "1097", "1350", "0", "0", ""}, Grid(f.MSF)(2))
+        f.butDisPF.PerformClick()
+        Assert.Equal({"U1", "21452", "2574", "2789", "5363", "27945"}, Grid(f.MSF)(0))
+        Assert.Equal({"", "29452", "3534", "3829", "7363", "36945"}, Grid(f.MSF)(2))
+        f.butDisPT.PerformClick()
+        Assert.Equal({"U1", "200", "U2", "0", "", "200"}, Grid(f.MSF).Take(3).SelectMany(Function(r) r).ToArray())
+        f.butDisLeaveBonusAdv.PerformClick()
+        Assert.Equal({"U1", "537", "U2", "666", "", "1203"}, Grid(f.MSF).Take(3).SelectMany(Function(r) r).ToArray())
+        f.butDisAddSal.PerformClick()
+        Assert.Equal({"AC3", "E3", "John Paul", "U2", "1000", "1000"}, Grid(f.MSF)(0))
+        Assert.Equal({"", "", "", "", "1000", "1000"}, Grid(f.MSF)(1))
+        f.butDisLWF.PerformClick()
+        Assert.Equal({"E3", "John Paul", "U2", "20"}, Grid(f.MSF)(0))
+        f.ButExcel.PerformClick()
+        Dim s = Sheet("eagleExcelSheet.xlsx")
+        Assert.Equal({"EssNo", "E3", "20", "20"}, {Cell(s, "A1"), Cell(s, "A2"), Cell(s, "D2"), Cell(s, "D3")})
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub EmpwiseSalaryShowsTheEmployeesMonthsAndTotals()
+        Dim f = Open(Of EmpwiseSalRep)("Empwise Salary")
+        f.Text0.Text = "E1"
+        f.FromDate.Value = New Date(2020, 1, 1)
+        f.ToDate.Value = New Date(2020, 3, 31)
+        f.butDisDetails.PerformClick()
+        Dim g = Grid(f.MSF)
+        Assert.Equal({"E1", "Ram Kumar", "U1", "Jan/2020", "12000", "1200", "90", "0", "0", "1290", "10710"}, g(0))
+        Assert.Equal({"E1", "Ram Kumar", "U1", "Mar/2020", "9945", "774", "58", "0", "0", "832", "9113"}, g(2))
+        Assert.Equal({"", "", "Total", "", "33945", "3174", "238", "0", "0", "3412", "30533"}, g(4))
+        f.ButExcel.PerformClick()
+        Dim s = Sheet("eagleExcelSheet.xlsx")
+        Assert.Equal({"Month", "Feb/2020", "30533"}, {Cell(s, "D1"), Cell(s, "D3"), Cell(s, "K6")})
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MasterListShowsEachEmployeesAccountSalaryBonusAndArrears()
+        Dim f = Open(Of HDFCRepForm)("Master List")
+        f.Combo1.Text = "U1"
+        f.cmDate.Value = New Date(2020, 3, 1)
+        f.butDisDetails.PerformClick()
+        Dim g = Grid(f.MSF)
+        Assert.Equal({"AC1", "R1", "E1", "Ram Kumar", "U1", "6910", "2203", "0", "9113", ""}, g(0))
+        Assert.Equal({"", "", "Total", "", "", "22775", "2203", "0", "24978", ""}, g(3))
+        f.cmDate.Value = New Date(2020, 1, 1)
+        f.butDisAll.PerformClick()
+        g = Grid(f.MSF)
+        ' E2's OT day is paid as arrears, less its ESI share: 581 - 4.36.
+        Assert.Equal({"AC2", "R2", "E2", "Sita Devi", "U1", "15865", "0", "577", "16442", ""}, g(1))
+        Assert.Equal({"", "", "Total", "", "", "26575", "0", "577", "27152", ""}, g(3))
+        f.ButtonPrint.PerformClick()
+        Assert.Contains("<td  align=left>E2</td><td  align=left>Sita Devi</td><td align=right>15865</td>", Page())
+        f.ButExcel.PerformClick()
+        Dim s = Sheet("eagleExcelSheet.xlsx")
+        Assert.Equal({"Arriars", "AC2", "577", "27152"}, {Cell(s, "H1"), Cell(s, "A3"), Cell(s, "H3"), Cell(s, "I5")})
         Main.Close()
     End Sub
 End Class
