@@ -277,4 +277,31 @@ Public Class ReportTests2
         Assert.Equal({"Arriars", "AC2", "577", "27152"}, {Cell(s, "H1"), Cell(s, "A3"), Cell(s, "H3"), Cell(s, "I5")})
         Main.Close()
     End Sub
+
+    <Fact>
+    Public Sub PeriodsRunOnOverTheYearsEnd()
+        Dim esi = Open(Of ESIPeriodwiseForm)("ESI Periodwise")
+        esi.Combo1.Text = "U1"
+        esi.cmDate.Value = New Date(2019, 11, 1)
+        esi.butDisDetails.PerformClick()
+        Assert.Equal({"Nov", "Dec", "Jan", "Feb", "Mar", "Apr"}, {3, 6, 9, 12, 15, 18}.Select(Function(c) esi.MSF.Columns(c).HeaderText).ToArray())
+        Assert.Equal({"", "", "", "", "", "", "31", "12000", "90"}, Grid(esi.MSF)(0).Skip(3).Take(9).ToArray())
+        Main.Close()
+        ' The PF year runs from March of the picked year to February.
+        Dim pf = Open(Of PFPeriodwiseForm)("PF Periodwise")
+        pf.Combo1.Text = "U1"
+        pf.cmDate.Value = New Date(2019, 3, 1)
+        pf.butDisDetails.PerformClick()
+        Assert.Equal({"Dec", "Jan", "Feb"}, {30, 33, 36}.Select(Function(c) pf.MSF.Columns(c).HeaderText).ToArray())
+        Assert.Equal({"", "", "", "31", "10000", "1200", "29", "10000", "1200"}, Grid(pf.MSF)(0).Skip(30).Take(9).ToArray())
+        Assert.Equal({"60", "20000", "2400"}, Grid(pf.MSF)(0).Skip(45).Take(3).ToArray())
+        Main.Close()
+        Dim lb = Open(Of LBPeriodwiseForm)("Bonus Periodwise")
+        lb.Combo1.Text = "U1"
+        lb.cmDate.Value = New Date(2019, 12, 1)
+        lb.butDisDetails.PerformClick()
+        Assert.Equal({"Dec", "Jan"}, {3, 6}.Select(Function(c) lb.MSF.Columns(c).HeaderText).ToArray())
+        Assert.Equal({"", "", "", "31", "833", "0"}, Grid(lb.MSF)(0).Skip(3).Take(6).ToArray())
+        Main.Close()
+    End Sub
 End Class
