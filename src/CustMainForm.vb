@@ -190,6 +190,7 @@ Public Class CustMainForm
             ComBonus.Text = DRS(11) & ""
             ComPF.Text = DRS(12) & ""
             Combo2.Text = DRS(13) & ""
+            ComboOTCalDays.Text = DRS(14) & ""
 
             ' An existing record is changed through Modify, not Save, so Save stays off here.
             ButNew.Enabled = True
