@@ -72,8 +72,8 @@ Public Class EmpForm
             ButSave.Enabled = False
             ButModify.Enabled = False
             ButDelete.Enabled = False
-            ' Only resets the shared list query; the grid reloads when disRecords runs.
             StrSql = "select eName,ESSNo,Unit from EmpMain order by essno"
+            disRecords()
         End If
     End Sub
 
@@ -236,7 +236,7 @@ Public Class EmpForm
             Combo2.Text = dr(24) & ""
             Combo1.Text = dr(25) & ""
             tRefNo.Text = dr("ICICIRefNo") & ""
-            If Not IsDBNull(dr(12)) Then eDOL.Value = DateFormat(dr(26))
+            If Not IsDBNull(dr(26)) Then eDOL.Value = DateFormat(dr(26))
             Combo3.Text = dr(27) & ""
             Text23.Text = Int(dr("TravAlw")) & ""
             Text24.Text = dr("TDS") & ""

@@ -95,4 +95,136 @@ Public Class MasterTests
         Assert.Single(Rows("select * from Customer"))
         f.Close()
     End Sub
+    <Fact>
+    Public Sub SalSchemeEntrySavesListsPicksModifiesAndDeletesSchemes()
+        Dim f As New SalSchemeForm
+        f.Show()
+        f.ButNew.PerformClick()
+        Dim boxes() As TextBox = {f.Text0, f.Text1, f.Text2, f.Text3, f.Text4, f.Text5, f.Text6, f.Text7, f.Text8, f.TextWA}
+        Dim values() As String = {"GUARD", "9000", "2000", "1500", "800", "300", "700", "250", "400", "120"}
+        For n = 0 To 9
+            boxes(n).Text = values(n)
+        Next
+        f.ButSave.PerformClick()
+        Assert.Equal(values, Rows("select * from SalSchemeTab").Single().Select(Function(v) v.ToString()).ToArray())
+        f.ButNew.PerformClick()
+        f.Text0.Text = "CLERK"
+        f.Text1.Text = "12000"
+        f.ButSave.PerformClick()
+        Assert.Equal({"CLERK", "GUARD"}, Cells(f.DG1, 0))
+
+        ClickRow(f.DG1, 1)
+        Assert.Equal(values, boxes.Select(Function(b) b.Text).ToArray())
+        f.Text0.Text = "SENIOR GUARD"
+        f.Text1.Text = "9500"
+        f.ButModify.PerformClick()
+        Assert.Equal({"CLERK", "SENIOR GUARD"}, Cells(f.DG1, 0))
+        Assert.Equal({"9500", "2000"}, Rows("select Basic, DA from SalSchemeTab where SName = 'SENIOR GUARD'").Single().Select(Function(v) v.ToString()).ToArray())
+
+        ClickRow(f.DG1, 0)
+        Answer("Yes")
+        f.ButDelete.PerformClick()
+        Assert.Equal({"SENIOR GUARD"}, Cells(f.DG1, 0))
+        f.ButNew.PerformClick()
+        f.Text1.Text = "1"
+        f.ButSave.PerformClick()
+        f.Text0.Text = "senior guard"
+        f.ButSave.PerformClick()
+        Assert.Equal({"Are you sure you want delete this record", "Please Enter the Customer Code", "This Sal Scheme is allready present in the database"}, Messages)
+        Assert.Single(Rows("select * from SalSchemeTab"))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub EmpDetEntrySavesAnEmployeeAndListsLoadsModifiesAndDeletesIt()
+        AddUnit("U1", "ALPHA", "NORTH")
+        Admin(TestDatabase, "insert into SalSchemeTab values ('GUARD', 9000, 2000, 1500, 800, 300, 700, 250, 400, 120)")
+        AddEmployee("E0", "RAVI", "U1")
+        Dim f As New EmpForm
+        f.Show()
+        Assert.Equal({"RAVI"}, Cells(f.DG1, 0))
+        f.ButNew.PerformClick()
+        f.Combo1.Text = "U1"
+        LeaveBox(f.Combo1)
+        f.Text0.Text = "e1"
+        LeaveBox(f.Text0)
+        f.Text1.Text = "ram kumar"
+        LeaveBox(f.Text1)
+        f.TxtFName.Text = "DASA"
+        f.Combo3.Text = "GUARD"
+        f.Text10.Text = "12/05/1990"
+        f.eDOJ.Value = New Date(2020, 3, 1)
+        f.Text20.Text = "KN/13723/77"
+        f.Text21.Text = "ESI77"
+        f.Text22.Text = "AC77"
+        f.tRefNo.Text = "REF77"
+        f.Text24.Text = "50"
+        f.Text25.Text = "1000"
+        f.txtPolicyNo.Text = "POL77"
+        f.TextNewPFNo.Text = "UAN77"
+
+        ' Enter on the scheme fills its rates, the total and the bonus of 8.33% of Basic and DA.
+        f.ComSalScheme.Text = "guard"
+        PressEnter(f.ComSalScheme)
+        Assert.Equal({"9000", "2000", "1500", "800", "300", "700", "250", "400", "120"}, {f.Text13, f.TxtDAVDA, f.Text14, f.Text15, f.Text16, f.Text17, f.Text18, f.Text23, f.TxtWA}.Select(Function(b) b.Text).ToArray())
+        Assert.Equal("15070", f.LabelTotal.Text)
+        Assert.Equal("916", f.Text19.Text)
+        f.ButSave.PerformClick()
+        Dim row() As Object = Rows("select ESSNo, eName, fName, dob, doj, Basic, daVda, HRA, Conv, Alw, LeaveWage, WashingWage, TravAlw, WashingAllowance, BonusAmt, PFNo, ESINo, HDFCNo, ICICIRefNo, Unit, eDes, TDS, InsAmt, Active, Gender, PolicyNo, NewPFNo from EmpMain where ESSNo = 'E1'").Single()
+        Assert.Equal({"E1", "RAM KUMAR", "DASA", "12/05/1990", "01/03/2020 00:00:00", "9000", "2000", "1500", "800", "300", "700", "250", "400", "120", "916", "KN/13723/77", "ESI77", "AC77", "REF77", "U1", "GUARD", "50", "1000", "YES", "M", "POL77", "UAN77"},
+                     row.Select(Function(v) If(TypeOf v Is Date, CDate(v).ToString("dd/MM/yyyy HH:mm:ss"), v.ToString())).ToArray())
+        Assert.Equal({"E0", "E1"}, Cells(f.DG1, 1))
+
+        ' A click in the list loads the employee; Modify writes the changes back.
+        f.ButNew.PerformClick()
+        ClickRow(f.DG1, 1)
+        Assert.Equal({"E1", "RAM KUMAR", "DASA", "9000", "916", "AC77", "U1", "GUARD", "UAN77"}, {f.Text0, f.Text1, f.TxtFName, f.Text13, f.Text19, f.Text22, f.Combo1, f.Combo3, f.TextNewPFNo}.Select(Function(b) b.Text).ToArray())
+        Assert.Equal(New Date(2020, 3, 1), f.eDOJ.Value)
+        f.Text14.Text = "1800"
+        f.ButModify.PerformClick()
+        Assert.Equal({"1800", "9000"}, Rows("select HRA, Basic from EmpMain where ESSNo = 'E1'").Single().Select(Function(v) v.ToString()).ToArray())
+
+        ClickRow(f.DG1, 0)
+        Assert.Equal("RAVI", f.Text1.Text)
+        Answer("Yes")
+        f.ButDelete.PerformClick()
+        Assert.Equal({"E1"}, Rows("select ESSNo from EmpMain").Select(Function(r) r(0).ToString()).ToArray())
+        Assert.Empty(Messages.Where(Function(m) m <> "Are you sure you want delete this record"))
+        f.Close()
+    End Sub
+    <Fact>
+    Public Sub EmpDetEntryFindsEmployeesByEssNoAndListsThemByNameOrIdPrefix()
+        AddUnit("U1", "ALPHA", "NORTH")
+        AddEmployee("E1", "RAMESH", "U1")
+        AddEmployee("E1", "RAMAN", "U2")
+        AddEmployee("F7", "SITA", "U2")
+        Dim f As New EmpForm
+        f.Show()
+        f.TextFindNames.Text = "ram"
+        f.butDisNames.PerformClick()
+        Assert.Equal({"RAMAN", "RAMESH"}, Cells(f.DG1, 0))
+        f.TextFindNames.Text = "f"
+        f.Command1.PerformClick()
+        Assert.Equal({"SITA"}, Cells(f.DG1, 0))
+        f.butDisAllNames.PerformClick()
+        Assert.Equal({"E1", "E1", "F7"}, Cells(f.DG1, 1))
+
+        ' Leaving ESS No loads the employee; a number in two units asks for the unit first.
+        f.Text0.Text = "f7"
+        LeaveBox(f.Text0)
+        Assert.Equal({"F7", "SITA", "U2"}, {f.Text0, f.Text1, f.Combo1}.Select(Function(b) b.Text).ToArray())
+        f.Combo1.Text = ""
+        f.Text0.Text = "e1"
+        LeaveBox(f.Text0)
+        Assert.Equal({"Please Select the Unit This EES No Found 2 times"}, Messages)
+        f.Combo1.Text = "u2"
+        LeaveBox(f.Combo1)
+        LeaveBox(f.Text0)
+        Assert.Equal("RAMAN", f.Text1.Text)
+        Admin(TestDatabase, "insert into SalSchemeTab (SName, Basic, DA) values ('GUARD', 9000, 2000)")
+        f.ComSalScheme.Text = "GUARD"
+        PressEnter(f.ComSalScheme)
+        Assert.Equal({"9000", "00"}, {f.Text13.Text, f.Text19.Text})
+        f.Close()
+    End Sub
 End Class
