@@ -23,7 +23,7 @@ Public Class MasterTests
     End Sub
 
     Private Shared Function Cells(ByVal grid As DataGridView, ByVal column As Integer) As String()
-        Return grid.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) "" & r.Cells(column).Value.ToString()).ToArray()
+        Return grid.Rows.Cast(Of DataGridViewRow).Where(Function(r) Not r.IsNewRow).Select(Function(r) Convert.ToString(r.Cells(column).Value)).ToArray()
     End Function
 
     Private Shared Sub AddUnit(ByVal code As String, ByVal name As String, ByVal area As String)
@@ -225,6 +225,59 @@ Public Class MasterTests
         f.ComSalScheme.Text = "GUARD"
         PressEnter(f.ComSalScheme)
         Assert.Equal({"9000", "00"}, {f.Text13.Text, f.Text19.Text})
+        f.Close()
+    End Sub
+    <Fact>
+    Public Sub EmpModificationsDisplaysByUnitEssNoOrAllAndSavesTheEditedCells()
+        AddEmployee("E2", "SITA", "U1")
+        AddEmployee("E1", "RAM", "U1")
+        AddEmployee("F7", "GITA", "U2")
+        Dim f As New EmpDetEntryForm
+        f.Show()
+        f.Combo1.Text = "u1"
+        f.butDisDetails.PerformClick()
+        Assert.Equal({"RAM", "SITA"}, Cells(f.MSF, 1).Where(Function(c) c <> "").ToArray())
+        f.Text0.Text = "f7"
+        f.ButtonDis1.PerformClick()
+        Assert.Equal({"GITA"}, Cells(f.MSF, 1).Where(Function(c) c <> "").ToArray())
+        f.ButDisAll.PerformClick()
+        Assert.Equal({"E1", "E2", "F7"}, Cells(f.MSF, 0).Where(Function(c) c <> "").ToArray())
+        Assert.Equal({"E1", "RAM", "U1", "AC1", "", "", "KN/13723/1", "FATHER", "01/01/1990", "01/01/2020 00:00:00"}, Enumerable.Range(0, 10).Select(Function(c) If(TypeOf f.MSF.Rows(0).Cells(c).Value Is Date, CDate(f.MSF.Rows(0).Cells(c).Value).ToString("dd/MM/yyyy HH:mm:ss"), "" & f.MSF.Rows(0).Cells(c).Value.ToString())).ToArray())
+
+        ' The cells of E2's row are edited; leaving a cell marks its row for Save.
+        Dim edits As New Dictionary(Of Integer, String) From {{3, "AC9"}, {4, "REF9"}, {5, "ESI9"}, {6, "KN/13723/9"}, {7, "DASA"}, {8, "02/02/1992"}, {11, "POL9"}, {12, "UAN9"}}
+        For Each edit In edits
+            f.MSF.CurrentCell = f.MSF.Rows(1).Cells(edit.Key)
+            f.MSF.Rows(1).Cells(edit.Key).Value = edit.Value
+        Next
+        f.MSF.CurrentCell = f.MSF.Rows(2).Cells(1)
+        f.ButtonSave.PerformClick()
+        Assert.Equal({"Completed "}, Messages)
+        Assert.Equal({"AC9", "REF9", "ESI9", "KN/13723/9", "DASA", "02/02/1992", "POL9", "UAN9"}, Rows("select HDFCNo, ICICIRefNo, ESINo, PFNo, fName, dob, PolicyNo, NewPFNo from EmpMain where ESSNo = 'E2'").Single().Select(Function(v) v.ToString()).ToArray())
+        Assert.Equal({"AC1", "FATHER"}, Rows("select HDFCNo, fName from EmpMain where ESSNo = 'E1'").Single().Select(Function(v) v.ToString()).ToArray())
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ChangeEssNoChecksTheOldNumberAndMovesTheEmployeeAndAttendance()
+        AddUnit("U1", "ALPHA", "NORTH")
+        AddEmployee("E1", "RAM", "U1")
+        AddEmployee("E1", "RAVI", "U2")
+        Admin(TestDatabase, "insert into AttnSal (aMonth, EssNo, eName, Unit) values ('2020-01-01', 'E1', 'RAM', 'U1'), ('2020-01-01', 'E1', 'RAVI', 'U2')")
+        Dim f As New ChangeEssNoForm
+        f.Show()
+        Assert.Equal({"U1"}, f.Combo1.Items.Cast(Of Object).Select(Function(o) o.ToString()).ToArray())
+        f.Combo1.Text = "U1"
+        f.Text0.Text = "e1"
+        f.Button1.PerformClick()
+        Assert.Equal("Name : RAM" & vbNewLine & "Rank : GUARD", f.TxtDet.Text)
+        f.Text1.Text = "e9"
+        f.ButUpdate.PerformClick()
+        Assert.Equal({"Successfully Changed Please Continue"}, Messages)
+        Assert.Equal({"E1 U2", "E9 U1"}, Rows("select ESSNo || ' ' || Unit from EmpMain order by 1").Select(Function(r) r(0).ToString()).ToArray())
+        Assert.Equal({"E1 U2", "E9 U1"}, Rows("select EssNo || ' ' || Unit from AttnSal order by 1").Select(Function(r) r(0).ToString()).ToArray())
+        f.Button1.PerformClick()
+        Assert.Equal("Record Not Found ", f.TxtDet.Text)
         f.Close()
     End Sub
 End Class
