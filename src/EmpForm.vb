@@ -108,6 +108,7 @@ Public Class EmpForm
         ButModify.Enabled = False
         ButDelete.Enabled = False
         StrSql = "select eName,ESSNo,Unit from EmpMain order by essno"
+        disRecords()
     End Sub
 
     Private Sub ButList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButList.Click

@@ -189,6 +189,7 @@ Public Class MasterTests
         Answer("Yes")
         f.ButDelete.PerformClick()
         Assert.Equal({"E1"}, Rows("select ESSNo from EmpMain").Select(Function(r) r(0).ToString()).ToArray())
+        Assert.Equal({"E1"}, Cells(f.DG1, 1))
         Assert.Empty(Messages.Where(Function(m) m <> "Are you sure you want delete this record"))
         f.Close()
     End Sub
