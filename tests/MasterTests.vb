@@ -30,6 +30,7 @@ Public Class MasterTests
         Admin(TestDatabase, "insert into Customer (custNo, cName, uArea, KstNo) values ('" & code & "', '" & name & "', '" & area & "', 'Y')")
     End Sub
 
+    ' An employee still in service: no leave date.
     Private Shared Sub AddEmployee(ByVal essNo As String, ByVal name As String, ByVal unit As String)
         Admin(TestDatabase, "insert into EmpMain (ESSNo, eName, fName, Unit, eDes, dob, doj, HDFCNo, PFNo, Active) values ('" & essNo & "', '" & name & "', 'FATHER', '" & unit & "', 'GUARD', '01/01/1990', '2020-01-01', 'AC1', 'KN/13723/1', 'YES')")
     End Sub
