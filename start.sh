@@ -26,6 +26,7 @@ export MONO_IOMAP=all
 export PATH="$ROOT/stubs:$PATH"
 
 if [ "$1" = test ]; then
+    export BROWSER=true    # the pages the tests print are read back, not shown
     cd "$ROOT/tests"
     exec dotnet test
 fi
