@@ -249,13 +249,13 @@ Partial Public Class AddSal2Form
         If cmDate.Value.Month = 3 Then
             LblBonusMonth.Visible = True
             BMChVar = 1
-            bfDate = Format("1/oct/" & cmDate.Value.Year - 1, "dd/MMM/yyyy")
-            btDate = Format("1/Feb/" & cmDate.Value.Year, "dd/MMM/yyyy")
+            bfDate = DateSerial(cmDate.Value.Year - 1, 10, 1)
+            btDate = DateSerial(cmDate.Value.Year, 2, 1)
         ElseIf cmDate.Value.Month = 9 Then
             LblBonusMonth.Visible = True
             BMChVar = 2
-            bfDate = Format("1/Apr/" & cmDate.Value.Year, "dd/MMM/yyyy")
-            btDate = Format("1/Aug/" & cmDate.Value.Year, "dd/MMM/yyyy")
+            bfDate = DateSerial(cmDate.Value.Year, 4, 1)
+            btDate = DateSerial(cmDate.Value.Year, 8, 1)
         Else
             BMChVar = 0
             LblBonusMonth.Visible = False
