@@ -230,12 +230,12 @@ Partial Public Class AttForm
             MSF.Rows(I).Cells(17).Value = forCur(DR1p("LeaveWage"))
             MSF.Rows(I).Cells(18).Value = forCur(DR1p("adAmt"))
             MSF.Rows(I).Cells(19).Value = forCur(DR1p("WashingWage"))
-            MSF.Rows(I).Cells(20).Value = forCur(DR1p("totalE"))
-            MSF.Rows(I).Cells(21).Value = forCur(DR1p("PF")) & ""
-            MSF.Rows(I).Cells(22).Value = forCur(DR1p("ESI")) & ""
-            MSF.Rows(I).Cells(23).Value = forCur(DR1p("PT")) & ""
-            MSF.Rows(I).Cells(24).Value = forCur(DR1p("TDSAmt")) & ""
-            MSF.Rows(I).Cells(25).Value = forCur(DR1p("totalD"))
+            MSF.Rows(I).Cells(21).Value = forCur(DR1p("totalE"))
+            MSF.Rows(I).Cells(22).Value = forCur(DR1p("PF")) & ""
+            MSF.Rows(I).Cells(23).Value = forCur(DR1p("ESI")) & ""
+            MSF.Rows(I).Cells(24).Value = forCur(DR1p("PT")) & ""
+            MSF.Rows(I).Cells(25).Value = forCur(DR1p("TDSAmt")) & ""
+            MSF.Rows(I).Cells(26).Value = forCur(DR1p("totalD"))
             MSF.Rows(I).Cells(28).Value = forCur(DR1p("FinalSal")) & ""
 
             I = I + 1
@@ -302,8 +302,8 @@ Partial Public Class AttForm
 
         ' On the slip, overtime pay (adOtAmt) is added to earnings, and its employee ESI share is
         ' added to deductions and taken off net pay. Overtime hours count 4 per extra day.
-        StrSql = "select A.essNo essNo1,A.eName as eName1,A.eDes as eDes1,A.NewPFNo as UANNo, A.Basic as basic2,A.DAVDA as DAVDa2, A.HRA as HRA2,A.Conv as conv2,A.Alw as alw2,A.LeaveWage as leavewage2,A.washingallowance as washingallowance1,  B.BonusAmt1 as BonusVar,(A.Basic+A.DAVDA+A.HRA+A.Conv+A.Alw + A.WashingWage + A.TravAlw  ) as aTotal,B.TravAlw as TravAlw1,B.TravAlw1 as TravAlw2,A.WashingWage as WashingWageB1,A.TravAlw as travalwB1,A.EsiNo as esiNO2,A.PFNo as pfNO2,A.hdfcNo as hdfcNo2,(B.wDays) as wDays1,B.Basic as basic1,B.davda as davda1,B.HRA as HRA1,B.Conv as Conv1,b.woAmt as woAmt1,B.Alw as alw1,(B.leavewage) as leavewage1,B.NFHAmt as NFH1,(b.WashingWage ) as MedAll1,+ b.washingallowance as WashingWage1, B.BonusPaidAmt as BonusPaidVar, (B.adAmt + B.adOtAmt) as adamt1,(B.adOtAmt+B.TotalE) as TotalE,B.Pf as pf1,(B.ESI + B.adOtAmt*ESIempPerVar) as esi1,B.PT as pt1,B.TDSAmt as TDS1,(B.TotalD + B.adOtAmt*ESIempPerVar) as D1,"
-        StrSql = StrSql & "(B.FinalSal + B.adotAmt - (B.adOtAmt*ESIempPerVar)) as F1,((ExwDays+ExOtwDays) * 4) as OtHours,B.insAmt as InsAmt1,B.AdvanceAmt,B.FineAmt,b.LWFAmt,a.fName as fName1,A.Gender as Gender1 from EmpMain AS A INNER JOIN AttnSal AS B ON A.essNo=B.essno and A.Unit=@unit and B.Unit=@unit and B.aMonth=@aMonth and A.Essno=@essNo  and B.salNo=1"
+        StrSql = "select A.essNo essNo1,A.eName as eName1,A.eDes as eDes1,A.NewPFNo as UANNo, A.Basic as basic2,A.DAVDA as DAVDa2, A.HRA as HRA2,A.Conv as conv2,A.Alw as alw2,A.LeaveWage as leavewage2,A.washingallowance as washingallowance1,  B.BonusAmt1 as BonusVar,(A.Basic+A.DAVDA+A.HRA+A.Conv+A.Alw + A.WashingWage + A.TravAlw  ) as aTotal,B.TravAlw as TravAlw1,B.TravAlw1 as TravAlw2,A.WashingWage as WashingWageB1,A.TravAlw as travalwB1,A.EsiNo as esiNO2,A.PFNo as pfNO2,A.hdfcNo as hdfcNo2,(B.wDays) as wDays1,B.Basic as basic1,B.davda as davda1,B.HRA as HRA1,B.Conv as Conv1,b.woAmt as woAmt1,B.Alw as alw1,(B.leavewage) as leavewage1,B.NFHAmt as NFH1,(b.WashingWage ) as MedAll1,+ b.washingallowance as WashingWage1, B.BonusPaidAmt as BonusPaidVar, (B.adAmt + B.adOtAmt) as adamt1,(B.adOtAmt+B.TotalE) as TotalE,B.Pf as pf1,(B.ESI + B.adOtAmt* " & ESIempPerVar & ") as esi1,B.PT as pt1,B.TDSAmt as TDS1,(B.TotalD + B.adOtAmt* " & ESIempPerVar & ") as D1,"
+        StrSql = StrSql & "(B.FinalSal + B.adotAmt - (B.adOtAmt* " & ESIempPerVar & ")) as F1,((ExwDays+ExOtwDays) * 4) as OtHours,B.insAmt as InsAmt1,B.AdvanceAmt,B.FineAmt,b.LWFAmt,a.fName as fName1,A.Gender as Gender1 from EmpMain AS A INNER JOIN AttnSal AS B ON A.essNo=B.essno and A.Unit=@unit and B.Unit=@unit and B.aMonth=@aMonth and A.Essno=@essNo  and B.salNo=1"
 
         If Conn.State = ConnectionState.Open Then Conn.Close()
         Conn.Open()
