@@ -55,16 +55,16 @@ Partial Public Class AddSal2Form
             MSF.Rows(I).Cells(18).Value = forCur(DR1("adAmt"))
 
             MSF.Rows(I).Cells(19).Value = forCur(DR1("WashingWage"))
-            MSF.Rows(I).Cells(20).Value = forCur(DR1("totalE"))
+            MSF.Rows(I).Cells(21).Value = forCur(DR1("totalE"))
 
-            MSF.Rows(I).Cells(21).Value = forCur(DR1("PF")) & ""
-            MSF.Rows(I).Cells(22).Value = forCur(DR1("ESI")) & ""
-            MSF.Rows(I).Cells(23).Value = forCur(DR1("PT")) & ""
-            MSF.Rows(I).Cells(24).Value = forCur(DR1("TDSAmt")) & ""
-            MSF.Rows(I).Cells(25).Value = forCur(DR1("totalD"))
+            MSF.Rows(I).Cells(22).Value = forCur(DR1("PF")) & ""
+            MSF.Rows(I).Cells(23).Value = forCur(DR1("ESI")) & ""
+            MSF.Rows(I).Cells(24).Value = forCur(DR1("PT")) & ""
+            MSF.Rows(I).Cells(25).Value = forCur(DR1("TDSAmt")) & ""
+            MSF.Rows(I).Cells(26).Value = forCur(DR1("totalD"))
             MSF.Rows(I).Cells(28).Value = forCur(DR1("FinalSal")) & ""
 
-            MSF.Rows(I).Cells(31).Value = DR1("Basic1")
+            MSF.Rows(I).Cells(30).Value = DR1("Basic1")
             MSF.Rows(I).Cells(32).Value = DR1("hra1")
             MSF.Rows(I).Cells(33).Value = DR1("Conv1")
             MSF.Rows(I).Cells(34).Value = DR1("Alw1")
