@@ -285,7 +285,7 @@ Partial Public Class AddSal1Form
         ' 4. For example, with lopDay 30 and 34 duty days, the cells get 30 and 4.
         Dim lopDay As Integer = mDays(cmDate.Value.Month)
         TextBox2.Text = "From : " & Format(f1Date.Value, "MMM/yyyy") & "  To : " & Format(f2Date.Value, "MMM/yyyy")
-        For I = 1 To MSF.RowCount - 1
+        For I = 0 To MSF.RowCount - 1
             If Not MSF.Rows(I).Cells(0).Value = "" Then
                 Dim aBasic As Integer
                 If Conn.State = ConnectionState.Open Then Conn.Close()
