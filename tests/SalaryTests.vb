@@ -286,4 +286,89 @@ Public Class SalaryTests
         Assert.Equal({New Object() {930D, 1050D, 10350D}, New Object() {961D, 1081D, 10691D}},
                      Rows("select LBAmt, BonusPaidAmt, TotalE from AttnSal where aMonth in ('2024-03-01','2024-09-01') order by aMonth").ToArray())
     End Sub
+
+    ' Aditional Salary 1 and 2: the same jobs on salNo 2 and 3, the rates typed into the grid.
+    Private Function Ctl(Of T)(ByVal f As Form, ByVal name As String) As T
+        Return CType(f.GetType().GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), T)
+    End Function
+
+    Private Sub Click(ByVal f As Form, ByVal name As String)
+        Ctl(Of Button)(f, name).PerformClick()
+    End Sub
+
+    ' E1 with 20 days at Basic 9000, DA 1500, HRA 600, Conv 260, Petrol 300, Washing 150, TDS 100.
+    Private Function AddSheet(ByVal name As String) As Form
+        Unit("U1", "NORTH", "26", "Y", "26")
+        Emp("E1", "U1", 10000)
+        Emp("E3", "U1", 9000)
+        Dim f As Form = CType(Activator.CreateInstance(GetType(AttForm).Assembly.GetType("PayrollMng." & name)), Form)
+        Pick(f, Ctl(Of ComboBox)(f, "Combo1"), Ctl(Of DateTimePicker)(f, "cmDate"), "U1", June)
+        Click(f, "butDisDetails")
+        Dim r As DataGridViewRow = Row(Ctl(Of DataGridView)(f, "MSF"), "E1")
+        r.Cells(3).Value = "20"
+        For Each c In {30, 31, 32, 33, 34, 36, 38}.Zip({"9000", "1500", "600", "260", "300", "150", "100"}, Function(i, v) Tuple.Create(i, v))
+            r.Cells(c.Item1).Value = c.Item2
+        Next
+        Click(f, "butSaveAttn")
+        Calculate(Ctl(Of Button)(f, "ButSalCal"), Ctl(Of Timer)(f, "Timer1"))
+        Return f
+    End Function
+
+    ' Basic 20 * 9000/30 = 6000, DA 1000, HRA 400, Conv 20 * 260/26 = 200, Petrol 200, Washing
+    ' 100; total 7900; PF 12% of 7300 = 876; ESI 0.75% of 7600 = 57; deductions with TDS 1033.
+    <Theory, InlineData("AddSal1Form", 2), InlineData("AddSal2Form", 3)>
+    Public Sub AdditionalSheetSavesAndCalculates(ByVal name As String, ByVal salNo As Integer)
+        AddSheet(name).Close()
+        Assert.Equal(New Object() {CDec(salNo), 20D, 9000D, 1500D, 260D, 300D, 150D, 100D, 6000D, 1000D, 400D, 200D, 200D, 7900D, 876D, 57D, 1033D, 6867D},
+                     Sal("E1", "salNo, wDays, Basic1, DaVda1, Conv1, Alw1, WashingWage1, TDS1, Basic, DaVda, HRA, Conv, Alw, TotalE, PF, ESI, TotalD, FinalSal"))
+        Assert.Single(Rows("select 1 from AttnSal"))
+    End Sub
+
+    <Theory, InlineData("AddSal1Form"), InlineData("AddSal2Form")>
+    Public Sub AdditionalSheetDisplaysAndPrints(ByVal name As String)
+        Dim f As Form = AddSheet(name)
+        Dim grid As DataGridView = Ctl(Of DataGridView)(f, "MSF")
+        Click(f, "butDisDetails")
+        Assert.Equal({"9000", "1500", "600"}, {30, 31, 32}.Select(Function(c) CStr(Row(grid, "E1").Cells(c).Value)).ToArray())
+        Click(f, "butUnitDis")
+        Dim r As DataGridViewRow = Row(grid, "E1")
+        Assert.Equal({"Basic:6000", "Total:7900", "PF:876", "ESI:57", "TDS:100", "Total:1033", "Salary:6867", "Basic:9000"}, {11, 21, 22, 23, 25, 26, 28, 30}.Select(Function(c) grid.Columns(c).HeaderText & ":" & CStr(r.Cells(c).Value)).ToArray())
+        Click(f, "butWagesheetNew")
+        Dim page As String = IO.File.ReadAllText("htmlfile.htm")
+        Assert.Contains("Total Amount : 6867 ", page)
+        Assert.Contains(">7900</td>", page)
+        f.Close()
+    End Sub
+
+    ' Duty fills Days (up to the month's length) and ExDays from the regular sheet between From and To.
+    <Fact>
+    Public Sub DutyTakesTheRegularSheetsDays()
+        Unit("U1", "NORTH", "26", "Y", "26")
+        Emp("E1", "U1", 10000)
+        Emp("E3", "U1", 9000)
+        Attn("E1", "U1", New Date(2024, 5, 1), 26)
+        Attn("E1", "U1", June, 24)
+        Attn("E1", "U1", New Date(2024, 7, 1), 25)
+        Dim f As New AddSal1Form
+        Pick(f, f.Combo1, f.cmDate, "U1", June)
+        f.butDisDetails.PerformClick()
+        f.f1Date.Value = New Date(2024, 5, 1)
+        f.f2Date.Value = June
+        f.Button1.PerformClick()
+        Assert.Equal({"30", "20", "0"}, {CStr(f.MSF.Rows(0).Cells(3).Value), CStr(f.MSF.Rows(0).Cells(4).Value), CStr(f.MSF.Rows(1).Cells(3).Value)})
+        f.Close()
+    End Sub
+
+    <Theory, InlineData("AddSal1Form"), InlineData("AddSal2Form")>
+    Public Sub AdditionalSheetDeleteAndClose(ByVal name As String)
+        Dim f As Form = AddSheet(name)
+        Attn("E1", "U1", June, 24)
+        Answer("No")
+        Click(f, "butSalSheetDelete")
+        Assert.Equal(2, Rows("select 1 from AttnSal").Count)
+        Click(f, "butSalSheetDelete")
+        Assert.Equal(1D, Sal("E1", "salNo")(0))
+        Click(f, "Button7")
+        Assert.True(f.IsDisposed)
+    End Sub
 End Class
