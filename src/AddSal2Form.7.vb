@@ -255,7 +255,7 @@ Partial Public Class AddSal2Form
         monthDays = mDays(cmDate.Value.Month)
         TextBox2.Text = "From : " & Format(f1Date.Value, "MMM/yyyy") & "  To : " & Format(f2Date.Value, "MMM/yyyy")
 
-        h1 = 1
+        h1 = 0
         h2 = MSF.RowCount - 1
         For I = h1 To h2
             ' Rows with an empty employee number are skipped.
