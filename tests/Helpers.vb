@@ -57,6 +57,21 @@ Public Module Helpers
         Return "Host=" & If(Environment.GetEnvironmentVariable("PGHOST"), "/var/run/postgresql") & ";Port=" & If(Environment.GetEnvironmentVariable("PGPORT"), "5432") & ";Username=" & Environment.UserName & ";Database=" & database & ";Pooling=false"
     End Function
 
+    ' Leaves a box, as when the user tabs out of it.
+    Public Sub Leave(ByVal box As Control)
+        GetType(Control).GetMethod("OnLeave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {EventArgs.Empty})
+    End Sub
+
+    ' The page that the last Print wrote.
+    Public Function Page() As String
+        Return IO.File.ReadAllText("htmlfile.htm")
+    End Function
+
+    ' The rows of a workbook that the program saved in its folder, each by column letter.
+    Public Function Sheet(ByVal name As String) As List(Of IDictionary(Of String, Object))
+        Return MiniExcelLibs.MiniExcel.Query(AppDomain.CurrentDomain.BaseDirectory & name, useHeaderRow:=False).Cast(Of IDictionary(Of String, Object)).ToList()
+    End Function
+
     ' The next message boxes are answered with these buttons, in turn; any other gets OK or Yes.
     Public Sub Answer(ByVal ParamArray buttons() As String)
         For Each b As String In buttons

@@ -14,10 +14,6 @@ Public Class MasterTests
         GetType(DataGridView).GetMethod("OnCellContentClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(grid, {New DataGridViewCellEventArgs(0, row)})
     End Sub
 
-    Private Shared Sub LeaveBox(ByVal box As Control)
-        GetType(Control).GetMethod("OnLeave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {EventArgs.Empty})
-    End Sub
-
     Private Shared Sub PressEnter(ByVal box As Control)
         GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(box, {New KeyPressEventArgs(ChrW(13))})
     End Sub
@@ -146,11 +142,11 @@ Public Class MasterTests
         Assert.Equal({"RAVI"}, Cells(f.DG1, 0))
         f.ButNew.PerformClick()
         f.Combo1.Text = "U1"
-        LeaveBox(f.Combo1)
+        Leave(f.Combo1)
         f.Text0.Text = "e1"
-        LeaveBox(f.Text0)
+        Leave(f.Text0)
         f.Text1.Text = "ram kumar"
-        LeaveBox(f.Text1)
+        Leave(f.Text1)
         f.TxtFName.Text = "DASA"
         f.Combo3.Text = "GUARD"
         f.Text10.Text = "12/05/1990"
@@ -213,15 +209,15 @@ Public Class MasterTests
 
         ' Leaving ESS No loads the employee; a number in two units asks for the unit first.
         f.Text0.Text = "f7"
-        LeaveBox(f.Text0)
+        Leave(f.Text0)
         Assert.Equal({"F7", "SITA", "U2"}, {f.Text0, f.Text1, f.Combo1}.Select(Function(b) b.Text).ToArray())
         f.Combo1.Text = ""
         f.Text0.Text = "e1"
-        LeaveBox(f.Text0)
+        Leave(f.Text0)
         Assert.Equal({"Please Select the Unit This EES No Found 2 times"}, Messages)
         f.Combo1.Text = "u2"
-        LeaveBox(f.Combo1)
-        LeaveBox(f.Text0)
+        Leave(f.Combo1)
+        Leave(f.Text0)
         Assert.Equal("RAMAN", f.Text1.Text)
         Admin(TestDatabase, "insert into SalSchemeTab (SName, Basic, DA) values ('GUARD', 9000, 2000)")
         f.ComSalScheme.Text = "GUARD"

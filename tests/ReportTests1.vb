@@ -33,21 +33,12 @@ Public Class ReportTests1
         Return msf.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(If(c.Value, "") & "")).ToArray()).ToList()
     End Function
 
-    Private Shared Function Sheet(ByVal name As String) As List(Of IDictionary(Of String, Object))
-        Dim path As String = AppDomain.CurrentDomain.BaseDirectory & name
-        Return MiniExcel.Query(path, useHeaderRow:=False).Cast(Of IDictionary(Of String, Object)).ToList()
-    End Function
-
     ' The units listed after the area is chosen and left.
     Private Shared Function Units(ByVal f As Form, ByVal area As String) As String()
         Dim c As Control = f.Controls.Find("Combo2", True)(0)
         c.Text = area
-        GetType(Control).GetMethod("OnLeave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, {EventArgs.Empty})
+        Leave(c)
         Return CType(f.Controls.Find("Combo1", True)(0), ComboBox).Items.Cast(Of Object).Select(Function(o) o.ToString()).ToArray()
-    End Function
-
-    Private Shared Function Page() As String
-        Return IO.File.ReadAllText("htmlfile.htm")
     End Function
 
     <Fact>

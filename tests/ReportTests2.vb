@@ -40,20 +40,6 @@ Public Class ReportTests2
         Return g.Rows.Cast(Of DataGridViewRow).Select(Function(r) r.Cells.Cast(Of DataGridViewCell).Select(Function(c) CStr(If(c.Value, "") & "")).ToArray()).ToArray()
     End Function
 
-    ' Leaving a box, as when the user tabs out of it.
-    Private Shared Sub Leave(ByVal box As Control)
-        GetType(Control).GetMethod("OnLeave", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(box, {EventArgs.Empty})
-    End Sub
-
-    Private Shared Function Page() As String
-        Return IO.File.ReadAllText("htmlfile.htm")
-    End Function
-
-    ' The sheet's rows, each by column letter.
-    Private Shared Function Sheet(ByVal name As String) As List(Of IDictionary(Of String, Object))
-        Return MiniExcel.Query(AppDomain.CurrentDomain.BaseDirectory & name, useHeaderRow:=False).Cast(Of IDictionary(Of String, Object)).ToList()
-    End Function
-
     Private Shared Function Cell(ByVal rows As List(Of IDictionary(Of String, Object)), ByVal address As String) As String
         Dim letters As String = address.TrimEnd("0123456789".ToCharArray())
         Return CStr(rows(CInt(address.Substring(letters.Length)) - 1)(letters) & "")

@@ -27,7 +27,7 @@ Public Class SalaryTests
         f.Show()
         month.Value = m
         unitBox.Text = unitNo
-        GetType(Control).GetMethod("OnLeave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(unitBox, {EventArgs.Empty})
+        Leave(unitBox)
     End Sub
 
     ' Calculate Sal works one employee a timer tick.
@@ -84,7 +84,7 @@ Public Class SalaryTests
         f.Show()
         Assert.Equal({"ALL", "NORTH", "SOUTH"}, f.Combo2.Items.Cast(Of Object).Select(Function(i) CStr(i)).ToArray())
         f.Combo2.Text = "SOUTH"
-        GetType(Control).GetMethod("OnLeave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.Combo2, {EventArgs.Empty})
+        Leave(f.Combo2)
         Assert.Equal({"U2"}, f.Combo1.Items.Cast(Of Object).Select(Function(i) CStr(i)).ToArray())
         f.Close()
     End Sub
@@ -132,7 +132,7 @@ Public Class SalaryTests
     Public Sub SalSlipPrintWritesTheWageSlips()
         Dim f As AttForm = JuneSheet()
         f.butUnitPrint.PerformClick()
-        Dim page As String = IO.File.ReadAllText("htmlfile.htm")
+        Dim page As String = Helpers.Page()
         Assert.Equal(2, (page.Length - page.Replace("WAGE SLIP", "").Length) \ 9)
         ' Net pay adds the over-4 extra days less their ESI: 14052 + 1038 - 7.785.
         Assert.Contains("ESS No  :   E1", page)
@@ -144,12 +144,12 @@ Public Class SalaryTests
     Public Sub Form2PrintAndAdditionalSheetWriteTheirPages()
         Dim f As AttForm = JuneSheet()
         f.butWagesheetNew.PerformClick()
-        Dim page As String = IO.File.ReadAllText("htmlfile.htm")
+        Dim page As String = Helpers.Page()
         Assert.Contains("Form T", page)
         Assert.Contains("Total Amount : 42252 ", page)
         Assert.Contains(">14052</td>", page)
         f.butAddSheetPrint.PerformClick()
-        page = IO.File.ReadAllText("htmlfile.htm")
+        page = Helpers.Page()
         ' Only E1 has extra days over 4: 1038, ESI 7.785 -> 8, paid 1030.
         Assert.Contains("Total Amount : 1038 ", page)
         Assert.Contains(">1030</td>", page)
@@ -334,7 +334,7 @@ Public Class SalaryTests
         Dim r As DataGridViewRow = Row(grid, "E1")
         Assert.Equal({"Basic:6000", "Total:7900", "PF:876", "ESI:57", "TDS:100", "Total:1033", "Salary:6867", "Basic:9000"}, {11, 21, 22, 23, 25, 26, 28, 30}.Select(Function(c) grid.Columns(c).HeaderText & ":" & CStr(r.Cells(c).Value)).ToArray())
         Click(f, "butWagesheetNew")
-        Dim page As String = IO.File.ReadAllText("htmlfile.htm")
+        Dim page As String = Helpers.Page()
         Assert.Contains("Total Amount : 6867 ", page)
         Assert.Contains(">7900</td>", page)
         f.Close()
