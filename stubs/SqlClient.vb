@@ -89,10 +89,6 @@ Namespace Global.System.Data.SqlClient
         Public Sub New()
         End Sub
 
-        Public Sub New(ByVal cmdText As String)
-            CommandText = cmdText
-        End Sub
-
         Public Sub New(ByVal cmdText As String, ByVal conn As SqlConnection)
             CommandText = cmdText
             Connection = conn
