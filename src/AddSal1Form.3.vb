@@ -49,7 +49,7 @@ Partial Public Class AddSal1Form
                 cmd2.Parameters.AddWithValue("@essno", "" & MSF.Rows(rNo).Cells(0).Value)
                 cmd2.Parameters.AddWithValue("@ename", "" & MSF.Rows(rNo).Cells(1).Value)
                 cmd2.Parameters.AddWithValue("@unit", "" & MSF.Rows(rNo).Cells(2).Value)
-                cmd2.Parameters.AddWithValue("@wdays", "" & MSF.Rows(rNo).Cells(3).Value)
+                cmd2.Parameters.AddWithValue("@wdays", Val(MSF.Rows(rNo).Cells(3).Value))
                 cmd2.ExecuteNonQuery()
                 If Conn.State = ConnectionState.Open Then Conn.Close()
             End If
@@ -447,7 +447,7 @@ Partial Public Class AddSal1Form
         Conn.Open()
 
         ' TotalD is PF plus ESI plus PT plus TDS, and FinalSal is tVar minus TotalD.
-        StrSql = "update AttnSal set basic=" & BasicVar & ",DaVda=" & daVdaVar & ", awages=" & TotAWagesVar & ",hra=" & HRAVar & ", conv=" & ConvVar & ",alw=" & AlwVar & ",leavewage=" & LeaveWageVar & ",washingwage=" & WashingWageVar & ", totalE=" & tVar & ",pf=" & PFVar & ",pfcomp=" & PF1Var & ",esi=" & ESIVar & ",esicomp=" & ESI1Var & ",pt=" & PTVar & ", TotalD=" & PFVar + ESIVar + PTVar + TDSVar & ", FinalSal=" & tVar - (PFVar + ESIVar + PTVar + TDSVar) & ",LBAmt=" & LBAmtVar & ",TravAlw=" & TravAlwVar & ",tdsAmt=" & TDSVar & ",washingallowance=" & WAVar & " where unit=@unit and essNo=@essNo and aMonth=@amonth " & " and SalNo=2"
+        StrSql = "update AttnSal set basic=" & BasicVar & ",DaVda=" & daVdaVar & ", woAmt=" & TotAWagesVar & ",hra=" & HRAVar & ", conv=" & ConvVar & ",alw=" & AlwVar & ",leavewage=" & LeaveWageVar & ",washingwage=" & WashingWageVar & ", totalE=" & tVar & ",pf=" & PFVar & ",pfcomp=" & PF1Var & ",esi=" & ESIVar & ",esicomp=" & ESI1Var & ",pt=" & PTVar & ", TotalD=" & PFVar + ESIVar + PTVar + TDSVar & ", FinalSal=" & tVar - (PFVar + ESIVar + PTVar + TDSVar) & ",LBAmt=" & LBAmtVar & ",TravAlw=" & TravAlwVar & ",tdsAmt=" & TDSVar & ",washingallowance=" & WAVar & " where unit=@unit and essNo=@essNo and aMonth=@amonth " & " and SalNo=2"
         Dim cmd2 As New SqlCommand(StrSql, Conn)
         cmd2.Parameters.AddWithValue("@unit", Combo1.Text)
         cmd2.Parameters.AddWithValue("@essNo", If(essNoVar, ""))

@@ -59,6 +59,7 @@ Partial Public Class AddSal1Form
             MSF.Rows(I).Cells(17).Value = forCur(DR1p("LeaveWage"))
             MSF.Rows(I).Cells(18).Value = forCur(DR1p("adAmt"))
             MSF.Rows(I).Cells(19).Value = forCur(DR1p("WashingWage"))
+            MSF.Rows(I).Cells(20).Value = forCur(DR1p("NFHAmt"))
             MSF.Rows(I).Cells(21).Value = forCur(DR1p("totalE"))
             MSF.Rows(I).Cells(22).Value = forCur(DR1p("PF")) & ""
             MSF.Rows(I).Cells(23).Value = forCur(DR1p("ESI")) & ""

@@ -44,7 +44,7 @@ Partial Public Class AddSal2Form
                 CmdSaveSal2.Parameters.AddWithValue("@EssNo", "" & MSF.Rows(rNo).Cells(0).Value)
                 CmdSaveSal2.Parameters.AddWithValue("@ename", "" & MSF.Rows(rNo).Cells(1).Value)
                 CmdSaveSal2.Parameters.AddWithValue("@Unit", "" & MSF.Rows(rNo).Cells(2).Value)
-                CmdSaveSal2.Parameters.AddWithValue("@wDays", MSF.Rows(rNo).Cells(3).Value)
+                CmdSaveSal2.Parameters.AddWithValue("@wDays", Val(MSF.Rows(rNo).Cells(3).Value))
                 CmdSaveSal2.ExecuteNonQuery()
                 If Conn.State = ConnectionState.Open Then Conn.Close()
             End If
@@ -437,12 +437,12 @@ Partial Public Class AddSal2Form
         If Conn.State = ConnectionState.Open Then Conn.Close()
         Conn.Open()
         StrSql = "update AttnSal set basic=" & BasicVar & ",DaVda=" & daVdaVar & _
-                                    ", awages=" & TotAWagesVar & _
+                                    ", woAmt=" & TotAWagesVar & _
                                     ",hra=" & HRAVar & _
                                     ", conv=" & ConvVar & _
                                     ",alw=" & AlwVar & _
                                     ",leavewage=" & LeaveWageVar & _
-                                    ",washingwage=" & WAVar & _
+                                    ",washingwage=" & WashingWageVar & _
                                     ", totalE=" & tVar & _
                                     ",pf=" & PFVar & _
                                     ",pfcomp=" & PF1Var & _

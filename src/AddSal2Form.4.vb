@@ -55,6 +55,7 @@ Partial Public Class AddSal2Form
             MSF.Rows(I).Cells(18).Value = forCur(DR1("adAmt"))
 
             MSF.Rows(I).Cells(19).Value = forCur(DR1("WashingWage"))
+            MSF.Rows(I).Cells(20).Value = forCur(DR1("NFHAmt"))
             MSF.Rows(I).Cells(21).Value = forCur(DR1("totalE"))
 
             MSF.Rows(I).Cells(22).Value = forCur(DR1("PF")) & ""
@@ -275,7 +276,7 @@ Partial Public Class AddSal2Form
                 ' used.
                 Total(I) = Total(I) + Math.Round(Val(DR1p(I)), 0)
             Next
-            StrVar = StrVar & "<td align=left valign=top>" & Microsoft.VisualBasic.Left(DR1p(27), 8) & "<br>" & Mid(DR1p(27), 8) & "</td>"
+            StrVar = StrVar & "<td align=left valign=top>" & Microsoft.VisualBasic.Left(DR1p(27), 8) & "<br>" & Mid(DR1p(27), 9) & "</td>"
             ' The employee name is cut to 15 characters so the cell stays narrow.
             StrVar = StrVar & "<td align=left valign=top>" & DR1p(28) & "<br>" & "" & Microsoft.VisualBasic.Left(DR1p(29), 15) & "</td>"
 

@@ -136,7 +136,7 @@ Partial Public Class AttForm
                 End If
                 ColCount(I) += Math.Round(Val(DR1p(I)), 0)
             Next
-            StrVar &= "<td align=left valign=top>" & Microsoft.VisualBasic.Left(DR1p(27), 8) & "<br>" & Microsoft.VisualBasic.Mid(DR1p(27), 8) & "</td>"
+            StrVar &= "<td align=left valign=top>" & Microsoft.VisualBasic.Left(DR1p(27), 8) & "<br>" & Microsoft.VisualBasic.Mid(DR1p(27), 9) & "</td>"
             StrVar &= "<td align=left valign=top>" & DR1p(28) & "<br>"
             StrVar &= "<font size=1>" & Microsoft.VisualBasic.Left(DR1p(29), 15) & "</font></td>"
             StrVar &= "</tr>" & vbCrLf

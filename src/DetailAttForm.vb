@@ -255,11 +255,12 @@ Public Class DetailAttForm
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         Dim cd As Integer
+        CurrentYearVar = cmDate.Value.Year
         For I = 0 To MSF.RowCount - 2
             cd = 1
-            For J = 11 To 41
-                ' Empty cells are filled across all 31 columns whatever the month length. A cell
-                ' never set holds Nothing, which compares equal to "".
+            For J = 11 To mDays(cmDate.Value.Month) + 10
+                ' Empty cells are filled up to the month's last day. A cell never set holds
+                ' Nothing, which compares equal to "".
                 If MSF.Rows(I).Cells(J).Value = "" Then
                     MSF.Rows(I).Cells(J).Value = "P"
                 End If

@@ -204,9 +204,9 @@ Public Class ESIRepForm
 
         Dim Numb As Long
         MSF.Rows.Add(2)
-        ' Only columns 5 to 14 get totals. Days and TotalE in columns 3 and 4 get none, and
-        ' columns 8 and 10 are never filled, so they total 0.
-        For K = 5 To 14
+        ' Columns 4 to 14 get totals. Days in column 3 gets none, and columns 8 and 10 are never
+        ' filled, so they total 0.
+        For K = 4 To 14
             Numb = 0
             For J = 0 To I
                 Numb = Numb + Val(MSF.Rows(J).Cells(K).Value)
@@ -261,7 +261,7 @@ Public Class ESIRepForm
 
         Dim Numb As Long
         MSF.Rows.Add(2)
-        For K = 5 To 14
+        For K = 4 To 14
             Numb = 0
             For J = 0 To I
                 Numb = Numb + Val(MSF.Rows(J).Cells(K).Value)

@@ -152,9 +152,9 @@ Public Class EmpDetEntryForm
                 ' With no DOB in the grid the update leaves dob out, so the stored date stays as
                 ' it is.
                 If MSF.Rows(I).Cells(8).Value = "" Then
-                    StrVar = "update empMain set hdfcno=@hdfcno, IciciRefNo=@refno, ESINo=@esino, PFNo=@pfno, fName=@fname, PolicyNo=@policyno, NewPFNo=@newpfno where essno=@essno"
+                    StrVar = "update empMain set hdfcno=@hdfcno, IciciRefNo=@refno, ESINo=@esino, PFNo=@pfno, fName=@fname, PolicyNo=@policyno, NewPFNo=@newpfno where essno=@essno and unit=@unit"
                 Else
-                    StrVar = "update empMain set hdfcno=@hdfcno, IciciRefNo=@refno, ESINo=@esino, PFNo=@pfno, fName=@fname, dob=@dob,  PolicyNo=@policyno, NewPFNo=@newpfno where essno=@essno"
+                    StrVar = "update empMain set hdfcno=@hdfcno, IciciRefNo=@refno, ESINo=@esino, PFNo=@pfno, fName=@fname, dob=@dob,  PolicyNo=@policyno, NewPFNo=@newpfno where essno=@essno and unit=@unit"
                 End If
                 If Conn.State = ConnectionState.Open Then Conn.Close()
                 Conn.Open()
@@ -171,6 +171,7 @@ Public Class EmpDetEntryForm
                 cmd.Parameters.AddWithValue("@policyno", "" & MSF.Rows(I).Cells(11).Value)
                 cmd.Parameters.AddWithValue("@newpfno", "" & MSF.Rows(I).Cells(12).Value)
                 cmd.Parameters.AddWithValue("@essno", "" & MSF.Rows(I).Cells(0).Value)
+                cmd.Parameters.AddWithValue("@unit", "" & MSF.Rows(I).Cells(2).Value)
                 cmd.ExecuteNonQuery()
 
             End If

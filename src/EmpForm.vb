@@ -182,11 +182,10 @@ Public Class EmpForm
         Conn.Open()
         Dim cmd2 As SqlClient.SqlCommand
         Dim dr2 As SqlClient.SqlDataReader
-        ' Any Customer row for the unit marks it bonus-eligible; the KstNo value itself is not
-        ' read.
+        ' A unit is bonus-eligible unless its KstNo (Bonus Amount Applicable) says "N".
         cmd2 = New SqlClient.SqlCommand("select KstNo from Customer where custNo='" & SqlStr(unitVar) & "'", Conn)
         dr2 = cmd2.ExecuteReader
-        If dr2.Read Then
+        If dr2.Read AndAlso dr2(0) & "" <> "N" Then
             BAVar = "Y"
         Else
             BAVar = "N"
@@ -300,7 +299,7 @@ Public Class EmpForm
         Dim dr As SqlClient.SqlDataReader
         cmd = New SqlClient.SqlCommand("select KstNo from Customer where custNo='" & SqlStr(Combo1.Text) & "'", Conn)
         dr = cmd.ExecuteReader
-        If dr.Read Then
+        If dr.Read AndAlso dr(0) & "" <> "N" Then
             BAVar = "Y"
         Else
             BAVar = "N"
@@ -346,7 +345,7 @@ Public Class EmpForm
             ' the even number.
             Text19.Text = Math.Round(((Val(Text13.Text) + Val(TxtDAVDA.Text)) * 8.33) * 0.01, 0)
         Else
-            ' Units not found in Customer get no bonus.
+            ' Units not found in Customer, or marked "N", get no bonus.
             Text19.Text = "00"
         End If
     End Sub
@@ -359,6 +358,7 @@ Public Class EmpForm
 
     Private Sub Text13_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Text13.TextChanged
         txtTotal()
+        cal1001()
     End Sub
 
     Private Sub TxtDAVDA_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtDAVDA.TextChanged

@@ -42,7 +42,7 @@ create table AttnSal (
     Conv1 numeric not null default 0, Alw1 numeric not null default 0, LeaveWage1 numeric not null default 0,
     WashingWage1 numeric not null default 0, TravAlw1 numeric not null default 0,
     TDS1 numeric not null default 0, BonusAmt1 numeric not null default 0,
-    Basic numeric not null default 0, DaVda numeric not null default 0, AWages numeric not null default 0,
+    Basic numeric not null default 0, DaVda numeric not null default 0,
     HRA numeric not null default 0, Conv numeric not null default 0, Alw numeric not null default 0,
     LeaveWage numeric not null default 0, WashingWage numeric not null default 0,
     woAmt numeric not null default 0, adAmt numeric not null default 0, TotalE numeric not null default 0,

@@ -225,6 +225,24 @@ Public Class MasterTests
         Assert.Equal({"9000", "00"}, {f.Text13.Text, f.Text19.Text})
         f.Close()
     End Sub
+    ' The bonus, 8.33% of Basic and DA, follows a new Basic; a unit whose bonus setting is "N" gets none.
+    <Fact>
+    Public Sub EmpDetEntryBonusFollowsTheBasicAndTheUnitsBonusSetting()
+        AddUnit("U1", "ALPHA", "NORTH")
+        Admin(TestDatabase, "insert into Customer (custNo, cName, uArea, KstNo) values ('U2', 'BETA', 'NORTH', 'N')")
+        Dim f As New EmpForm
+        f.Show()
+        f.Combo1.Text = "U1"
+        Leave(f.Combo1)
+        f.TxtDAVDA.Text = "2000"
+        f.Text13.Text = "9000"
+        Assert.Equal("916", f.Text19.Text)
+        f.Combo1.Text = "U2"
+        Leave(f.Combo1)
+        f.Text13.Text = "8000"
+        Assert.Equal("00", f.Text19.Text)
+        f.Close()
+    End Sub
     <Fact>
     Public Sub EmpModificationsDisplaysByUnitEssNoOrAllAndSavesTheEditedCells()
         AddEmployee("E2", "SITA", "U1")
@@ -249,10 +267,13 @@ Public Class MasterTests
             f.MSF.Rows(1).Cells(edit.Key).Value = edit.Value
         Next
         f.MSF.CurrentCell = f.MSF.Rows(2).Cells(1)
+        ' Another unit's E2 is left as it is.
+        AddEmployee("E2", "HARI", "U2")
         f.ButtonSave.PerformClick()
         Assert.Equal({"Completed "}, Messages)
-        Assert.Equal({"AC9", "REF9", "ESI9", "KN/13723/9", "DASA", "02/02/1992", "POL9", "UAN9"}, Rows("select HDFCNo, ICICIRefNo, ESINo, PFNo, fName, dob, PolicyNo, NewPFNo from EmpMain where ESSNo = 'E2'").Single().Select(Function(v) v.ToString()).ToArray())
+        Assert.Equal({"AC9", "REF9", "ESI9", "KN/13723/9", "DASA", "02/02/1992", "POL9", "UAN9"}, Rows("select HDFCNo, ICICIRefNo, ESINo, PFNo, fName, dob, PolicyNo, NewPFNo from EmpMain where ESSNo = 'E2' and Unit = 'U1'").Single().Select(Function(v) v.ToString()).ToArray())
         Assert.Equal({"AC1", "FATHER"}, Rows("select HDFCNo, fName from EmpMain where ESSNo = 'E1'").Single().Select(Function(v) v.ToString()).ToArray())
+        Assert.Equal({"AC1", "FATHER"}, Rows("select HDFCNo, fName from EmpMain where ESSNo = 'E2' and Unit = 'U2'").Single().Select(Function(v) v.ToString()).ToArray())
         f.Close()
     End Sub
 

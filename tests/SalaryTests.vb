@@ -124,7 +124,7 @@ Public Class SalaryTests
         Dim r As DataGridViewRow = Row(f.MSF, "E1")
         Dim shown = Function(h As String) CStr(r.Cells(f.MSF.Columns.Cast(Of DataGridViewColumn).Last(Function(c) c.HeaderText = h).Index).Value)
         Assert.Equal({"10000", "8000", "1853", "2077", "1200", "117", "200", "1517", "14052"}, {"Basic Sal", "Basic", "WOAmt", "ADAmt", "PF", "ESI", "PT", "Total", "Salary"}.Select(shown).ToArray())
-        Assert.Equal("15569", CStr(r.Cells(21).Value))
+        Assert.Equal({"15569", "519"}, {CStr(r.Cells(21).Value), CStr(r.Cells(20).Value)})
         f.Close()
     End Sub
 
@@ -148,11 +148,13 @@ Public Class SalaryTests
         Assert.Contains("Form T", page)
         Assert.Contains("Total Amount : 42252 ", page)
         Assert.Contains(">14052</td>", page)
+        Assert.Contains(">HDFCE100<br>00</td>", page)
         f.butAddSheetPrint.PerformClick()
         page = Helpers.Page()
         ' Only E1 has extra days over 4: 1038, ESI 7.785 -> 8, paid 1030.
         Assert.Contains("Total Amount : 1038 ", page)
         Assert.Contains(">1030</td>", page)
+        Assert.Contains(">HDFCE100<br>00</td>", page)
         Assert.DoesNotContain(">E4<br>", page)
         f.Close()
     End Sub
@@ -297,7 +299,7 @@ Public Class SalaryTests
     End Sub
 
     ' E1 with 20 days at Basic 9000, DA 1500, HRA 600, Conv 260, Petrol 300, Washing 150, TDS 100.
-    Private Function AddSheet(ByVal name As String) As Form
+    Private Function AddSheet(ByVal name As String, Optional ByVal days As String = "20", Optional ByVal half As String = "") As Form
         Unit("U1", "NORTH", "26", "Y", "26")
         Emp("E1", "U1", 10000)
         Emp("E3", "U1", 9000)
@@ -305,7 +307,8 @@ Public Class SalaryTests
         Pick(f, Ctl(Of ComboBox)(f, "Combo1"), Ctl(Of DateTimePicker)(f, "cmDate"), "U1", June)
         Click(f, "butDisDetails")
         Dim r As DataGridViewRow = Row(Ctl(Of DataGridView)(f, "MSF"), "E1")
-        r.Cells(3).Value = "20"
+        r.Cells(3).Value = days
+        r.Cells(5).Value = half
         For Each c In {30, 31, 32, 33, 34, 36, 38}.Zip({"9000", "1500", "600", "260", "300", "150", "100"}, Function(i, v) Tuple.Create(i, v))
             r.Cells(c.Item1).Value = c.Item2
         Next
@@ -330,13 +333,27 @@ Public Class SalaryTests
         Dim grid As DataGridView = Ctl(Of DataGridView)(f, "MSF")
         Click(f, "butDisDetails")
         Assert.Equal({"9000", "1500", "600"}, {30, 31, 32}.Select(Function(c) CStr(Row(grid, "E1").Cells(c).Value)).ToArray())
+        Admin(TestDatabase, "update AttnSal set NFHAmt = 415")
         Click(f, "butUnitDis")
         Dim r As DataGridViewRow = Row(grid, "E1")
-        Assert.Equal({"Basic:6000", "Total:7900", "PF:876", "ESI:57", "TDS:100", "Total:1033", "Salary:6867", "Basic:9000"}, {11, 21, 22, 23, 25, 26, 28, 30}.Select(Function(c) grid.Columns(c).HeaderText & ":" & CStr(r.Cells(c).Value)).ToArray())
+        Assert.Equal({"Basic:6000", "NFH:415", "Total:7900", "PF:876", "ESI:57", "TDS:100", "Total:1033", "Salary:6867", "Basic:9000"}, {11, 20, 21, 22, 23, 25, 26, 28, 30}.Select(Function(c) grid.Columns(c).HeaderText & ":" & CStr(r.Cells(c).Value)).ToArray())
         Click(f, "butWagesheetNew")
         Dim page As String = Helpers.Page()
         Assert.Contains("Total Amount : 6867 ", page)
         Assert.Contains(">7900</td>", page)
+        Assert.Contains(">HDFCE100<br>00</td>", page)
+        f.Close()
+    End Sub
+
+    ' Half days with the Days cell left empty are saved, paid at the day rate (300) as woAmt and shown
+    ' under WOAmt; the washing wage counts all paid days: 2 * 150/30 = 10. Total 600 + HRA 40 +
+    ' Conv 20 + Petrol 20 + 10 = 690.
+    <Theory, InlineData("AddSal1Form"), InlineData("AddSal2Form")>
+    Public Sub AdditionalSheetPaysHalfDaysAsWoAmt(ByVal name As String)
+        Dim f As Form = AddSheet(name, days:="", half:="2")
+        Assert.Equal(New Object() {0D, 2D, 600D, 10D, 690D}, Sal("E1", "wDays, whDays, woAmt, WashingWage, TotalE"))
+        Click(f, "butUnitDis")
+        Assert.Equal("600", CStr(Row(Ctl(Of DataGridView)(f, "MSF"), "E1").Cells(15).Value))
         f.Close()
     End Sub
 
