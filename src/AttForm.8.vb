@@ -147,8 +147,8 @@ Partial Public Class AttForm
             Next
             StrVar = StrVar + "<td align=left valign=top>" & Math.Round(Val(DR1p("TotalD1")), 0) & "</td>"
             StrVar = StrVar + "<td align=left valign=top>" & Math.Round(Val(DR1p("FinalSal1")), 0) & "</td>"
-            ' Left takes characters 1 to 8 and Mid starts at position 8, so character 8 shows on
-            ' both lines.
+            ' The account number is split after 8 characters onto two lines. Mid from position 9
+            ' gives the rest, which is empty for short numbers.
             StrVar = StrVar + "<td align=left valign=top>" & Strings.Left(DR1p("hdfcNo"), 8) & "<br>" & Mid(DR1p("hdfcno"), 9) & "</td>"
             StrVar = StrVar + "<td align=left valign=top>" & DR1p("essNo") & "<br>"
             StrVar = StrVar + "" & Strings.Left(DR1p("eName"), 15) & "</td>"
