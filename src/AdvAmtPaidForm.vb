@@ -359,11 +359,12 @@ Public Class AdvAmtPaidForm
             Next
             n1Var = n1Var + 1
         End While
+        app1.DisplayAlerts = False
         wb.SaveAs(docFolder)
         app1.Quit()
         ' Quit releases the automation instance before the saved file is reopened in a visible
         ' Excel window.
-        Process.Start("EXCEL.EXE", docFolder)
+        Process.Start("EXCEL.EXE", """" & docFolder & """")
     End Sub
 
 End Class

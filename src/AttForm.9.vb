@@ -139,6 +139,7 @@ Partial Public Class AttForm
             n1Var = n1Var + 1
         Loop
 
+        excel.DisplayAlerts = False
         wb.SaveAs(fileName)
         excel.Quit()
         ' The path is quoted so a folder name with spaces reaches Excel as one argument.

@@ -406,11 +406,12 @@ Public Class BonusReportForm
 
 			n1Var = n1Var + 1
 		End While
+		excelObj.DisplayAlerts = False
 		excelWork.SaveAs(st)
 		' The automation instance is closed after saving, and the saved file is then reopened in a
 		' separate visible Excel process.
 		excelObj.Quit()
-		System.Diagnostics.Process.Start("EXCEL.EXE", st)
+		System.Diagnostics.Process.Start("EXCEL.EXE", """" & st & """")
 	End Sub
 
 	Private Sub ButtonSummary_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSummary.Click

@@ -699,6 +699,7 @@ Public Class ESIPeriodwiseForm
             n1Var = n1Var + 1
         End While
 
+        xlsApp.DisplayAlerts = False
         xlsBook.SaveAs(FILE_NAME)
         xlsApp.Quit()
         ' The path is quoted so folders with spaces reach Excel as one argument.

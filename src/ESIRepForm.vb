@@ -428,11 +428,12 @@ Public Class ESIRepForm
             n1Var = n1Var + 1
         End While
 
+        objApp.DisplayAlerts = False
         objBook.SaveAs(fileName)
 
         ' Excel is quit after saving, and the saved file is then opened in a separate Excel
         ' process.
         objApp.Quit()
-        System.Diagnostics.Process.Start("EXCEL.EXE", fileName)
+        System.Diagnostics.Process.Start("EXCEL.EXE", """" & fileName & """")
     End Sub
 End Class

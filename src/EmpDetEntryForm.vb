@@ -235,10 +235,11 @@ Public Class EmpDetEntryForm
         Loop
         ' The file keeps a fixed name in the program folder, so each export overwrites the last
         ' one.
+        oExcel.DisplayAlerts = False
         oWb.SaveAs(sFilename)
         oExcel.Quit()
         ' The workbook is reopened in a new Excel process after the automation instance has quit.
-        System.Diagnostics.Process.Start("EXCEL.EXE", sFilename)
+        System.Diagnostics.Process.Start("EXCEL.EXE", """" & sFilename & """")
 
     End Sub
 End Class

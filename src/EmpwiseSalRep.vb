@@ -142,6 +142,7 @@ Public Class EmpwiseSalRep
             Next
             r = r + 1
         Loop
+        ExcelObj.DisplayAlerts = False
         File.SaveAs(Filename)
         ExcelObj.Quit()
         ' The path is quoted so a base directory with spaces reaches Excel as one argument.

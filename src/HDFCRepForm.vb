@@ -399,6 +399,7 @@ Public Class HDFCRepForm
             Next
             n1Var = n1Var + 1
         End While
+        XApp.DisplayAlerts = False
         xlWb.SaveAs(ExcelFile)
         XApp.Quit()
         ' The path is quoted so that an install folder containing spaces still opens as one

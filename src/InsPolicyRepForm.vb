@@ -390,6 +390,7 @@ Public Class InsPolicyRepForm
             Next
             n1Var += 1
         Loop
+        xlexcel.DisplayAlerts = False
         xlWorkBook.SaveAs(filename)
         ' Excel is closed after saving, and the saved file is reopened in a separate Excel
         ' process.

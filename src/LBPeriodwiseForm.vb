@@ -468,6 +468,7 @@ Public Class LBPeriodwiseForm
             n1Var = n1Var + 1
         End While
 
+        exApp.DisplayAlerts = False
         exBook.SaveAs(fname)
 
         ' Quit comes after SaveAs, so the workbook is already on disk before Excel reopens it

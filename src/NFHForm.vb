@@ -98,8 +98,9 @@ Public Class NFHForm
         Next Co
 
         ' The workbook is saved before Quit so the file exists when Excel opens it again.
+        objApp.DisplayAlerts = False
         objBook.SaveAs(Filename)
         objApp.Quit()
-        System.Diagnostics.Process.Start("EXCEL.EXE", Filename)
+        System.Diagnostics.Process.Start("EXCEL.EXE", """" & Filename & """")
     End Sub
 End Class

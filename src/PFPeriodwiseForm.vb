@@ -689,9 +689,10 @@ Public Class PFPeriodwiseForm
 
         ' The file is saved next to the executable, then Excel is closed and the saved file is
         ' reopened for viewing.
+        objApp.DisplayAlerts = False
         objBook.SaveAs(xlsPath)
         objApp.Quit()
 
-        Process.Start("EXCEL.EXE", xlsPath)
+        Process.Start("EXCEL.EXE", """" & xlsPath & """")
     End Sub
 End Class

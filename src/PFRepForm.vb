@@ -431,9 +431,10 @@ Public Class PFRepForm
             Next K
             n1Var = n1Var + 1
         Loop
+        oExcel.DisplayAlerts = False
         oBook.SaveAs(FileName2)
         ' Excel is closed after saving and the file is opened again as a separate process.
         oExcel.Quit()
-        System.Diagnostics.Process.Start("EXCEL.EXE", FileName2)
+        System.Diagnostics.Process.Start("EXCEL.EXE", """" & FileName2 & """")
     End Sub
     End Class

@@ -387,6 +387,7 @@ Public Class PTRepForm
         Loop
 
 
+        App.DisplayAlerts = False
         WB.SaveAs(filename)
 
         App.Quit()

@@ -205,6 +205,7 @@ Public Class SummaryReportForm
             Next
             n1Var = n1Var + 1
         End While
+        oExcel.DisplayAlerts = False
         oBook.SaveAs(FileName)
         ' The automation instance quits after saving, so the file is opened by a separate process
         ' that the user controls.

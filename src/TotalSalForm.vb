@@ -166,9 +166,10 @@ Public Class TotalSalForm
 
         Loop
 
+        objXceL.DisplayAlerts = False
         objWb.SaveAs(a)
         ' The workbook is saved and Excel closed before the saved file is opened again.
         objXceL.Quit()
-        Process.Start("EXCEL.EXE", a)     ' Open the spreadsheet
+        Process.Start("EXCEL.EXE", """" & a & """")     ' Open the spreadsheet
     End Sub
 End Class

@@ -2,27 +2,45 @@
 ' exports only. The Excel buttons create it with CreateObject("Excel.Application"), put values into
 ' cells of the first sheet of a new workbook with Range("A1").Value = ..., save it with SaveAs and
 ' quit. Only those members exist here. SaveAs writes the cells as an .xlsx file through MiniExcel,
-' each value at its address; cells between that were given no value stay empty.
+' each value at its address; cells between that were given no value stay empty. Where the file is
+' there already, Excel asks whether to replace it unless DisplayAlerts is off; a hidden instance has
+' nobody to answer, so here SaveAs then fails.
 Imports MiniExcelLibs
 Imports MiniExcelLibs.OpenXml
 
 <Runtime.InteropServices.ProgId("Excel.Application")>
 Public Class ExcelApplication
-    Public ReadOnly Property Workbooks As New ExcelWorkbooks
+    Public ReadOnly Property Workbooks As ExcelWorkbooks
+    Public Property DisplayAlerts As Boolean = True
+
+    Public Sub New()
+        Workbooks = New ExcelWorkbooks(Me)
+    End Sub
 
     Public Sub Quit()
     End Sub
 End Class
 
 Public Class ExcelWorkbooks
+    Private ReadOnly App As ExcelApplication
+
+    Friend Sub New(ByVal app As ExcelApplication)
+        Me.App = app
+    End Sub
+
     Public Function Add() As ExcelWorkbook
-        Return New ExcelWorkbook
+        Return New ExcelWorkbook(App)
     End Function
 End Class
 
 Public Class ExcelWorkbook
     ''' <summary>A new workbook here has a single sheet, Worksheets(1).</summary>
     Private ReadOnly Sheet As New ExcelWorksheet
+    Private ReadOnly App As ExcelApplication
+
+    Friend Sub New(ByVal app As ExcelApplication)
+        Me.App = app
+    End Sub
 
     Public ReadOnly Property Worksheets(ByVal index As Integer) As ExcelWorksheet
         Get
@@ -31,8 +49,12 @@ Public Class ExcelWorkbook
         End Get
     End Property
 
-    ''' <summary>Writes the sheet to path as .xlsx, replacing a file that is already there.</summary>
+    ''' <summary>Writes the sheet to path as .xlsx, replacing a file that is already there only
+    ''' while DisplayAlerts is off.</summary>
     Public Sub SaveAs(ByVal path As String)
+        If App.DisplayAlerts AndAlso IO.File.Exists(path) Then
+            Throw New Runtime.InteropServices.COMException("A file named '" & path & "' already exists; nobody answered whether to replace it.")
+        End If
         Dim maxRow, maxCol As Integer
         For Each cell In Sheet.CellsByAddress.Values
             maxRow = Math.Max(maxRow, cell.Row)
