@@ -55,6 +55,10 @@ Namespace Global.System.Data.SqlClient
             Npg.Close()
         End Sub
 
+        Public Function BeginTransaction() As SqlTransaction
+            Return New SqlTransaction(Npg.BeginTransaction())
+        End Function
+
         ' Creates the database from Schema.sql the first time it is asked for, as attaching an .mdf
         ' would bring its tables.
         Private Sub Attach()
@@ -84,6 +88,8 @@ Namespace Global.System.Data.SqlClient
     Public Class SqlCommand
         Public CommandText As String
         Public Connection As SqlConnection
+        ' Npgsql runs each command inside its connection's open transaction, so this is only kept.
+        Public Transaction As SqlTransaction
         Public ReadOnly Parameters As New SqlParameterCollection
 
         Public Sub New()
@@ -119,6 +125,22 @@ Namespace Global.System.Data.SqlClient
             Return Npg().ExecuteNonQuery()
         End Function
 
+    End Class
+
+    Public Class SqlTransaction
+        Private ReadOnly T As NpgsqlTransaction
+
+        Friend Sub New(ByVal transaction As NpgsqlTransaction)
+            T = transaction
+        End Sub
+
+        Public Sub Commit()
+            T.Commit()
+        End Sub
+
+        Public Sub Rollback()
+            T.Rollback()
+        End Sub
     End Class
 
     Public Class SqlParameterCollection
