@@ -249,26 +249,24 @@ Public Class InsPolicyRepForm
                 StrVar += "<html>" & vbNewLine & "<body>" & vbNewLine
                 StrVar += "<table align=center border=1 bordercolor=#DDDDDD width=80% cellpadding=0 cellspacing=0>" & vbNewLine
                 StrVar += "<tr> <td width=50% colspan=4>=========== Company Name ===========</td>"
-                StrVar += "<td width=50% colspan=4> PT MONTHLY STATEMENT </td></tr>" & vbNewLine
+                StrVar += "<td width=50% colspan=4> INSURANCE AMT STATEMENT </td></tr>" & vbNewLine
                 StrVar += "<tr> <td colspan=4>=========== Address Line1  ===========</td>"
                 StrVar += "<td colspan=2> Month  " & Format(cmDate.Value, "MM/yyyy") & "</td> <td colspan=2 align=right>PageNo : " & n2Var & "</td></tr>" & vbNewLine
                 StrVar += "<tr> <td colspan=4>=========== Address Line2  ===========</td>"
                 StrVar += "<td colspan=4> " & Combo1.Text & "</td></tr>" & vbNewLine
 
-                StrVar += "<tr> <td width=12% align=center>PT No</td>"
-                StrVar += "<td  width=10% align=center>ESSNo</td>"
+                StrVar += "<tr> <td width=12% align=center>ESSNo</td>"
                 StrVar += "<td colspan=3 align=center>Name</td>"
-                StrVar += "<td width=5% align=center>Days</td>"
-                StrVar += "<td width=10% align=center>Salary</td>"
-                StrVar += "<td width=10% align=center>PT Amt</td>" & vbNewLine
+                StrVar += "<td  width=10% align=center>Unit</td>"
+                StrVar += "<td width=10% align=center>Policy No</td>"
+                StrVar += "<td width=10% align=center>Policy Amt</td>" & vbNewLine
             End If
 
             StrVar += "<tr> <td width=15% align=left>" & MSF.Rows(n1Var).Cells(0).Value & "</td>"
-            StrVar += "<td  align=left>" & MSF.Rows(n1Var).Cells(1).Value & "</td>"
-            StrVar += "<td colspan=3  align=left>" & Microsoft.VisualBasic.Left(MSF.Rows(n1Var).Cells(2).Value & "", 25) & "</td>"
-            StrVar += "<td align=right>" & Math.Round(MSF.Rows(n1Var).Cells(3).Value, 0) & "</td>"
-            StrVar += "<td align=right>" & MSF.Rows(n1Var).Cells(4).Value & "</td>"
-            StrVar += "<td  align=right>" & MSF.Rows(n1Var).Cells(5).Value & "</td>" & vbNewLine
+            StrVar += "<td colspan=3  align=left>" & Microsoft.VisualBasic.Left(MSF.Rows(n1Var).Cells(1).Value & "", 25) & "</td>"
+            StrVar += "<td  align=left>" & MSF.Rows(n1Var).Cells(2).Value & "</td>"
+            StrVar += "<td align=left>" & MSF.Rows(n1Var).Cells(3).Value & "</td>"
+            StrVar += "<td  align=right>" & MSF.Rows(n1Var).Cells(4).Value & "</td>" & vbNewLine
 
             n1Var += 1
             ' After the 45th row of a page the table closes, and an empty heading forces a page
@@ -313,7 +311,7 @@ Public Class InsPolicyRepForm
         printFont = New Font("Arial", 10)
         e.Graphics.DrawString("=========== Company Name ===========", printFont, Brushes.Black, x, y)
         x = 400
-        e.Graphics.DrawString("PT MONTHLY STATEMENT", printFont, Brushes.Black, x, y)
+        e.Graphics.DrawString("INSURANCE AMT STATEMENT", printFont, Brushes.Black, x, y)
 
         y = y + 20
         x = 20
@@ -330,26 +328,25 @@ Public Class InsPolicyRepForm
         y = y + 20
         e.Graphics.DrawLine(Pens.Gray, 20 - 0, y, 1000, y)
         y = y + 5
-        e.Graphics.DrawString("PT No", printFont, Brushes.Black, 20, y)
-        e.Graphics.DrawString("ESS No", printFont, Brushes.Black, 120, y)
-        e.Graphics.DrawString("Name", printFont, Brushes.Black, 180, y)
-        e.Graphics.DrawString("Days", printFont, Brushes.Black, 350, y)
-        e.Graphics.DrawString("Salary", printFont, Brushes.Black, 400, y)
-        e.Graphics.DrawString("PTAmt", printFont, Brushes.Black, 450, y)
+        e.Graphics.DrawString("ESS No", printFont, Brushes.Black, 20, y)
+        e.Graphics.DrawString("Name", printFont, Brushes.Black, 120, y)
+        e.Graphics.DrawString("Unit", printFont, Brushes.Black, 350, y)
+        e.Graphics.DrawString("Policy No", printFont, Brushes.Black, 400, y)
+        e.Graphics.DrawString("Policy Amt", printFont, Brushes.Black, 500, y)
         e.Graphics.DrawLine(Pens.Gray, 20 - 0, y + 15, 1000, y + 15)
 
-        For I = 0 To rnoVar
+        ' Each page draws the next 45 rows, from n1Var on, as the HTML page does.
+        For I = n1Var To Math.Min(rnoVar, n1Var + 45) - 1
             y = y + 20
             e.Graphics.DrawString(MSF.Rows(I).Cells(0).Value, printFont, Brushes.Black, 20, y)
             e.Graphics.DrawString(MSF.Rows(I).Cells(1).Value, printFont, Brushes.Black, 120, y)
-            e.Graphics.DrawString(MSF.Rows(I).Cells(2).Value, printFont, Brushes.Black, 180, y)
-            e.Graphics.DrawString(MSF.Rows(I).Cells(3).Value, printFont, Brushes.Black, 350, y)
-            e.Graphics.DrawString(MSF.Rows(I).Cells(4).Value, printFont, Brushes.Black, 400, y)
-            e.Graphics.DrawString(MSF.Rows(I).Cells(5).Value, printFont, Brushes.Black, 450, y)
+            e.Graphics.DrawString(MSF.Rows(I).Cells(2).Value, printFont, Brushes.Black, 350, y)
+            e.Graphics.DrawString(MSF.Rows(I).Cells(3).Value, printFont, Brushes.Black, 400, y)
+            e.Graphics.DrawString(MSF.Rows(I).Cells(4).Value, printFont, Brushes.Black, 500, y)
         Next
         e.Graphics.DrawLine(Pens.Gray, 20 - 0, y, 1000, y)
 
-        n1Var = n1Var + 1
+        n1Var = I
         If n1Var = rnoVar Then
             e.HasMorePages = False
         Else
@@ -358,6 +355,12 @@ Public Class InsPolicyRepForm
                 e.HasMorePages = True
             End If
         End If
+    End Sub
+
+    ' A print or preview starts at the grid's first row and stops before its last.
+    Private Sub PrintDocument1_BeginPrint(sender As Object, e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
+        n1Var = 0
+        rnoVar = MSF.RowCount - 1
     End Sub
 
     Private Sub ButExcel_Click(sender As Object, e As EventArgs) Handles ButExcel.Click

@@ -287,8 +287,8 @@ Public Class PTRepForm
 
     ''' <summary>
     ''' Positions use the printer's default unit of hundredths of an inch, so rows sit 0.2 inch
-    ''' apart. rnoVar and n1Var are not set here; they keep whatever ButtonPrint_Click or
-    ''' ButExcel_Click last left.
+    ''' apart. Each page draws the next 45 rows from n1Var; BeginPrint starts n1Var at the grid's
+    ''' first row and rnoVar at its last, which is left out as in the HTML page.
     ''' </summary>
     Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Dim ff As New Font("Verdana", 10)
@@ -321,7 +321,7 @@ Public Class PTRepForm
 
         e.Graphics.DrawLine(Pens.Gray, 20, y + 15, 1000, y + 15)
 
-        For I = 0 To rnoVar
+        For I = n1Var To Math.Min(rnoVar, n1Var + 45) - 1
             y = y + 20
             e.Graphics.DrawString(MSF.Rows(I).Cells(0).Value, ff, Brushes.Black, 20, y)
             e.Graphics.DrawString(MSF.Rows(I).Cells(1).Value, ff, Brushes.Black, 120, y)
@@ -332,7 +332,7 @@ Public Class PTRepForm
         Next
         e.Graphics.DrawLine(Pens.Gray, 20, y, 1000, y)
 
-        n1Var = n1Var + 1
+        n1Var = I
         If n1Var = rnoVar Then
             e.HasMorePages = False
         Else
@@ -344,6 +344,11 @@ Public Class PTRepForm
         End If
 
 
+    End Sub
+
+    Private Sub PrintDocument1_BeginPrint(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
+        n1Var = 0
+        rnoVar = MSF.RowCount - 1
     End Sub
 
     Private Sub ButExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButExcel.Click

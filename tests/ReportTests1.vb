@@ -151,6 +151,27 @@ Public Class ReportTests1
         f.Close()
     End Sub
 
+    ' The print document draws 45 rows a page and goes on to the next page, whether or not Print
+    ' or Excel ran before, and a second print starts again at the first row.
+    <Fact>
+    Public Sub PTDetailsPrintDocumentGoesOnToTheNextPage()
+        Admin(TestDatabase, "insert into AttnSal(aMonth, EssNo, eName, Unit, wDays, salNo, FinalSal, PT) select '2021-03-01', 'X' || lpad(n::text, 2, '0'), 'Name ' || n, 'U1', 30, 1, 9000, 200 from generate_series(1, 50) n")
+        Dim f = Opened(New PTRepForm, "U1")
+        f.butDisDetails.PerformClick()
+        Assert.Equal(2, PrintedPages(f.PrintDocument1))
+        f.ButExcel.PerformClick()
+        Assert.Equal(2, PrintedPages(f.PrintDocument1))
+        Assert.Equal(2, PrintedPages(f.PrintDocument1))
+        f.Close()
+    End Sub
+
+    Private Shared Function PrintedPages(ByVal doc As Drawing.Printing.PrintDocument) As Integer
+        Dim preview As New Drawing.Printing.PreviewPrintController
+        doc.PrintController = preview
+        doc.Print()
+        Return preview.GetPreviewPageInfo().Length
+    End Function
+
     <Fact>
     Public Sub BonusDisplayListsTheMonthsBonusWithTotal()
         Dim f = Opened(New AdvAmtPaidForm, "U1")
@@ -177,12 +198,26 @@ Public Class ReportTests1
         Dim g = Grid(f)
         Assert.Equal({"E1", "Ram Kumar", "U1", "POL1", "100"}, g(0))
         Assert.Equal({"", "", "Total", "", "100"}, g(2))
+        f.ButtonPrint.Visible = True
+        f.ButtonPrint.PerformClick()
+        Assert.Contains("<td  width=10% align=center>Unit</td><td width=10% align=center>Policy No</td><td width=10% align=center>Policy Amt</td>", Page())
+        Assert.Contains("<tr> <td width=15% align=left>E1</td><td colspan=3  align=left>Ram Kumar</td><td  align=left>U1</td><td align=left>POL1</td><td  align=right>100</td>", Page())
         f.butDisAll.PerformClick()
         g = Grid(f)
         Assert.Equal({"E3", "Lata Devi", "U2", "POL3", "50"}, g(1))
         Assert.Equal("150", g(3)(4))
         f.ButExcel.PerformClick()
         Assert.Equal("POL3", Sheet("eagleExcelSheet.xlsx")(2)("D"))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub InsurancePrintDocumentGoesOnToTheNextPage()
+        Admin(TestDatabase, "insert into AttnSal(aMonth, EssNo, eName, Unit, wDays, salNo, InsAmt) select '2021-03-01', 'X' || lpad(n::text, 2, '0'), 'Name ' || n, 'U1', 30, 1, 100 from generate_series(1, 50) n")
+        Dim f = Opened(New InsPolicyRepForm, "U1")
+        f.butDisDetails.PerformClick()
+        Assert.Equal(2, PrintedPages(f.PrintDocument1))
+        Assert.Equal(2, PrintedPages(f.PrintDocument1))
         f.Close()
     End Sub
 
