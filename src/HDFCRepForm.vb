@@ -301,8 +301,8 @@ Public Class HDFCRepForm
     End Sub
 
     ''' <summary>
-    ''' Relies on rnoVar and n1Var as left by the last Print or Excel click. All rows 0 to rnoVar
-    ''' are drawn on one page.
+    ''' Draws the next 45 rows from n1Var on each page; BeginPrint starts n1Var at the grid's first
+    ''' row and rnoVar at its last, which is left out as in the statement.
     ''' </summary>
     Private Sub PrintDocument1_PrintPage(sender As Object, e As PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Dim Printfont As Font = New Font("Verdana", 10)
@@ -313,7 +313,7 @@ Public Class HDFCRepForm
         Printfont = New Font("Arial", 10)
         e.Graphics.DrawString("=========== Company Name ===========", Printfont, Brushes.Black, PrintX, PrintY)
         PrintX = 400
-        e.Graphics.DrawString("ESI MONTHLY STATEMENT", Printfont, Brushes.Black, PrintX, PrintY)
+        e.Graphics.DrawString("BANK STATEMENT", Printfont, Brushes.Black, PrintX, PrintY)
 
         PrintY = PrintY + 20
         PrintX = 20
@@ -331,31 +331,31 @@ Public Class HDFCRepForm
         e.Graphics.DrawLine(Pens.Gray, 20, PrintY, 1000, PrintY)
 
         PrintY = PrintY + 5
-        e.Graphics.DrawString("PF No", Printfont, Brushes.Black, 20, PrintY)
+        e.Graphics.DrawString("A/c No", Printfont, Brushes.Black, 20, PrintY)
         e.Graphics.DrawString("ESS No", Printfont, Brushes.Black, 120, PrintY)
         e.Graphics.DrawString("Name", Printfont, Brushes.Black, 180, PrintY)
-        e.Graphics.DrawString("Days", Printfont, Brushes.Black, 350, PrintY)
-        e.Graphics.DrawString("Basic", Printfont, Brushes.Black, 400, PrintY)
-        e.Graphics.DrawString("Emp", Printfont, Brushes.Black, 450, PrintY)
-        e.Graphics.DrawString("Comp", Printfont, Brushes.Black, 500, PrintY)
+        e.Graphics.DrawString("Unit", Printfont, Brushes.Black, 350, PrintY)
+        e.Graphics.DrawString("Salary", Printfont, Brushes.Black, 400, PrintY)
+        e.Graphics.DrawString("Bonus", Printfont, Brushes.Black, 450, PrintY)
+        e.Graphics.DrawString("Arriars", Printfont, Brushes.Black, 500, PrintY)
         e.Graphics.DrawString("Total", Printfont, Brushes.Black, 550, PrintY)
 
 
         e.Graphics.DrawLine(Pens.Gray, 20, PrintY + 15, 1000, PrintY + 15)
-        For I = 0 To rnoVar
+        For I = n1Var To Math.Min(rnoVar, n1Var + 45) - 1
             PrintY = PrintY + 20
             e.Graphics.DrawString(MSF.Rows(I).Cells(0).Value, Printfont, Brushes.Black, 20, PrintY)
-            e.Graphics.DrawString(MSF.Rows(I).Cells(1).Value, Printfont, Brushes.Black, 120, PrintY)
-            e.Graphics.DrawString(MSF.Rows(I).Cells(2).Value, Printfont, Brushes.Black, 180, PrintY)
-            e.Graphics.DrawString(MSF.Rows(I).Cells(3).Value, Printfont, Brushes.Black, 350, PrintY)
-            e.Graphics.DrawString(MSF.Rows(I).Cells(4).Value, Printfont, Brushes.Black, 400, PrintY)
-            e.Graphics.DrawString(MSF.Rows(I).Cells(5).Value, Printfont, Brushes.Black, 450, PrintY)
-            e.Graphics.DrawString(MSF.Rows(I).Cells(6).Value, Printfont, Brushes.Black, 500, PrintY)
-            e.Graphics.DrawString(MSF.Rows(I).Cells(7).Value, Printfont, Brushes.Black, 550, PrintY)
+            e.Graphics.DrawString(MSF.Rows(I).Cells(2).Value, Printfont, Brushes.Black, 120, PrintY)
+            e.Graphics.DrawString(MSF.Rows(I).Cells(3).Value, Printfont, Brushes.Black, 180, PrintY)
+            e.Graphics.DrawString(MSF.Rows(I).Cells(4).Value, Printfont, Brushes.Black, 350, PrintY)
+            e.Graphics.DrawString(MSF.Rows(I).Cells(5).Value, Printfont, Brushes.Black, 400, PrintY)
+            e.Graphics.DrawString(MSF.Rows(I).Cells(6).Value, Printfont, Brushes.Black, 450, PrintY)
+            e.Graphics.DrawString(MSF.Rows(I).Cells(7).Value, Printfont, Brushes.Black, 500, PrintY)
+            e.Graphics.DrawString(MSF.Rows(I).Cells(8).Value, Printfont, Brushes.Black, 550, PrintY)
         Next
         e.Graphics.DrawLine(Pens.Gray, 20, PrintY, 1000, PrintY)
 
-        n1Var = n1Var + 1
+        n1Var = I
         If n1Var = rnoVar Then
             e.HasMorePages = False
         Else
@@ -364,6 +364,11 @@ Public Class HDFCRepForm
                 e.HasMorePages = True
             End If
         End If
+    End Sub
+
+    Private Sub PrintDocument1_BeginPrint(sender As Object, e As PrintEventArgs) Handles PrintDocument1.BeginPrint
+        n1Var = 0
+        rnoVar = MSF.RowCount - 1
     End Sub
 
     Private Sub ButExcel_Click(sender As Object, e As EventArgs) Handles ButExcel.Click

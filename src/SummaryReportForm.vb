@@ -149,14 +149,14 @@ Public Class SummaryReportForm
                 StrVar = StrVar & "<tr> <td colspan=2>=========== Address Line2  ===========</td>"
                 StrVar = StrVar & "<td colspan=2>  </td></tr>" & vbCrLf
                 StrVar = StrVar & "<tr>"
-                For I = 0 To 3 : StrVar = StrVar & "<td  align=center>" & MSF.Columns(I).HeaderText & "</td>" : Next
+                For I = 0 To MSF.ColumnCount - 1 : StrVar = StrVar & "<td  align=center>" & MSF.Columns(I).HeaderText & "</td>" : Next
                 StrVar = StrVar & "</tr>"
             End If
 
             StrVar = StrVar & "<tr> <td align=left>" & MSF.Rows(n1Var).Cells(0).Value & "</td>"
             StrVar = StrVar & "<td  align=RIGHT>" & MSF.Rows(n1Var).Cells(1).Value & "</td>"
-            StrVar = StrVar & "<td align=right>" & MSF.Rows(n1Var).Cells(2).Value & "</td>"
-            StrVar = StrVar & "<td align=right>" & MSF.Rows(n1Var).Cells(3).Value & "</td> </tr>"
+            For I = 2 To MSF.ColumnCount - 1 : StrVar = StrVar & "<td align=right>" & MSF.Rows(n1Var).Cells(I).Value & "</td>" : Next
+            StrVar = StrVar & " </tr>"
 
             n1Var = n1Var + 1
             If n1Var Mod 45 = 0 Then

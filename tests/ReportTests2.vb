@@ -206,11 +206,17 @@ Public Class ReportTests2
         f.butDisESI.PerformClick()
         Assert.Equal({"U1", "27945", "193", "837", "1030", "0", "0", ""}, Grid(f.MSF)(0))
         Assert.Equal({"", "36945", "253", "1097", "1350", "0", "0", ""}, Grid(f.MSF)(2))
+        f.ButtonPrint.Visible = True
+        f.ButtonPrint.PerformClick()
+        Assert.Contains("<td  align=center>Total</td><td  align=center>WA</td><td  align=center>Wage1</td>", Page())
+        Assert.Contains("<tr> <td align=left>U1</td><td  align=RIGHT>27945</td><td align=right>193</td><td align=right>837</td><td align=right>1030</td><td align=right>0</td><td align=right>0</td><td align=right></td> </tr>", Page())
         f.butDisPF.PerformClick()
         Assert.Equal({"U1", "21452", "2574", "2789", "5363", "27945"}, Grid(f.MSF)(0))
         Assert.Equal({"", "29452", "3534", "3829", "7363", "36945"}, Grid(f.MSF)(2))
         f.butDisPT.PerformClick()
         Assert.Equal({"U1", "200", "U2", "0", "", "200"}, Grid(f.MSF).Take(3).SelectMany(Function(r) r).ToArray())
+        f.ButtonPrint.PerformClick()
+        Assert.Contains("<tr> <td align=left>U1</td><td  align=RIGHT>200</td> </tr>", Page())
         f.butDisLeaveBonusAdv.PerformClick()
         Assert.Equal({"U1", "537", "U2", "666", "", "1203"}, Grid(f.MSF).Take(3).SelectMany(Function(r) r).ToArray())
         f.butDisAddSal.PerformClick()
@@ -261,6 +267,24 @@ Public Class ReportTests2
         f.ButExcel.PerformClick()
         Dim s = Sheet("eagleExcelSheet.xlsx")
         Assert.Equal({"Arriars", "AC2", "577", "27152"}, {Cell(s, "H1"), Cell(s, "A3"), Cell(s, "H3"), Cell(s, "I5")})
+        Main.Close()
+    End Sub
+
+    ' The print document draws 45 rows a page and goes on to the next, Print before it or not.
+    <Fact>
+    Public Sub MasterListPrintDocumentGoesOnToTheNextPage()
+        Admin(TestDatabase, "insert into AttnSal (aMonth, EssNo, eName, Unit, salNo, wDays, FinalSal) select '2020-01-01', 'X' || lpad(n::text, 2, '0'), 'Name ' || n, 'U1', 1, 31, 9000 from generate_series(1, 50) n")
+        Dim f = Open(Of HDFCRepForm)("Master List")
+        f.Combo1.Text = "U1"
+        f.cmDate.Value = New Date(2020, 1, 1)
+        f.butDisDetails.PerformClick()
+        For Each print As Boolean In {False, True}
+            If print Then f.ButtonPrint.PerformClick()
+            Dim preview As New Drawing.Printing.PreviewPrintController
+            f.PrintDocument1.PrintController = preview
+            f.PrintDocument1.Print()
+            Assert.Equal(2, preview.GetPreviewPageInfo().Length)
+        Next
         Main.Close()
     End Sub
 
