@@ -113,7 +113,7 @@ Partial Public Class AttForm
                     MSF.Rows(I).Cells(7).Value = RS1("AdvanceAmt")
                     MSF.Rows(I).Cells(8).Value = RS1("FineAmt")
                     I = I + 1
-                    MSF.Rows.Add(I + 2)
+                    MSF.Rows.Add(1)
                 Else
                     MSF.Rows(I).Cells(0).Value = RS(0).ToString
                     MSF.Rows(I).Cells(1).Value = RS(1).ToString
@@ -128,7 +128,7 @@ Partial Public Class AttForm
 
                     I = I + 1
 
-                    MSF.Rows.Add(I + 2)
+                    MSF.Rows.Add(1)
                 End If
                 ' Closing Conn02 also ends RS1, so the next employee can open a fresh reader.
                 If (Conn02.State = ConnectionState.Open) Then

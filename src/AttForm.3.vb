@@ -32,19 +32,19 @@ Partial Public Class AttForm
             If IsNothing(MSF.Rows(rNo).Cells(3).Value) Or MSF.Rows(rNo).Cells(3).Value = "" Then
                 wDaysVar = 0
             Else
-                wDaysVar = MSF.Rows(rNo).Cells(3).Value
+                wDaysVar = Val(MSF.Rows(rNo).Cells(3).Value)
             End If
             If IsNothing(MSF.Rows(rNo).Cells(5).Value) Or MSF.Rows(rNo).Cells(5).Value = "" Then
                 whDaysVar = 0
             Else
-                whDaysVar = MSF.Rows(rNo).Cells(5).Value
+                whDaysVar = Val(MSF.Rows(rNo).Cells(5).Value)
             End If
             exOTwdaysVar = 0
             exWdaysVar = 0
             ' Extra days above 4 go to exOTwdays. For example, ExDays 6 gives exWdays 4 and
             ' exOTwdays 2, while ExDays 3 gives 3 and 0.
             If Val(MSF.Rows(rNo).Cells(4).Value) > 4 Then
-                exOTwdaysVar = MSF.Rows(rNo).Cells(4).Value - 4
+                exOTwdaysVar = Val(MSF.Rows(rNo).Cells(4).Value) - 4
                 exWdaysVar = 4
             Else
                 exWdaysVar = Val(MSF.Rows(rNo).Cells(4).Value)

@@ -240,7 +240,7 @@ Partial Public Class AttForm
             MSF.Rows(I).Cells(28).Value = forCur(DR1p("FinalSal")) & ""
 
             I = I + 1
-            MSF.Rows.Add(I + 2)
+            MSF.Rows.Add(1)
         End While
 
         '----------------------------total--------------------------
@@ -277,6 +277,7 @@ Partial Public Class AttForm
         Cmd = New SqlCommand(StrSql, Conn)
         Cmd.Parameters.AddWithValue("@custNo", Combo1.Text)
         Dr = Cmd.ExecuteReader()
+        AddVar = ""
 
         If Dr.Read Then
             ' The address is built from Add1 to pin, joined by single spaces. cName is not

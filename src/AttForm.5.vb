@@ -25,9 +25,10 @@ Partial Public Class AttForm
         Dim Cmd1 As New SqlCommand(StrSql, Conn)
         Cmd1.Parameters.AddWithValue("@custNo", Combo1.Text)
         Dim DR1 As SqlDataReader = Cmd1.ExecuteReader
+        AddVar = ""
         If DR1.Read = True Then
             ' Index 0 (cName) is skipped, so the address starts at Add1. If no customer matches,
-            ' AddVar keeps the value from the previous click.
+            ' AddVar stays empty.
             AddVar = DR1(1) & " " & DR1(2) & " " & DR1(3) & " " & DR1(4) & " " & DR1(5)
         End If
         Conn.Close()
@@ -192,7 +193,7 @@ Partial Public Class AttForm
         ' PaperSize takes hundredths of an inch, so this page is 15 by 10.5 inches.
         Dim oPaperSize As New PaperSize("LegalSize", 1500, 1050)
         PrintDocument1.DefaultPageSettings.PaperSize = oPaperSize
-        PrintDocument1.DefaultPageSettings.Landscape = True
+        PrintDocument1.DefaultPageSettings.Landscape = False
 
     End Sub
 
@@ -282,6 +283,7 @@ Partial Public Class AttForm
                 e.Graphics.DrawString("Date of Payment : 7/" & Format(DateAdd("m", 1, cmDate.Value), "MMM/yyyy"), printfont, Brushes.Black, 1200, Y + 15)
 
                 e.HasMorePages = False
+                Exit Sub
             Else
                 ' Every 10th row that is not the last one ends this page. The next PrintPage call
                 ' continues reading the same DR1p.

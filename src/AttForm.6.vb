@@ -23,9 +23,10 @@ Partial Public Class AttForm
         aCmd1 = New SqlCommand(StrSql, Conn)
         aCmd1.Parameters.AddWithValue("@unit", Combo1.Text)
         aDR1 = aCmd1.ExecuteReader
+        AddVar = ""
         If aDR1.Read Then
-            ' Index 0 (cName) is skipped, so AddVar joins Add1 to pin with single spaces. AddVar
-            ' is only assigned when a customer row is found.
+            ' Index 0 (cName) is skipped, so AddVar joins Add1 to pin with single spaces. Without a
+            ' customer row it stays empty.
             AddVar = aDR1(1) & " " & aDR1(2) & " " & aDR1(3) & " " & aDR1(4) & " " & aDR1(5)
         End If
         Conn.Close()
@@ -159,7 +160,7 @@ Partial Public Class AttForm
             StrVar = StrVar & "<td align=right>" & Math.Round(DR1p("InsAmt1"), 0) & "</td></tr>" & vbCrLf
 
             StrVar = StrVar & "<tr> <td align=left>Ser.Wtg </td>"
-            StrVar = StrVar & "<td align=right>" & Math.Round(DR1p("TravAlw1"), 0) & "</td>"
+            StrVar = StrVar & "<td align=right>" & Math.Round(DR1p("travalwB1"), 0) & "</td>"
 
             StrVar = StrVar & "<td align=left>Washing  </td>"
             StrVar = StrVar & "<td align=right>" & Math.Round(DR1p("WashingWage1"), 0) & "</td>"

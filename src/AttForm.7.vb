@@ -84,8 +84,8 @@ Partial Public Class AttForm
             yC = yC + 20
             e.Graphics.DrawLine(Pens.Gray, 20, yC, 900, yC)
 
-            ' Three columns follow: monthly rates at x=20 (the fields ending in 2), earned amounts
-            ' at x=200 (mostly ending in 1), and deductions at x=400.
+            ' Three columns follow: monthly rates at x=20 (the master fields, ending in 2 or B1),
+            ' earned amounts at x=200 (mostly ending in 1), and deductions at x=400.
             xC = 20
             e.Graphics.DrawString("Rate of Wages/Month", f, Brushes.Black, xC, yC)
             xC = 200
@@ -156,7 +156,7 @@ Partial Public Class AttForm
             xC = 20
             e.Graphics.DrawString("MedAlw : ", f, Brushes.Black, xC, yC)
             xC = 100
-            e.Graphics.DrawString(Math.Round(DR1p("WashingWage1"), 0), f, Brushes.Black, xC, yC)
+            e.Graphics.DrawString(Math.Round(DR1p("WashingWageB1"), 0), f, Brushes.Black, xC, yC)
             xC = 200
             e.Graphics.DrawString("LeaveWage : ", f, Brushes.Black, xC, yC)
             xC = 300
@@ -171,7 +171,7 @@ Partial Public Class AttForm
             xC = 20
             e.Graphics.DrawString("Ser.Wtg : ", f, Brushes.Black, xC, yC)
             xC = 100
-            e.Graphics.DrawString(Math.Round(DR1p("TravAlw1"), 0), f, Brushes.Black, xC, yC)
+            e.Graphics.DrawString(Math.Round(DR1p("travalwB1"), 0), f, Brushes.Black, xC, yC)
             xC = 200
             e.Graphics.DrawString("Washing : ", f, Brushes.Black, xC, yC)
             xC = 300
@@ -291,6 +291,7 @@ Partial Public Class AttForm
             ' Reaching rnoVar ends the job even if the reader still has rows.
             If n1Var = rnoVar Then
                 e.HasMorePages = False
+                Exit Do
             Else
                 ' After every second slip the page is full: request another page and leave the
                 ' loop so the next call starts a fresh page. For example, with 5 rows and rnoVar =

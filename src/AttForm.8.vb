@@ -38,6 +38,7 @@ Partial Public Class AttForm
         cmd1 = New SqlCommand(StrSql, Conn)
         cmd1.Parameters.AddWithValue("@custNo", Combo1.Text)
         dr1 = cmd1.ExecuteReader
+        AddVar = ""
         If dr1.Read = True Then
             AddVar = dr1(1) & " " & dr1(2) & " " & dr1(3) & " " & dr1(4) & " " & dr1(5)
         End If

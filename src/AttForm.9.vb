@@ -5,7 +5,7 @@ Partial Public Class AttForm
     Inherits System.Windows.Forms.Form
 
     Private Sub butTDSList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butTDSList.Click
-        Dim TDS As SqlClient.SqlCommand, aa As Integer, r As SqlClient.SqlDataReader
+        Dim TDS As SqlClient.SqlCommand, aa As Double, r As SqlClient.SqlDataReader
         MsfInit()
         MsfInit1()
         ' The fill loop adds a row after each record, so one spare row always trails the data, and
@@ -110,15 +110,15 @@ Partial Public Class AttForm
         ws.Range("A2").Value = "Month  " & Format(cmDate.Value, "MM/yyyy")
 
 
-        ' Indexes 0 to 25 map to A to Z and 26 to 28 map to AA to AC; for example, 27 gives 27 Mod
-        ' 26 = 1, which is "AB".
+        ' The headers go to row 3, below the title and the month. Indexes 0 to 25 map to A to Z and
+        ' 26 to 28 map to AA to AC; for example, 27 gives 27 Mod 26 = 1, which is "AB".
         For I = 0 To 28
 
             If I > 25 Then
                 StrVar = "A"
-                StrVar = StrVar & Chr(I Mod 26 + 65) & "1"
+                StrVar = StrVar & Chr(I Mod 26 + 65) & "3"
             Else
-                StrVar = Chr(65 + I) & "1"
+                StrVar = Chr(65 + I) & "3"
             End If
             ws.Range(StrVar).Value = MSF.Columns(I).HeaderText
         Next
@@ -128,10 +128,10 @@ Partial Public Class AttForm
 
                 If K > 25 Then
                     StrVar = "A"
-                    StrVar = StrVar & Chr(K Mod 26 + 65) & n1Var + 2
+                    StrVar = StrVar & Chr(K Mod 26 + 65) & n1Var + 4
                 Else
-                    ' Grid row n goes to sheet row n + 2, below the header row.
-                    StrVar = Chr(65 + K) & n1Var + 2
+                    ' Grid row n goes to sheet row n + 4, below the header row.
+                    StrVar = Chr(65 + K) & n1Var + 4
                 End If
                 ws.Range(StrVar).Value = MSF.Rows(n1Var).Cells(K).Value
             Next

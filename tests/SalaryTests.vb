@@ -93,6 +93,8 @@ Public Class SalaryTests
     Public Sub DisplayAndSaveAttnWriteTheMonth()
         Dim f As AttForm = JuneSheet()
         Assert.Equal({"E1", "E3", "E4", Nothing}, Enumerable.Range(0, 4).Select(Function(i) CStr(f.MSF.Rows(i).Cells(0).Value)).ToArray())
+        ' One row is added for each employee, below the five rows that the grid starts with.
+        Assert.Equal(8, f.MSF.RowCount)
         ' Extra days above 4 go to exOtwdays; a row without days is not saved.
         Assert.Equal({"E1", 24D, 4D, 2D, 4D, 1D}, Rows("select EssNo, wDays, ExwDays, exOtwdays, whDays, NFHDays from AttnSal where salNo=1 order by EssNo").First())
         Assert.Equal(2, Rows("select 1 from AttnSal").Count)
@@ -100,6 +102,14 @@ Public Class SalaryTests
         ' Display again shows the saved days, extra days as their sum.
         f.butDisDetails.PerformClick()
         Assert.Equal({"24", "6", "4"}, {3, 4, 5}.Select(Function(c) CStr(Row(f.MSF, "E1").Cells(c).Value)).ToArray())
+        Assert.Equal(8, f.MSF.RowCount)
+        ' A stray letter in Days, ExDays or WHalf is read as the number before it, as the detail
+        ' row reads it, and the whole month is saved again.
+        Row(f.MSF, "E1").Cells(4).Value = "6x"
+        Row(f.MSF, "E1").Cells(5).Value = "4x"
+        Row(f.MSF, "E4").Cells(3).Value = "30d"
+        f.butSaveAttn.PerformClick()
+        Assert.Equal({New Object() {"E1", 24D, 4D, 2D, 4D}, New Object() {"E4", 30D, 0D, 0D, 2D}}, Rows("select EssNo, wDays, ExwDays, exOtwdays, whDays from AttnSal order by EssNo").ToArray())
         f.Close()
     End Sub
 
@@ -125,18 +135,24 @@ Public Class SalaryTests
         Dim shown = Function(h As String) CStr(r.Cells(f.MSF.Columns.Cast(Of DataGridViewColumn).Last(Function(c) c.HeaderText = h).Index).Value)
         Assert.Equal({"10000", "8000", "1853", "2077", "1200", "117", "200", "1517", "14052"}, {"Basic Sal", "Basic", "WOAmt", "ADAmt", "PF", "ESI", "PT", "Total", "Salary"}.Select(shown).ToArray())
         Assert.Equal({"15569", "519"}, {CStr(r.Cells(21).Value), CStr(r.Cells(20).Value)})
+        ' E1 and E4, one row added for each, and the totals below them.
+        Assert.Equal(7, f.MSF.RowCount)
+        Assert.Equal({"Total", "38000"}, {CStr(f.MSF.Rows(3).Cells(2).Value), CStr(f.MSF.Rows(3).Cells(11).Value)})
         f.Close()
     End Sub
 
     <Fact>
     Public Sub SalSlipPrintWritesTheWageSlips()
         Dim f As AttForm = JuneSheet()
+        ' The rate column shows the master's travel allowance, which its total counts.
+        Admin(TestDatabase, "update EmpMain set TravAlw = 600 where ESSNo = 'E1'")
         f.butUnitPrint.PerformClick()
         Dim page As String = Helpers.Page()
         Assert.Equal(2, (page.Length - page.Replace("WAGE SLIP", "").Length) \ 9)
         ' Net pay adds the over-4 extra days less their ESI: 14052 + 1038 - 7.785.
         Assert.Contains("ESS No  :   E1", page)
         Assert.Contains("Actual Wages Paid : Rs. 15082", page)
+        Assert.Contains("<tr> <td align=left>Ser.Wtg </td><td align=right>600</td>", page)
         f.Close()
     End Sub
 
@@ -182,15 +198,20 @@ Public Class SalaryTests
     <Fact>
     Public Sub TdsListAndExcelListSalariesFrom21000()
         Dim f As AttForm = JuneSheet()
+        Admin(TestDatabase, "update AttnSal set wDays = 29.5 where EssNo = 'E4'")
         f.butTDSList.PerformClick()
-        Assert.Equal({"E4", "Total"}, {CStr(f.MSF.Rows(0).Cells(0).Value), CStr(f.MSF.Rows(1).Cells(2).Value)})
+        ' The totals keep the half day.
+        Assert.Equal({"E4", "Total", "29.5"}, {CStr(f.MSF.Rows(0).Cells(0).Value), CStr(f.MSF.Rows(1).Cells(2).Value), CStr(f.MSF.Rows(1).Cells(3).Value)})
         Assert.Equal({"WOAmt", "2000", "Salary", "28200"}, {15, 28}.SelectMany(Function(c) {f.MSF.Columns(c).HeaderText, CStr(f.MSF.Rows(0).Cells(c).Value)}).ToArray())
         Dim book As String = AppDomain.CurrentDomain.BaseDirectory + "eagleExcelSheet.xlsx"
         IO.File.Delete(book)
         f.butTDSExcel.PerformClick()
         Dim cells = MiniExcel.Query(book).Cast(Of IDictionary(Of String, Object)).ToList()
-        Assert.Equal({"ESS No", "Salary"}, {cells(0)("A"), cells(0)("AC")})
-        Assert.Equal({"E4", "28200"}, {CStr(cells(1)("A")), CStr(cells(1)("AC"))})
+        ' The title and the month stay above the headers.
+        Assert.Equal({"Bonus STATEMENT ", "Month  06/2024"}, {cells(0)("A"), cells(1)("A")})
+        Assert.Equal({"ESS No", "Salary"}, {cells(2)("A"), cells(2)("AC")})
+        Assert.Equal({"E4", "28200"}, {CStr(cells(3)("A")), CStr(cells(3)("AC"))})
+        Assert.Equal({"Total", "29.5"}, {CStr(cells(4)("C")), CStr(cells(4)("D"))})
         f.Close()
     End Sub
 
