@@ -181,6 +181,8 @@ Partial Public Class AttForm
 
         MsfInit()
         MsfInit1()
+        ' The grid now holds salary rows, which Save Attn must not write back as attendance.
+        butSaveAttn.Enabled = False
         I = 0
         If Conn.State = ConnectionState.Open Then Conn.Close()
         Conn.Open()

@@ -8,6 +8,8 @@ Partial Public Class AttForm
         Dim TDS As SqlClient.SqlCommand, aa As Double, r As SqlClient.SqlDataReader
         MsfInit()
         MsfInit1()
+        ' The grid now holds salary rows, which Save Attn must not write back as attendance.
+        butSaveAttn.Enabled = False
         ' The fill loop adds a row after each record, so one spare row always trails the data, and
         ' the totals go into it.
         MSF.RowCount = 2

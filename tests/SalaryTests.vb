@@ -130,6 +130,7 @@ Public Class SalaryTests
     <Fact>
     Public Sub DisplaySalShowsEachAmountUnderItsHeader()
         Dim f As AttForm = JuneSheet()
+        f.butDisDetails.PerformClick()
         f.butUnitDis.PerformClick()
         Dim r As DataGridViewRow = Row(f.MSF, "E1")
         Dim shown = Function(h As String) CStr(r.Cells(f.MSF.Columns.Cast(Of DataGridViewColumn).Last(Function(c) c.HeaderText = h).Index).Value)
@@ -138,6 +139,9 @@ Public Class SalaryTests
         ' E1 and E4, one row added for each, and the totals below them.
         Assert.Equal(7, f.MSF.RowCount)
         Assert.Equal({"Total", "38000"}, {CStr(f.MSF.Rows(3).Cells(2).Value), CStr(f.MSF.Rows(3).Cells(11).Value)})
+        ' Save Attn does not write the salary rows back as the month's attendance.
+        f.butSaveAttn.PerformClick()
+        Assert.Equal({New Object() {"E1", "U1", 1D}, New Object() {"E4", "U1", 0D}}, Rows("select EssNo, Unit, NFHDays from AttnSal order by EssNo").ToArray())
         f.Close()
     End Sub
 
@@ -199,6 +203,7 @@ Public Class SalaryTests
     Public Sub TdsListAndExcelListSalariesFrom21000()
         Dim f As AttForm = JuneSheet()
         Admin(TestDatabase, "update AttnSal set wDays = 29.5 where EssNo = 'E4'")
+        f.butDisDetails.PerformClick()
         f.butTDSList.PerformClick()
         ' The totals keep the half day.
         Assert.Equal({"E4", "Total", "29.5"}, {CStr(f.MSF.Rows(0).Cells(0).Value), CStr(f.MSF.Rows(1).Cells(2).Value), CStr(f.MSF.Rows(1).Cells(3).Value)})
@@ -212,6 +217,9 @@ Public Class SalaryTests
         Assert.Equal({"ESS No", "Salary"}, {cells(2)("A"), cells(2)("AC")})
         Assert.Equal({"E4", "28200"}, {CStr(cells(3)("A")), CStr(cells(3)("AC"))})
         Assert.Equal({"Total", "29.5"}, {CStr(cells(4)("C")), CStr(cells(4)("D"))})
+        ' Save Attn does not write the list back as the unit's attendance.
+        f.butSaveAttn.PerformClick()
+        Assert.Equal({New Object() {"E1", "U1"}, New Object() {"E4", "U1"}}, Rows("select EssNo, Unit from AttnSal order by EssNo").ToArray())
         f.Close()
     End Sub
 
