@@ -181,6 +181,8 @@ Partial Public Class AttForm
 
         MsfInit()
         MsfInit1()
+        ' The grid now holds salary rows, which Save Attn must not write back as attendance.
+        butSaveAttn.Enabled = False
         I = 0
         If Conn.State = ConnectionState.Open Then Conn.Close()
         Conn.Open()
@@ -240,7 +242,7 @@ Partial Public Class AttForm
             MSF.Rows(I).Cells(28).Value = forCur(DR1p("FinalSal")) & ""
 
             I = I + 1
-            MSF.Rows.Add(I + 2)
+            MSF.Rows.Add(1)
         End While
 
         '----------------------------total--------------------------
@@ -277,6 +279,7 @@ Partial Public Class AttForm
         Cmd = New SqlCommand(StrSql, Conn)
         Cmd.Parameters.AddWithValue("@custNo", Combo1.Text)
         Dr = Cmd.ExecuteReader()
+        AddVar = ""
 
         If Dr.Read Then
             ' The address is built from Add1 to pin, joined by single spaces. cName is not
