@@ -244,8 +244,9 @@ Public Class ESIPeriodwiseForm
             Cmd11.Parameters.AddWithValue("@EssNo", DR.Item("EssNo"))
             Cmd11.Parameters.AddWithValue("@Unit", UnitVar)
             Cmd11.Parameters.AddWithValue("@FromMonth", DateFormat(cmDate.Value))
-            ' Both bounds are inclusive, with the upper bound at cmDate.AddMonths(6).
-            Cmd11.Parameters.AddWithValue("@ToMonth", DateFormat(cmDate.Value.AddMonths(6)))
+            ' Both bounds are inclusive, with the upper bound at cmDate.AddMonths(5), the sixth
+            ' month shown.
+            Cmd11.Parameters.AddWithValue("@ToMonth", DateFormat(cmDate.Value.AddMonths(5)))
             DR11 = Cmd11.ExecuteReader()
             If DR11.Read Then
                 ' Only employees with more than zero days in the range get a row. A NULL sum
@@ -400,7 +401,7 @@ Public Class ESIPeriodwiseForm
             Cmd11.Parameters.AddWithValue("@EssNo", DR.Item("EssNo"))
             Cmd11.Parameters.AddWithValue("@Unit", DR.Item("Unit"))
             Cmd11.Parameters.AddWithValue("@FromMonth", DateFormat(cmDate.Value))
-            Cmd11.Parameters.AddWithValue("@ToMonth", DateFormat(cmDate.Value.AddMonths(6)))
+            Cmd11.Parameters.AddWithValue("@ToMonth", DateFormat(cmDate.Value.AddMonths(5)))
             DR11 = Cmd11.ExecuteReader()
             If DR11.Read Then
                 If IIf(IsDBNull(DR11.Item(0)), 0, DR11.Item(0)) > 0 Then
