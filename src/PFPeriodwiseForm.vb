@@ -217,11 +217,10 @@ Public Class PFPeriodwiseForm
             " and aMonth <= @ToMonth)", Conn02)
             cmd2.Parameters.AddWithValue("@essno", DR1("EssNo"))
             cmd2.Parameters.AddWithValue("@Unit", UnitVar)
-            ' The picker shows only the year, yet the window starts at cmDate's full value, which
-            ' Load sets to the first of last month. It ends twelve months later, and both ends are
-            ' inclusive.
-            cmd2.Parameters.AddWithValue("@FromMonth", DateFormat(cmDate.Value))
-            cmd2.Parameters.AddWithValue("@ToMonth", DateFormat(cmDate.Value.AddMonths(12)))
+            ' The picker shows only the year, so the window is the months shown: March of that
+            ' year to February of the next, both ends inclusive.
+            cmd2.Parameters.AddWithValue("@FromMonth", DateFormat(New Date(cmDate.Value.Year, 3, 1)))
+            cmd2.Parameters.AddWithValue("@ToMonth", DateFormat(New Date(cmDate.Value.Year + 1, 2, 1)))
 
             dr2 = cmd2.ExecuteReader
 
@@ -377,8 +376,8 @@ Public Class PFPeriodwiseForm
             " and aMonth <= @ToMonth)", Conn02)
             cmd2.Parameters.AddWithValue("@essno", DR1("EssNo"))
             cmd2.Parameters.AddWithValue("@Unit", DR1("Unit"))
-            cmd2.Parameters.AddWithValue("@FromMonth", DateFormat(cmDate.Value))
-            cmd2.Parameters.AddWithValue("@ToMonth", DateFormat(cmDate.Value.AddMonths(12)))
+            cmd2.Parameters.AddWithValue("@FromMonth", DateFormat(New Date(cmDate.Value.Year, 3, 1)))
+            cmd2.Parameters.AddWithValue("@ToMonth", DateFormat(New Date(cmDate.Value.Year + 1, 2, 1)))
 
             dr2 = cmd2.ExecuteReader
 
