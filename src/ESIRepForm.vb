@@ -194,7 +194,8 @@ Public Class ESIRepForm
             MSF.Rows(I).Cells(9).Value = DR1("Unit").ToString()
             'Amt UnCover
             'totale,washingallowance,washingwage1,adotamt
-            MSF.Rows(I).Cells(11).Value = Math.Round(DR1("TotalE"), 0)
+            ' Column 8 is the raw totale; by name, TotalE would find the adjusted alias first.
+            MSF.Rows(I).Cells(11).Value = Math.Round(DR1(8), 0)
             MSF.Rows(I).Cells(12).Value = Math.Round(DR1("washingallowance"), 0)
             MSF.Rows(I).Cells(13).Value = Math.Round(DR1("washingwage1"), 0)
             MSF.Rows(I).Cells(14).Value = Math.Round(DR1("adotamt"), 0)
@@ -251,7 +252,7 @@ Public Class ESIRepForm
             MSF.Rows(I).Cells(9).Value = DR1("Unit").ToString()
             'Amt UnCover
             'totale,washingallowance,washingwage1,adotamt
-            MSF.Rows(I).Cells(11).Value = Math.Round(DR1("TotalE"), 0)
+            MSF.Rows(I).Cells(11).Value = Math.Round(DR1(8), 0)
             MSF.Rows(I).Cells(12).Value = Math.Round(DR1("washingallowance"), 0)
             MSF.Rows(I).Cells(13).Value = Math.Round(DR1("washingwage1"), 0)
             MSF.Rows(I).Cells(14).Value = Math.Round(DR1("adotamt"), 0)
