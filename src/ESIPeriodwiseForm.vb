@@ -574,8 +574,16 @@ Public Class ESIPeriodwiseForm
         PrintDocument1.DefaultPageSettings.Landscape = False
     End Sub
 
+    Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
+        ' Every print or preview starts at the first row and stops before the grid's last row, as
+        ' ButtonPrint does.
+        n1Var = 0
+        n2Var = 1
+        rnoVar = MSF.RowCount - 1
+    End Sub
+
     ''' <summary>
-    ''' Draws rows 0 to rnoVar on one page, using whatever rnoVar the last print or Excel run left.
+    ''' Draws up to 45 rows from row n1Var on each page, until the row before rnoVar.
     ''' </summary>
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Dim f As New Font("Verdana", 10)
@@ -617,7 +625,7 @@ Public Class ESIPeriodwiseForm
         e.Graphics.DrawString("PTAmt", f, Brushes.Black, 450, yPos)
         e.Graphics.DrawLine(Pens.Gray, 20, yPos + 15, 1000, yPos + 15)
 
-        For I = 0 To rnoVar
+        For I = n1Var To rnoVar - 1
             yPos = yPos + 20
             e.Graphics.DrawString(MSF.Rows(I).Cells(0).Value, f, Brushes.Black, 20, yPos)
 
@@ -628,11 +636,12 @@ Public Class ESIPeriodwiseForm
 
             e.Graphics.DrawString(MSF.Rows(I).Cells(4).Value, f, Brushes.Black, 400, yPos)
             e.Graphics.DrawString(MSF.Rows(I).Cells(5).Value, f, Brushes.Black, 450, yPos)
+            n1Var = n1Var + 1
+            If n1Var Mod 45 = 0 Then Exit For
         Next I
         e.Graphics.DrawLine(Pens.Gray, 20, yPos, 1000, yPos)
-        ' HasMorePages starts false and becomes true only when n1Var reaches a multiple of 45.
-        ' n2Var is reused here for that remainder.
-        n1Var = n1Var + 1
+        ' HasMorePages starts false and becomes true only when the page ended on a multiple of 45
+        ' rows before the last. n2Var is reused here for that remainder.
         If n1Var = rnoVar Then
             e.HasMorePages = False
         Else

@@ -334,6 +334,13 @@ Public Class ESIRepForm
         PrintDocument1.DefaultPageSettings.PaperSize = PSize
         PrintDocument1.DefaultPageSettings.Landscape = False
     End Sub
+    Private Sub PrintDocument1_BeginPrint(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
+        ' Every print or preview starts at the first row and stops before the grid's last row, as
+        ' ButtonPrint does.
+        n1Var = 0
+        n2Var = 1
+        rnoVar = MSF.RowCount - 1
+    End Sub
     Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Dim f As Font = New Font("Verdana", 10)
         Dim x, y As Integer
@@ -368,7 +375,8 @@ Public Class ESIRepForm
         e.Graphics.DrawString("Comp", f, Brushes.Black, 500, y)
         e.Graphics.DrawString("Total", f, Brushes.Black, 550, y)
         e.Graphics.DrawLine(Pens.Gray, 20, y + 15, 1000, y + 15)
-        For I = 0 To rnoVar
+        ' A page holds 45 rows; the next page goes on from row n1Var.
+        For I = n1Var To rnoVar - 1
             y = y + 20
             e.Graphics.DrawString(MSF.Rows(I).Cells(0).Value, f, Brushes.Black, 20, y)
             e.Graphics.DrawString(MSF.Rows(I).Cells(1).Value, f, Brushes.Black, 120, y)
@@ -378,11 +386,12 @@ Public Class ESIRepForm
             e.Graphics.DrawString(MSF.Rows(I).Cells(5).Value, f, Brushes.Black, 450, y)
             e.Graphics.DrawString(MSF.Rows(I).Cells(6).Value, f, Brushes.Black, 500, y)
             e.Graphics.DrawString(MSF.Rows(I).Cells(7).Value, f, Brushes.Black, 550, y)
+            n1Var = n1Var + 1
+            If n1Var Mod 45 = 0 Then Exit For
         Next
 
         e.Graphics.DrawLine(Pens.Gray, 20, y, 1000, y)
 
-        n1Var = n1Var + 1
         If n1Var = rnoVar Then
             e.HasMorePages = False
             Exit Sub

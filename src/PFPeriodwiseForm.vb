@@ -547,9 +547,17 @@ Public Class PFPeriodwiseForm
         PrintDocument1.DefaultPageSettings.Landscape = False
     End Sub
 
+    Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
+        ' Every print or preview starts at the first row and stops before the grid's last row, as
+        ' ButtonPrint does.
+        n1Var = 0
+        n2Var = 1
+        rnoVar = MSF.RowCount - 1
+    End Sub
+
     ''' <summary>
-    ''' Uses the rnoVar set by the last ButtonPrint or ButExcel click; rows 0 to rnoVar are drawn 20
-    ''' units apart.
+    ''' Draws up to 45 rows from row n1Var on each page, 20 units apart, until the row before
+    ''' rnoVar.
     ''' </summary>
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Dim lpart As New Font("Verdana", 10)
@@ -599,7 +607,7 @@ Public Class PFPeriodwiseForm
 
         e.Graphics.DrawLine(Pens.Gray, 20, TopMargin + 15, 1000, TopMargin + 15)
 
-        For I = 0 To rnoVar
+        For I = n1Var To rnoVar - 1
             TopMargin = TopMargin + 20
             e.Graphics.DrawString(MSF.Rows(I).Cells(0).Value, lpart, Brushes.Black, 20, TopMargin)
             e.Graphics.DrawString(MSF.Rows(I).Cells(1).Value, lpart, Brushes.Black, 120, TopMargin)
@@ -607,12 +615,11 @@ Public Class PFPeriodwiseForm
             e.Graphics.DrawString(MSF.Rows(I).Cells(3).Value, lpart, Brushes.Black, 350, TopMargin)
             e.Graphics.DrawString(MSF.Rows(I).Cells(4).Value, lpart, Brushes.Black, 400, TopMargin)
             e.Graphics.DrawString(MSF.Rows(I).Cells(5).Value, lpart, Brushes.Black, 450, TopMargin)
-
+            n1Var = n1Var + 1
+            If n1Var Mod 45 = 0 Then Exit For
         Next
 
         e.Graphics.DrawLine(Pens.Gray, 20, TopMargin, 1000, TopMargin)
-
-        n1Var = n1Var + 1
 
         If n1Var = rnoVar Then
             e.HasMorePages = False
