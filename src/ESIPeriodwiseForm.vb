@@ -687,14 +687,14 @@ Public Class ESIPeriodwiseForm
         xlsSheet01.Range("A1").Value = "ESI Period STATEMENT "
         xlsSheet01.Range("A2").Value = "Month  " & CStr(Format(cmDate.Value, "MM/yyyy"))
 
-        xlsSheet01.Range("A1").Value = "ESI No"
-        xlsSheet01.Range("B1").Value = "Unit"
-        xlsSheet01.Range("C1").Value = "Name"
+        xlsSheet01.Range("A3").Value = "ESI No"
+        xlsSheet01.Range("B3").Value = "Unit"
+        xlsSheet01.Range("C3").Value = "Name"
 
         For I = 0 To 16
             If I Mod 3 = 0 Then
                 ' Chr(68 + I) gives D, G, J, M, P and S, the first column of each month triple.
-                StrVar = Chr(I + 68) & "1"
+                StrVar = Chr(I + 68) & "3"
                 xlsSheet01.Range(StrVar).Value = MSF.Columns(3 + I).HeaderText
             End If
         Next
@@ -702,8 +702,9 @@ Public Class ESIPeriodwiseForm
 
             For K = 0 To 20
                 ' Chr(65 + K) gives columns A to U for grid columns 0 to 20, and data starts on
-                ' sheet row 2. Single-letter addressing only reaches column Z.
-                StrVar = Chr(K + 65) & CStr(n1Var + 2)
+                ' sheet row 4, below the title, the month and the headers. Single-letter
+                ' addressing only reaches column Z.
+                StrVar = Chr(K + 65) & CStr(n1Var + 4)
                 xlsSheet01.Range(StrVar).Value = MSF.Rows(n1Var).Cells(K).Value
             Next K
             n1Var = n1Var + 1

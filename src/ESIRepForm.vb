@@ -425,14 +425,15 @@ Public Class ESIRepForm
         For I = 0 To 14
             ' Chr(I + 65) maps grid columns 0 to 14 onto letters A to O. This mapping only gives
             ' valid cell names up to 26 columns, A to Z.
-            StrVar = Chr(I + 65) & "" & "1"
+            StrVar = Chr(I + 65) & "" & "3"
             objSheet.Range(StrVar).Value = MSF.Columns(I).HeaderText
         Next
 
         While (n1Var < rnoVar)
             For K = 0 To 14
-                ' Grid row n goes to sheet row n + 2, below the header row in row 1.
-                StrVar = Chr(K + 65) & "" & n1Var + 2
+                ' Grid row n goes to sheet row n + 4, below the title, the month and the header row
+                ' in row 3.
+                StrVar = Chr(K + 65) & "" & n1Var + 4
                 objSheet.Range(StrVar).Value = MSF.Rows(n1Var).Cells(K).Value
             Next
             n1Var = n1Var + 1

@@ -658,17 +658,17 @@ Public Class PFPeriodwiseForm
         objSheet.Range("A1").Value = "PF Period STATEMENT "
         objSheet.Range("A2").Value = "Month  " & Format(cmDate.Value, "MM/yyyy")
 
-        objSheet.Range("A1").Value = "PF No"
-        objSheet.Range("B1").Value = "Unit"
-        objSheet.Range("C1").Value = "Name"
+        objSheet.Range("A3").Value = "PF No"
+        objSheet.Range("B3").Value = "Unit"
+        objSheet.Range("C3").Value = "Name"
 
         For I = 3 To 48
             If I Mod 3 = 0 Then
                 If I > 25 Then
                     StrVar = "A"
-                    StrVar = StrVar & Chr((I Mod 26) + 65) & "1"
+                    StrVar = StrVar & Chr((I Mod 26) + 65) & "3"
                 Else
-                    StrVar = Chr(I + 65) & "1"
+                    StrVar = Chr(I + 65) & "3"
                 End If
                 objSheet.Range(StrVar).Value = MSF.Columns(I).HeaderText
             End If
@@ -681,10 +681,11 @@ Public Class PFPeriodwiseForm
                 ' K = 48 gives AW. The scheme reaches no further than AZ (K = 51).
                 If K > 25 Then
                     StrVar = "A"
-                    StrVar = StrVar & Chr((K Mod 26) + 65) & (n1Var + 2)
+                    StrVar = StrVar & Chr((K Mod 26) + 65) & (n1Var + 4)
                 Else
-                    ' Row 1 holds the headers, so grid row 0 goes to sheet row 2.
-                    StrVar = Chr(K + 65) & (n1Var + 2)
+                    ' Rows 1 and 2 hold the title and month, and row 3 the headers, so grid row 0
+                    ' goes to sheet row 4.
+                    StrVar = Chr(K + 65) & (n1Var + 4)
                 End If
                 objSheet.Range(StrVar).Value = MSF.Rows(n1Var).Cells(K).Value
             Next

@@ -152,14 +152,14 @@ Public Class TotalSalForm
         xlWorksheets.Range("A2").Value = "Month  " & Format(cmDate.Value, "MM/yyyy")
 
         For I = 0 To 3
-            StrVar = Chr(I + 65) & "1"
+            StrVar = Chr(I + 65) & "3"
             xlWorksheets.Range(StrVar).Value = MSF.Columns(I).HeaderText
         Next I
         Do While n1Var < rnoVar
             For K = 0 To 3
                 ' Grid column K maps to letter Chr(65 + K), 0 to A and 3 to D; grid row n goes to
-                ' sheet row n + 2.
-                StrVar = Chr(K + 65) & n1Var + 2
+                ' sheet row n + 4, below the title, the month and the headers.
+                StrVar = Chr(K + 65) & n1Var + 4
                 xlWorksheets.Range(StrVar).Value = MSF.Rows(n1Var).Cells(K).Value
             Next
             n1Var = n1Var + 1

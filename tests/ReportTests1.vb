@@ -115,8 +115,10 @@ Public Class ReportTests1
         Assert.Contains("<td  align=left>E2</td><td  align=left>Anil Das</td><td align=right>16</td><td align=right>5000</td><td  align=right>38</td>", Page())
         f.ButExcel.PerformClick()
         Dim s = Sheet("contosoExcelSheet.xlsx")
-        Assert.Equal("ESI1", s(1)("A"))
-        Assert.Equal(75.0, CDbl(s(1)("F")))
+        ' The title and month stay above the headers and rows.
+        Assert.Equal({"ESI STATEMENT ", "Month  03/2021", "ESI No"}, s.Take(3).Select(Function(r) CStr(r("A"))).ToArray())
+        Assert.Equal("ESI1", s(3)("A"))
+        Assert.Equal(75.0, CDbl(s(3)("F")))
         f.butDisAll.PerformClick()
         Assert.Equal({"E1", "E2", "E3", ""}, Grid(f).Take(4).Select(Function(r) r(1)).ToArray())
         f.Close()
@@ -128,6 +130,27 @@ Public Class ReportTests1
         Dim f = Opened(New ESIRepForm, "U1")
         f.butDisDetails.PerformClick()
         Assert.Equal({"10700", "82", "358", "440"}, Grid(f)(0).Skip(4).Take(4).ToArray())
+        ' Column 11 is the saved TotalE, before the washing amounts and overtime.
+        Assert.Equal({"10000", "200", "0", "1000"}, Grid(f)(0).Skip(11).Take(4).ToArray())
+        f.butDisAll.PerformClick()
+        Assert.Equal({"10000", "200", "0", "1000"}, Grid(f)(0).Skip(11).Take(4).ToArray())
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ESIDetailsPrintGoesOnToTheNextPageAfter45Rows()
+        Admin(TestDatabase, "insert into AttnSal(aMonth, EssNo, eName, Unit, wDays, salNo, TotalE, ESI, ESIComp) select '2021-03-01', 'X' || g, 'Extra ' || g, 'U1', 30, 1, 9000, 68, 293 from generate_series(10, 59) g")
+        Dim f = Opened(New ESIRepForm, "U1")
+        f.butDisDetails.PerformClick()
+        Dim pages As Integer
+        AddHandler f.PrintDocument1.PrintPage, Sub(s, e) pages += 1
+        f.PrintDocument1.PrintController = New Drawing.Printing.PreviewPrintController
+        ' 52 employees, a blank row and the totals: 45 rows on the first page, 9 on the second,
+        ' and a second print starts again from the first row.
+        f.PrintDocument1.Print()
+        Assert.Equal(2, pages)
+        f.PrintDocument1.Print()
+        Assert.Equal(4, pages)
         f.Close()
     End Sub
 

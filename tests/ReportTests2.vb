@@ -63,8 +63,10 @@ Public Class ReportTests2
         Assert.Contains("<td align=right>27152</td>", Page())
         f.ButExcel.PerformClick()
         Dim s = Sheet("PayrollExcelSheet.xlsx")
-        Assert.Equal("U1", Cell(s, "A2"))
-        Assert.Equal("27152", Cell(s, "C2"))
+        ' The title and month stay above the headers and the units.
+        Assert.Equal({"Unitwise Salary STATEMENT ", "Month  01/2020", "Unit", "Net Sal"}, {Cell(s, "A1"), Cell(s, "A2"), Cell(s, "A3"), Cell(s, "C3")})
+        Assert.Equal("U1", Cell(s, "A4"))
+        Assert.Equal("27152", Cell(s, "C4"))
         Main.Close()
     End Sub
 
@@ -105,7 +107,36 @@ Public Class ReportTests2
         Assert.Contains("<td align=left>ESI3</td><td  align=left>U2</td><td align=left>John Paul</td><td align=right>0</td>", Page())
         f.ButExcel.PerformClick()
         Dim s = Sheet("PayrollExcelSheet.xlsx")
-        Assert.Equal({"Jan", "ESI3", "8000"}, {Cell(s, "D1"), Cell(s, "A4"), Cell(s, "K4")})
+        Assert.Equal({"ESI Period STATEMENT ", "Month  01/2020", "ESI No"}, {Cell(s, "A1"), Cell(s, "A2"), Cell(s, "A3")})
+        Assert.Equal({"Jan", "ESI3", "8000"}, {Cell(s, "D3"), Cell(s, "A6"), Cell(s, "K6")})
+        ' Six months from September end with February: E3, who worked only in March, gets no row,
+        ' for one unit or all.
+        f.cmDate.Value = New Date(2019, 9, 1)
+        f.Combo1.Text = "U2"
+        f.butDisDetails.PerformClick()
+        Assert.Equal("", Grid(f.MSF)(0)(0))
+        f.butDisAll.PerformClick()
+        Assert.Equal({"ESI1", "ESI2", ""}, Grid(f.MSF).Take(3).Select(Function(r) r(0)).ToArray())
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub ESIPeriodwisePrintGoesOnToTheNextPageAfter45Rows()
+        Admin(TestDatabase, "insert into EmpMain (ESSNo, eName, Unit, PFNo, ESINo) select 'X' || g, 'Extra ' || g, 'U1', 'PFX' || g, 'ESIX' || g from generate_series(10, 59) g;" &
+            "insert into AttnSal (aMonth, EssNo, eName, Unit, salNo, wDays, TotalE, PF, ESI) select '2020-03-01', 'X' || g, 'Extra ' || g, 'U1', 1, 30, 9000, 1080, 68 from generate_series(10, 59) g")
+        Dim f = Open(Of ESIPeriodwiseForm)("ESI Periodwise")
+        f.Combo1.Text = "U1"
+        f.cmDate.Value = New Date(2020, 1, 1)
+        f.butDisDetails.PerformClick()
+        Dim pages As Integer
+        AddHandler f.PrintDocument1.PrintPage, Sub(s, e) pages += 1
+        f.PrintDocument1.PrintController = New Drawing.Printing.PreviewPrintController
+        ' 52 employees and the totals: 45 rows on the first page, 8 on the second, and a second
+        ' print starts again from the first row.
+        f.PrintDocument1.Print()
+        Assert.Equal(2, pages)
+        f.PrintDocument1.Print()
+        Assert.Equal(4, pages)
         Main.Close()
     End Sub
 
@@ -132,7 +163,34 @@ Public Class ReportTests2
         Assert.Contains("<td align=left>PF3</td><td  align=left>U2</td><td align=left>John Paul</td><td align=right>31</td><td align=right>8000</td><td align=right>960</td>", Page())
         f.ButExcel.PerformClick()
         Dim s = Sheet("eagleExcelSheet.xlsx")
-        Assert.Equal({"Mar", "PF3", "960", "82"}, {Cell(s, "D1"), Cell(s, "A4"), Cell(s, "F4"), Cell(s, "AT5")})
+        Assert.Equal({"PF Period STATEMENT ", "Month  01/2020", "PF No"}, {Cell(s, "A1"), Cell(s, "A2"), Cell(s, "A3")})
+        Assert.Equal({"Mar", "PF3", "960", "82"}, {Cell(s, "D3"), Cell(s, "A6"), Cell(s, "F6"), Cell(s, "AT7")})
+        ' A date later in the year still shows March to February, and those who worked then.
+        f.cmDate.Value = New Date(2020, 6, 1)
+        f.Combo1.Text = "U1"
+        f.butDisDetails.PerformClick()
+        Assert.Equal({"PF1", "U1", "Ram Kumar", "20"}, Grid(f.MSF)(0).Take(4).ToArray())
+        Assert.Equal({"PF2", "U1", "Sita Devi", "31"}, Grid(f.MSF)(1).Take(4).ToArray())
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub PFPeriodwisePrintGoesOnToTheNextPageAfter45Rows()
+        Admin(TestDatabase, "insert into EmpMain (ESSNo, eName, Unit, PFNo, ESINo) select 'X' || g, 'Extra ' || g, 'U1', 'PFX' || g, 'ESIX' || g from generate_series(10, 59) g;" &
+            "insert into AttnSal (aMonth, EssNo, eName, Unit, salNo, wDays, TotalE, PF, ESI) select '2020-03-01', 'X' || g, 'Extra ' || g, 'U1', 1, 30, 9000, 1080, 68 from generate_series(10, 59) g")
+        Dim f = Open(Of PFPeriodwiseForm)("PF Periodwise")
+        f.Combo1.Text = "U1"
+        f.cmDate.Value = New Date(2020, 3, 1)
+        f.butDisDetails.PerformClick()
+        Dim pages As Integer
+        AddHandler f.PrintDocument1.PrintPage, Sub(s, e) pages += 1
+        f.PrintDocument1.PrintController = New Drawing.Printing.PreviewPrintController
+        ' 52 employees and the totals: 45 rows on the first page, 8 on the second, and a second
+        ' print starts again from the first row.
+        f.PrintDocument1.Print()
+        Assert.Equal(2, pages)
+        f.PrintDocument1.Print()
+        Assert.Equal(4, pages)
         Main.Close()
     End Sub
 
