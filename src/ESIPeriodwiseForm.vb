@@ -244,8 +244,9 @@ Public Class ESIPeriodwiseForm
             Cmd11.Parameters.AddWithValue("@EssNo", DR.Item("EssNo"))
             Cmd11.Parameters.AddWithValue("@Unit", UnitVar)
             Cmd11.Parameters.AddWithValue("@FromMonth", DateFormat(cmDate.Value))
-            ' Both bounds are inclusive, with the upper bound at cmDate.AddMonths(6).
-            Cmd11.Parameters.AddWithValue("@ToMonth", DateFormat(cmDate.Value.AddMonths(6)))
+            ' Both bounds are inclusive, with the upper bound at cmDate.AddMonths(5), the sixth
+            ' month shown.
+            Cmd11.Parameters.AddWithValue("@ToMonth", DateFormat(cmDate.Value.AddMonths(5)))
             DR11 = Cmd11.ExecuteReader()
             If DR11.Read Then
                 ' Only employees with more than zero days in the range get a row. A NULL sum
@@ -400,7 +401,7 @@ Public Class ESIPeriodwiseForm
             Cmd11.Parameters.AddWithValue("@EssNo", DR.Item("EssNo"))
             Cmd11.Parameters.AddWithValue("@Unit", DR.Item("Unit"))
             Cmd11.Parameters.AddWithValue("@FromMonth", DateFormat(cmDate.Value))
-            Cmd11.Parameters.AddWithValue("@ToMonth", DateFormat(cmDate.Value.AddMonths(6)))
+            Cmd11.Parameters.AddWithValue("@ToMonth", DateFormat(cmDate.Value.AddMonths(5)))
             DR11 = Cmd11.ExecuteReader()
             If DR11.Read Then
                 If IIf(IsDBNull(DR11.Item(0)), 0, DR11.Item(0)) > 0 Then
@@ -573,8 +574,16 @@ Public Class ESIPeriodwiseForm
         PrintDocument1.DefaultPageSettings.Landscape = False
     End Sub
 
+    Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
+        ' Every print or preview starts at the first row and stops before the grid's last row, as
+        ' ButtonPrint does.
+        n1Var = 0
+        n2Var = 1
+        rnoVar = MSF.RowCount - 1
+    End Sub
+
     ''' <summary>
-    ''' Draws rows 0 to rnoVar on one page, using whatever rnoVar the last print or Excel run left.
+    ''' Draws up to 45 rows from row n1Var on each page, until the row before rnoVar.
     ''' </summary>
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Dim f As New Font("Verdana", 10)
@@ -616,7 +625,7 @@ Public Class ESIPeriodwiseForm
         e.Graphics.DrawString("PTAmt", f, Brushes.Black, 450, yPos)
         e.Graphics.DrawLine(Pens.Gray, 20, yPos + 15, 1000, yPos + 15)
 
-        For I = 0 To rnoVar
+        For I = n1Var To rnoVar - 1
             yPos = yPos + 20
             e.Graphics.DrawString(MSF.Rows(I).Cells(0).Value, f, Brushes.Black, 20, yPos)
 
@@ -627,11 +636,12 @@ Public Class ESIPeriodwiseForm
 
             e.Graphics.DrawString(MSF.Rows(I).Cells(4).Value, f, Brushes.Black, 400, yPos)
             e.Graphics.DrawString(MSF.Rows(I).Cells(5).Value, f, Brushes.Black, 450, yPos)
+            n1Var = n1Var + 1
+            If n1Var Mod 45 = 0 Then Exit For
         Next I
         e.Graphics.DrawLine(Pens.Gray, 20, yPos, 1000, yPos)
-        ' HasMorePages starts false and becomes true only when n1Var reaches a multiple of 45.
-        ' n2Var is reused here for that remainder.
-        n1Var = n1Var + 1
+        ' HasMorePages starts false and becomes true only when the page ended on a multiple of 45
+        ' rows before the last. n2Var is reused here for that remainder.
         If n1Var = rnoVar Then
             e.HasMorePages = False
         Else
@@ -677,14 +687,14 @@ Public Class ESIPeriodwiseForm
         xlsSheet01.Range("A1").Value = "ESI Period STATEMENT "
         xlsSheet01.Range("A2").Value = "Month  " & CStr(Format(cmDate.Value, "MM/yyyy"))
 
-        xlsSheet01.Range("A1").Value = "ESI No"
-        xlsSheet01.Range("B1").Value = "Unit"
-        xlsSheet01.Range("C1").Value = "Name"
+        xlsSheet01.Range("A3").Value = "ESI No"
+        xlsSheet01.Range("B3").Value = "Unit"
+        xlsSheet01.Range("C3").Value = "Name"
 
         For I = 0 To 16
             If I Mod 3 = 0 Then
                 ' Chr(68 + I) gives D, G, J, M, P and S, the first column of each month triple.
-                StrVar = Chr(I + 68) & "1"
+                StrVar = Chr(I + 68) & "3"
                 xlsSheet01.Range(StrVar).Value = MSF.Columns(3 + I).HeaderText
             End If
         Next
@@ -692,8 +702,9 @@ Public Class ESIPeriodwiseForm
 
             For K = 0 To 20
                 ' Chr(65 + K) gives columns A to U for grid columns 0 to 20, and data starts on
-                ' sheet row 2. Single-letter addressing only reaches column Z.
-                StrVar = Chr(K + 65) & CStr(n1Var + 2)
+                ' sheet row 4, below the title, the month and the headers. Single-letter
+                ' addressing only reaches column Z.
+                StrVar = Chr(K + 65) & CStr(n1Var + 4)
                 xlsSheet01.Range(StrVar).Value = MSF.Rows(n1Var).Cells(K).Value
             Next K
             n1Var = n1Var + 1

@@ -194,7 +194,8 @@ Public Class ESIRepForm
             MSF.Rows(I).Cells(9).Value = DR1("Unit").ToString()
             'Amt UnCover
             'totale,washingallowance,washingwage1,adotamt
-            MSF.Rows(I).Cells(11).Value = Math.Round(DR1("TotalE"), 0)
+            ' Column 8 is the raw totale; by name, TotalE would find the adjusted alias first.
+            MSF.Rows(I).Cells(11).Value = Math.Round(DR1(8), 0)
             MSF.Rows(I).Cells(12).Value = Math.Round(DR1("washingallowance"), 0)
             MSF.Rows(I).Cells(13).Value = Math.Round(DR1("washingwage1"), 0)
             MSF.Rows(I).Cells(14).Value = Math.Round(DR1("adotamt"), 0)
@@ -251,7 +252,7 @@ Public Class ESIRepForm
             MSF.Rows(I).Cells(9).Value = DR1("Unit").ToString()
             'Amt UnCover
             'totale,washingallowance,washingwage1,adotamt
-            MSF.Rows(I).Cells(11).Value = Math.Round(DR1("TotalE"), 0)
+            MSF.Rows(I).Cells(11).Value = Math.Round(DR1(8), 0)
             MSF.Rows(I).Cells(12).Value = Math.Round(DR1("washingallowance"), 0)
             MSF.Rows(I).Cells(13).Value = Math.Round(DR1("washingwage1"), 0)
             MSF.Rows(I).Cells(14).Value = Math.Round(DR1("adotamt"), 0)
@@ -333,6 +334,13 @@ Public Class ESIRepForm
         PrintDocument1.DefaultPageSettings.PaperSize = PSize
         PrintDocument1.DefaultPageSettings.Landscape = False
     End Sub
+    Private Sub PrintDocument1_BeginPrint(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
+        ' Every print or preview starts at the first row and stops before the grid's last row, as
+        ' ButtonPrint does.
+        n1Var = 0
+        n2Var = 1
+        rnoVar = MSF.RowCount - 1
+    End Sub
     Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Dim f As Font = New Font("Verdana", 10)
         Dim x, y As Integer
@@ -367,7 +375,8 @@ Public Class ESIRepForm
         e.Graphics.DrawString("Comp", f, Brushes.Black, 500, y)
         e.Graphics.DrawString("Total", f, Brushes.Black, 550, y)
         e.Graphics.DrawLine(Pens.Gray, 20, y + 15, 1000, y + 15)
-        For I = 0 To rnoVar
+        ' A page holds 45 rows; the next page goes on from row n1Var.
+        For I = n1Var To rnoVar - 1
             y = y + 20
             e.Graphics.DrawString(MSF.Rows(I).Cells(0).Value, f, Brushes.Black, 20, y)
             e.Graphics.DrawString(MSF.Rows(I).Cells(1).Value, f, Brushes.Black, 120, y)
@@ -377,11 +386,12 @@ Public Class ESIRepForm
             e.Graphics.DrawString(MSF.Rows(I).Cells(5).Value, f, Brushes.Black, 450, y)
             e.Graphics.DrawString(MSF.Rows(I).Cells(6).Value, f, Brushes.Black, 500, y)
             e.Graphics.DrawString(MSF.Rows(I).Cells(7).Value, f, Brushes.Black, 550, y)
+            n1Var = n1Var + 1
+            If n1Var Mod 45 = 0 Then Exit For
         Next
 
         e.Graphics.DrawLine(Pens.Gray, 20, y, 1000, y)
 
-        n1Var = n1Var + 1
         If n1Var = rnoVar Then
             e.HasMorePages = False
             Exit Sub
@@ -415,14 +425,15 @@ Public Class ESIRepForm
         For I = 0 To 14
             ' Chr(I + 65) maps grid columns 0 to 14 onto letters A to O. This mapping only gives
             ' valid cell names up to 26 columns, A to Z.
-            StrVar = Chr(I + 65) & "" & "1"
+            StrVar = Chr(I + 65) & "" & "3"
             objSheet.Range(StrVar).Value = MSF.Columns(I).HeaderText
         Next
 
         While (n1Var < rnoVar)
             For K = 0 To 14
-                ' Grid row n goes to sheet row n + 2, below the header row in row 1.
-                StrVar = Chr(K + 65) & "" & n1Var + 2
+                ' Grid row n goes to sheet row n + 4, below the title, the month and the header row
+                ' in row 3.
+                StrVar = Chr(K + 65) & "" & n1Var + 4
                 objSheet.Range(StrVar).Value = MSF.Rows(n1Var).Cells(K).Value
             Next
             n1Var = n1Var + 1

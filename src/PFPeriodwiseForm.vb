@@ -217,11 +217,10 @@ Public Class PFPeriodwiseForm
             " and aMonth <= @ToMonth)", Conn02)
             cmd2.Parameters.AddWithValue("@essno", DR1("EssNo"))
             cmd2.Parameters.AddWithValue("@Unit", UnitVar)
-            ' The picker shows only the year, yet the window starts at cmDate's full value, which
-            ' Load sets to the first of last month. It ends twelve months later, and both ends are
-            ' inclusive.
-            cmd2.Parameters.AddWithValue("@FromMonth", DateFormat(cmDate.Value))
-            cmd2.Parameters.AddWithValue("@ToMonth", DateFormat(cmDate.Value.AddMonths(12)))
+            ' The picker shows only the year, so the window is the months shown: March of that
+            ' year to February of the next, both ends inclusive.
+            cmd2.Parameters.AddWithValue("@FromMonth", DateFormat(New Date(cmDate.Value.Year, 3, 1)))
+            cmd2.Parameters.AddWithValue("@ToMonth", DateFormat(New Date(cmDate.Value.Year + 1, 2, 1)))
 
             dr2 = cmd2.ExecuteReader
 
@@ -377,8 +376,8 @@ Public Class PFPeriodwiseForm
             " and aMonth <= @ToMonth)", Conn02)
             cmd2.Parameters.AddWithValue("@essno", DR1("EssNo"))
             cmd2.Parameters.AddWithValue("@Unit", DR1("Unit"))
-            cmd2.Parameters.AddWithValue("@FromMonth", DateFormat(cmDate.Value))
-            cmd2.Parameters.AddWithValue("@ToMonth", DateFormat(cmDate.Value.AddMonths(12)))
+            cmd2.Parameters.AddWithValue("@FromMonth", DateFormat(New Date(cmDate.Value.Year, 3, 1)))
+            cmd2.Parameters.AddWithValue("@ToMonth", DateFormat(New Date(cmDate.Value.Year + 1, 2, 1)))
 
             dr2 = cmd2.ExecuteReader
 
@@ -548,9 +547,17 @@ Public Class PFPeriodwiseForm
         PrintDocument1.DefaultPageSettings.Landscape = False
     End Sub
 
+    Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
+        ' Every print or preview starts at the first row and stops before the grid's last row, as
+        ' ButtonPrint does.
+        n1Var = 0
+        n2Var = 1
+        rnoVar = MSF.RowCount - 1
+    End Sub
+
     ''' <summary>
-    ''' Uses the rnoVar set by the last ButtonPrint or ButExcel click; rows 0 to rnoVar are drawn 20
-    ''' units apart.
+    ''' Draws up to 45 rows from row n1Var on each page, 20 units apart, until the row before
+    ''' rnoVar.
     ''' </summary>
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Dim lpart As New Font("Verdana", 10)
@@ -600,7 +607,7 @@ Public Class PFPeriodwiseForm
 
         e.Graphics.DrawLine(Pens.Gray, 20, TopMargin + 15, 1000, TopMargin + 15)
 
-        For I = 0 To rnoVar
+        For I = n1Var To rnoVar - 1
             TopMargin = TopMargin + 20
             e.Graphics.DrawString(MSF.Rows(I).Cells(0).Value, lpart, Brushes.Black, 20, TopMargin)
             e.Graphics.DrawString(MSF.Rows(I).Cells(1).Value, lpart, Brushes.Black, 120, TopMargin)
@@ -608,12 +615,11 @@ Public Class PFPeriodwiseForm
             e.Graphics.DrawString(MSF.Rows(I).Cells(3).Value, lpart, Brushes.Black, 350, TopMargin)
             e.Graphics.DrawString(MSF.Rows(I).Cells(4).Value, lpart, Brushes.Black, 400, TopMargin)
             e.Graphics.DrawString(MSF.Rows(I).Cells(5).Value, lpart, Brushes.Black, 450, TopMargin)
-
+            n1Var = n1Var + 1
+            If n1Var Mod 45 = 0 Then Exit For
         Next
 
         e.Graphics.DrawLine(Pens.Gray, 20, TopMargin, 1000, TopMargin)
-
-        n1Var = n1Var + 1
 
         If n1Var = rnoVar Then
             e.HasMorePages = False
@@ -652,17 +658,17 @@ Public Class PFPeriodwiseForm
         objSheet.Range("A1").Value = "PF Period STATEMENT "
         objSheet.Range("A2").Value = "Month  " & Format(cmDate.Value, "MM/yyyy")
 
-        objSheet.Range("A1").Value = "PF No"
-        objSheet.Range("B1").Value = "Unit"
-        objSheet.Range("C1").Value = "Name"
+        objSheet.Range("A3").Value = "PF No"
+        objSheet.Range("B3").Value = "Unit"
+        objSheet.Range("C3").Value = "Name"
 
         For I = 3 To 48
             If I Mod 3 = 0 Then
                 If I > 25 Then
                     StrVar = "A"
-                    StrVar = StrVar & Chr((I Mod 26) + 65) & "1"
+                    StrVar = StrVar & Chr((I Mod 26) + 65) & "3"
                 Else
-                    StrVar = Chr(I + 65) & "1"
+                    StrVar = Chr(I + 65) & "3"
                 End If
                 objSheet.Range(StrVar).Value = MSF.Columns(I).HeaderText
             End If
@@ -675,10 +681,11 @@ Public Class PFPeriodwiseForm
                 ' K = 48 gives AW. The scheme reaches no further than AZ (K = 51).
                 If K > 25 Then
                     StrVar = "A"
-                    StrVar = StrVar & Chr((K Mod 26) + 65) & (n1Var + 2)
+                    StrVar = StrVar & Chr((K Mod 26) + 65) & (n1Var + 4)
                 Else
-                    ' Row 1 holds the headers, so grid row 0 goes to sheet row 2.
-                    StrVar = Chr(K + 65) & (n1Var + 2)
+                    ' Rows 1 and 2 hold the title and month, and row 3 the headers, so grid row 0
+                    ' goes to sheet row 4.
+                    StrVar = Chr(K + 65) & (n1Var + 4)
                 End If
                 objSheet.Range(StrVar).Value = MSF.Rows(n1Var).Cells(K).Value
             Next
