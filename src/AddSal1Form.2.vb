@@ -104,7 +104,7 @@ Partial Public Class AddSal1Form
                 MSF.Rows(I).Cells(38).Value = reader.Item("TDS1")
 
                 I = I + 1
-                MSF.Rows.Add(I + 2)
+                MSF.Rows.Add()
             Else
 
                 MSF.Rows(I).Cells(0).Value = readEss(0).ToString
@@ -122,7 +122,7 @@ Partial Public Class AddSal1Form
                 MSF.Rows(I).Cells(8).Value = ""
 
                 I = I + 1
-                MSF.Rows.Add(I + 2)
+                MSF.Rows.Add()
             End If
             If Conn02.State = ConnectionState.Open Then Conn02.Close()
         End While

@@ -24,8 +24,7 @@ Partial Public Class AddSal1Form
                 If Conn.State = ConnectionState.Open Then Conn.Close()
                 Conn.Open()
                 ' Deleting first makes a re-save replace the employee's salNo 2 row rather than
-                ' add a second one. The delete keys on the combo's unit while the insert takes
-                ' column 2, so both must hold the same unit for the replace to match.
+                ' add a second one. The delete and the insert both take the combo's unit.
                 StrSql = "delete from AttnSal where essno=@essno and amonth=@amonth and unit=@unit and salNo=2"
                 Dim cmd2 As New SqlCommand(StrSql, Conn)
                 cmd2.Parameters.AddWithValue("@essno", "" & MSF.Rows(rNo).Cells(0).Value)
@@ -48,7 +47,7 @@ Partial Public Class AddSal1Form
                 cmd2.Parameters.AddWithValue("@amonth", DateFormat(cmDate.Value))
                 cmd2.Parameters.AddWithValue("@essno", "" & MSF.Rows(rNo).Cells(0).Value)
                 cmd2.Parameters.AddWithValue("@ename", "" & MSF.Rows(rNo).Cells(1).Value)
-                cmd2.Parameters.AddWithValue("@unit", "" & MSF.Rows(rNo).Cells(2).Value)
+                cmd2.Parameters.AddWithValue("@unit", If(unitVar, ""))
                 cmd2.Parameters.AddWithValue("@wdays", Val(MSF.Rows(rNo).Cells(3).Value))
                 cmd2.ExecuteNonQuery()
                 If Conn.State = ConnectionState.Open Then Conn.Close()
@@ -410,12 +409,12 @@ Partial Public Class AddSal1Form
 
         ' PF uses the prorated amounts, so it must come after the proration and before WAVar is
         ' cleared.
-        PFVar = System.Math.Round((BasicVar + daVdaVar + TravAlw1Var + ConvVar + WAVar) * PFempPerVar, 0)
-        PF1Var = System.Math.Round((BasicVar + daVdaVar + TravAlw1Var + ConvVar + WAVar) * PFcompPerVar, 0)
+        PFVar = System.Math.Round((BasicVar + daVdaVar + TravAlwVar + ConvVar + WAVar) * PFempPerVar, 0)
+        PF1Var = System.Math.Round((BasicVar + daVdaVar + TravAlwVar + ConvVar + WAVar) * PFcompPerVar, 0)
 
 
-        ' The eligibility sum leaves DA out, but the contribution base includes it.
-        If BasicVar + TotAWagesVar + HRAVar + ConvVar + LeaveWageVar + TravAlwVar <= 15000 Then
+        ' The eligibility sum is the same as the contribution base, DA included.
+        If BasicVar + daVdaVar + TotAWagesVar + HRAVar + ConvVar + LeaveWageVar + TravAlwVar <= 15000 Then
             tAmtVar = (BasicVar + daVdaVar + TotAWagesVar + HRAVar + ConvVar + LeaveWageVar + TravAlwVar) * ESIempPerVar
             ' Any fraction rounds up, so 92.5875 becomes 93 while an exact 90 stays 90.
             If tAmtVar - Int(tAmtVar) > 0 Then
@@ -449,7 +448,7 @@ Partial Public Class AddSal1Form
         ' TotalD is PF plus ESI plus PT plus TDS, and FinalSal is tVar minus TotalD.
         StrSql = "update AttnSal set basic=" & BasicVar & ",DaVda=" & daVdaVar & ", woAmt=" & TotAWagesVar & ",hra=" & HRAVar & ", conv=" & ConvVar & ",alw=" & AlwVar & ",leavewage=" & LeaveWageVar & ",washingwage=" & WashingWageVar & ", totalE=" & tVar & ",pf=" & PFVar & ",pfcomp=" & PF1Var & ",esi=" & ESIVar & ",esicomp=" & ESI1Var & ",pt=" & PTVar & ", TotalD=" & PFVar + ESIVar + PTVar + TDSVar & ", FinalSal=" & tVar - (PFVar + ESIVar + PTVar + TDSVar) & ",LBAmt=" & LBAmtVar & ",TravAlw=" & TravAlwVar & ",tdsAmt=" & TDSVar & ",washingallowance=" & WAVar & " where unit=@unit and essNo=@essNo and aMonth=@amonth " & " and SalNo=2"
         Dim cmd2 As New SqlCommand(StrSql, Conn)
-        cmd2.Parameters.AddWithValue("@unit", Combo1.Text)
+        cmd2.Parameters.AddWithValue("@unit", If(unitVar, ""))
         cmd2.Parameters.AddWithValue("@essNo", If(essNoVar, ""))
         cmd2.Parameters.AddWithValue("@amonth", DateFormat(cmDate.Value))
         cmd2.ExecuteNonQuery()

@@ -76,7 +76,7 @@ Partial Public Class AddSal1Form
             MSF.Rows(I).Cells(37).Value = DR1p("TravAlw1")
             MSF.Rows(I).Cells(38).Value = DR1p("TDS1")
             I = I + 1
-            MSF.Rows.Add(I + 2)
+            MSF.Rows.Add()
         End While
         'In last row write Total 
         'and also write total of every column

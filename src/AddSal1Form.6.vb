@@ -49,16 +49,17 @@ Partial Public Class AddSal1Form
         ' The OT amount adOtAmt is added to earnings. Its ESI share is added to ESI and to total
         ' deductions. For example, with adOtAmt 1000 and ESIempPerVar 0.01, esi1 and D1 each rise
         ' by 10.
-        StrSql = StrSql & "(b.WashingWage ) as MedAll1,+ b.washingallowance as WashingWage1, B.BonusPaidAmt as BonusPaidVar, (B.adAmt + B.adOtAmt) as adamt1,(B.adOtAmt+B.TotalE) as TotalE,B.Pf as pf1,(B.ESI + B.adOtAmt*ESIempPerVar) as esi1,B.PT as pt1,B.TDSAmt as TDS1,(B.TotalD + B.adOtAmt*ESIempPerVar) as D1,"
+        StrSql = StrSql & "(b.WashingWage ) as MedAll1,+ b.washingallowance as WashingWage1, B.BonusPaidAmt as BonusPaidVar, (B.adAmt + B.adOtAmt) as adamt1,(B.adOtAmt+B.TotalE) as TotalE,B.Pf as pf1,(B.ESI + B.adOtAmt*@esiEmp) as esi1,B.PT as pt1,B.TDSAmt as TDS1,(B.TotalD + B.adOtAmt*@esiEmp) as D1,"
         ' Overtime hours are counted as 4 per extra day. For example, ExwDays 2 plus ExOtwDays 0.5
         ' gives 10 hours. F1 adds adOtAmt and subtracts its ESI share, so in the example above it
         ' rises by 990.
-        StrSql = StrSql & "(B.FinalSal + B.adotAmt - (B.adOtAmt*ESIempPerVar)) as F1,((ExwDays+ExOtwDays) * 4) as OtHours,B.insAmt as InsAmt1,B.AdvanceAmt,B.FineAmt,b.LWFAmt,a.fName as fName1,A.Gender as Gender1 from EmpMain AS A INNER JOIN AttnSal AS B ON A.essNo=B.essno and A.Unit=@unit and B.Unit=@unit and B.aMonth=@aMonth  and B.salNo=2"
+        StrSql = StrSql & "(B.FinalSal + B.adotAmt - (B.adOtAmt*@esiEmp)) as F1,((ExwDays+ExOtwDays) * 4) as OtHours,B.insAmt as InsAmt1,B.AdvanceAmt,B.FineAmt,b.LWFAmt,a.fName as fName1,A.Gender as Gender1 from EmpMain AS A INNER JOIN AttnSal AS B ON A.essNo=B.essno and A.Unit=@unit and B.Unit=@unit and B.aMonth=@aMonth  and B.salNo=2"
         If Conn.State = ConnectionState.Open Then Conn.Close()
         Conn.Open()
         Cmd1p = New SqlCommand(StrSql, Conn)
         Cmd1p.Parameters.AddWithValue("@unit", Combo1.Text)
         Cmd1p.Parameters.AddWithValue("@aMonth", DateFormat(cmDate.Value))
+        Cmd1p.Parameters.AddWithValue("@esiEmp", ESIempPerVar)
         DR1p = Cmd1p.ExecuteReader
         StrVar = ""
         ' Each row appends a complete html/body/table block, so the file holds one block per
@@ -116,7 +117,7 @@ Partial Public Class AddSal1Form
             StrVar = StrVar & "<td align=right>" & Math.Round(DR1p.Item("PT1"), 0) & "</td></tr>" & vbCrLf
 
             StrVar = StrVar & "<tr> <td align=left>" & "MedAlw " & "</td>"
-            StrVar = StrVar & "<td align=right>" & Math.Round(DR1p.Item("WashingWage1"), 0) & "</td>"
+            StrVar = StrVar & "<td align=right>" & Math.Round(DR1p.Item("MedAll1"), 0) & "</td>"
             StrVar = StrVar & "<td align=left>" & "LeaveWage  " & "</td>"
             StrVar = StrVar & "<td align=right>" & Math.Round(DR1p.Item("LeaveWage1"), 0) & "</td>"
             StrVar = StrVar & "<td align=left>" & "TDS     " & "</td>"

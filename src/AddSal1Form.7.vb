@@ -69,7 +69,7 @@ Partial Public Class AddSal1Form
         ' Abc is only ever 8 or 4, set from Check1 above. conv1 and TotalE1 both come from
         ' AdOtAmt, and Esi1 and TotalD1 are the same product. FinalSal1 is AdOtAmt minus that
         ' product.
-        StrSql = "select A.essNo,A.eName,A.hdfcNo,A.eDes,B.AdOTAmt as conv1 ,B.AdOtAmt as TotalE1,(B.AdOtAmt*ESIempPerVar) as  Esi1,(B.AdOtAmt*ESIempPerVar) as TotalD1,(B.AdOtAmt - (B.AdOtAmt*ESIempPerVar)) as FinalSal1,(B.exOTwdays * " & Abc & ") as exOTwdays " _
+        StrSql = "select A.essNo,A.eName,A.hdfcNo,A.eDes,B.AdOTAmt as conv1 ,B.AdOtAmt as TotalE1,(B.AdOtAmt*@esiEmp) as  Esi1,(B.AdOtAmt*@esiEmp) as TotalD1,(B.AdOtAmt - (B.AdOtAmt*@esiEmp)) as FinalSal1,(B.exOTwdays * " & Abc & ") as exOTwdays " _
                  & "from EmpMain AS A INNER JOIN AttnSal AS B " _
                  & "ON A.essNo=B.essno and B.Unit=@unit and A.Unit=@unit and B.aMonth=@aMonth " _
                  & " and B.salNo=2 and (b.adOTAmt>0 and b.AdOTAmt < 15000) order by A.eName"
@@ -79,6 +79,7 @@ Partial Public Class AddSal1Form
         Cmd1p = New SqlCommand(StrSql, Conn)
         Cmd1p.Parameters.AddWithValue("@unit", Combo1.Text)
         Cmd1p.Parameters.AddWithValue("@aMonth", DateFormat(cmDate.Value))
+        Cmd1p.Parameters.AddWithValue("@esiEmp", ESIempPerVar)
         DR1p = Cmd1p.ExecuteReader
         Dim x As Integer
         x = 1

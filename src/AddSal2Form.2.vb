@@ -114,7 +114,7 @@ Partial Public Class AddSal2Form
                 MSF.Rows(I).Cells(37).Value = DR04("TravAlw1")
                 MSF.Rows(I).Cells(38).Value = DR04("TDS1")
                 I = I + 1
-                MSF.Rows.Add(I + 2)
+                MSF.Rows.Add()
             Else
                 MSF.Rows(I).Cells(0).Value = DR01(0).ToString
                 MSF.Rows(I).Cells(1).Value = DR01(1).ToString
@@ -128,7 +128,7 @@ Partial Public Class AddSal2Form
                 MSF.Rows(I).Cells(7).Value = ""
                 MSF.Rows(I).Cells(8).Value = ""
                 I = I + 1
-                MSF.Rows.Add(I + 2)
+                MSF.Rows.Add()
             End If
             ' Close Conn02 on every pass so the next employee can open it again.
             If Conn02.State = ConnectionState.Open Then Conn02.Close()

@@ -43,7 +43,7 @@ Partial Public Class AddSal2Form
                 CmdSaveSal2.Parameters.AddWithValue("@aMonth", DateFormat((cmDate.Value)))
                 CmdSaveSal2.Parameters.AddWithValue("@EssNo", "" & MSF.Rows(rNo).Cells(0).Value)
                 CmdSaveSal2.Parameters.AddWithValue("@ename", "" & MSF.Rows(rNo).Cells(1).Value)
-                CmdSaveSal2.Parameters.AddWithValue("@Unit", "" & MSF.Rows(rNo).Cells(2).Value)
+                CmdSaveSal2.Parameters.AddWithValue("@Unit", "" & unitVar)
                 CmdSaveSal2.Parameters.AddWithValue("@wDays", Val(MSF.Rows(rNo).Cells(3).Value))
                 CmdSaveSal2.ExecuteNonQuery()
                 If Conn.State = ConnectionState.Open Then Conn.Close()
@@ -398,13 +398,13 @@ Partial Public Class AddSal2Form
         AlwVar = AlwVar / dVar
         AlwVar = Math.Round(AlwVar * wDays1Var, 0)
         WAVar = Math.Round(wDaysVar * (WAVar / dVar), 0)
-        ' The PF base is Basic, DA, TravAlw1Var, conveyance and WAVar, each already pro-rated. HRA
-        ' and leave wage are not part of it.
-        PFVar = Math.Round((BasicVar + daVdaVar + TravAlw1Var + ConvVar + WAVar) * PFempPerVar, 0)
-        PF1Var = Math.Round((BasicVar + daVdaVar + TravAlw1Var + ConvVar + WAVar) * PFcompPerVar, 0)
+        ' The PF base is Basic, DA, conveyance and WAVar, each already pro-rated, and TravAlwVar as
+        ' stored, as in the total. HRA and leave wage are not part of it.
+        PFVar = Math.Round((BasicVar + daVdaVar + TravAlwVar + ConvVar + WAVar) * PFempPerVar, 0)
+        PF1Var = Math.Round((BasicVar + daVdaVar + TravAlwVar + ConvVar + WAVar) * PFcompPerVar, 0)
         ' ESI applies only when this sum is at most 15000. Above that, both the employee and the
         ' company shares are zero.
-        If (BasicVar + TotAWagesVar + HRAVar + ConvVar + LeaveWageVar + TravAlwVar) <= 15000 Then
+        If (BasicVar + daVdaVar + TotAWagesVar + HRAVar + ConvVar + LeaveWageVar + TravAlwVar) <= 15000 Then
 
             tAmtVar = (BasicVar + daVdaVar + TotAWagesVar + HRAVar + ConvVar + LeaveWageVar + TravAlwVar) * ESIempPerVar
             ' ESI rounds any fraction up to the next whole unit, so 100.01 becomes 101 while
@@ -460,9 +460,8 @@ Partial Public Class AddSal2Form
         Dim attnCmd As SqlClient.SqlCommand
 
         attnCmd = New SqlClient.SqlCommand(StrSql, Conn)
-        ' The unit is taken from Combo1.Text, so it must still name the unit the run started with,
-        ' or the update targets another unit's rows.
-        attnCmd.Parameters.AddWithValue("@unit", "" & Combo1.Text)
+        ' The unit is unitVar, the one the rows were read for.
+        attnCmd.Parameters.AddWithValue("@unit", "" & unitVar)
         attnCmd.Parameters.AddWithValue("@essNo", "" & essNoVar)
         attnCmd.Parameters.AddWithValue("@aMonth", DateFormat(cmDate.Value))
         attnCmd.ExecuteNonQuery()

@@ -78,7 +78,7 @@ Partial Public Class AddSal2Form
 
 
             I += 1
-            MSF.Rows.Add(I + 2)
+            MSF.Rows.Add()
 
         End While
         'calculating total

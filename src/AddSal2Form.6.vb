@@ -57,14 +57,14 @@ Partial Public Class AddSal2Form
                 ",A.hdfcNo as hdfcNo2,(B.wDays) as wDays1,B.Basic as basic1,B.davda as davda1,B.HRA as HRA1,B.Conv as Conv1" & _
                 ",b.woAmt as woAmt1,B.Alw as alw1,(B.leavewage) as leavewage1,B.NFHAmt as NFH1,(b.WashingWage ) as MedAll1" & _
                     ",+ b.washingallowance as WashingWage1, B.BonusPaidAmt as BonusPaidVar" & _
-                ", (B.adAmt + B.adOtAmt) as adamt1,(B.adOtAmt+B.TotalE) as TotalE,B.Pf as pf1,(B.ESI + B.adOtAmt*ESIempPerVar) as esi1,B.PT as pt1," & _
-                "B.TDSAmt as TDS1,(B.TotalD + B.adOtAmt*ESIempPerVar) as D1,"
+                ", (B.adAmt + B.adOtAmt) as adamt1,(B.adOtAmt+B.TotalE) as TotalE,B.Pf as pf1,(B.ESI + B.adOtAmt*@esiEmp) as esi1,B.PT as pt1," & _
+                "B.TDSAmt as TDS1,(B.TotalD + B.adOtAmt*@esiEmp) as D1,"
 
         ' F1 adds the overtime amount net of its ESI share, matching the extra ESI added to esi1
         ' and D1. With adOtAmt 1000 and ESIempPerVar 0.0075, esi1 and D1 grow by 7.5 and F1 by
         ' 992.5. OtHours counts four hours per extra day, so ExwDays 2.5 plus ExOtwDays 0.5 gives
         ' 12.
-        StrSql = StrSql & "(B.FinalSal + B.adotAmt - (B.adOtAmt*ESIempPerVar)) as F1,((ExwDays+ExOtwDays) * 4) as OtHours," & _
+        StrSql = StrSql & "(B.FinalSal + B.adotAmt - (B.adOtAmt*@esiEmp)) as F1,((ExwDays+ExOtwDays) * 4) as OtHours," & _
                  "B.insAmt as InsAmt1,B.AdvanceAmt,B.FineAmt,b.LWFAmt,a.fName as fName1,A.Gender as Gender1" & _
                  " from EmpMain AS A INNER JOIN AttnSal AS B" & _
                  " ON A.essNo=B.essno and " & _
@@ -76,6 +76,7 @@ Partial Public Class AddSal2Form
         Cmd1p.Parameters.AddWithValue("@unit", Combo1.Text)
         ' Same month expression as the count query, so both select the same rows.
         Cmd1p.Parameters.AddWithValue("@month", DateFormat(cmDate.Value))
+        Cmd1p.Parameters.AddWithValue("@esiEmp", ESIempPerVar)
         DR1p = Cmd1p.ExecuteReader
         ' All slips build up in StrVar. With no matching rows, an empty file is still written and
         ' opened.
@@ -131,7 +132,7 @@ Partial Public Class AddSal2Form
             StrVar = StrVar & "<td align=left>PT     </td>"
             StrVar = StrVar & "<td align=right>" & Math.Round(DR1p.Item("PT1"), 0) & "</td></tr>" & vbCrLf
             StrVar = StrVar & "<tr> <td align=left>MedAlw </td>"
-            StrVar = StrVar & "<td align=right>" & Math.Round(DR1p.Item("WashingWage1"), 0) & "</td>"
+            StrVar = StrVar & "<td align=right>" & Math.Round(DR1p.Item("MedAll1"), 0) & "</td>"
             StrVar = StrVar & "<td align=left>LeaveWage  </td>"
             StrVar = StrVar & "<td align=right>" & Math.Round(DR1p.Item("LeaveWage1"), 0) & "</td>"
             StrVar = StrVar & "<td align=left>TDS     </td>"

@@ -72,12 +72,13 @@ Partial Public Class AddSal2Form
         End If
         Conn.Close()
 
-        StrSql = "select A.essNo,A.eName,A.hdfcNo,A.eDes,B.AdOTAmt as conv1 ,B.AdOtAmt as TotalE1,(B.AdOtAmt*ESIempPerVar) as  Esi1,(B.AdOtAmt*ESIempPerVar) as TotalD1,(B.AdOtAmt - (B.AdOtAmt*ESIempPerVar)) as FinalSal1,(B.exOTwdays * " & lFia & ") as exOTwdays from EmpMain AS A INNER JOIN AttnSal AS B ON A.essNo=B.essno and B.Unit=@unit and A.Unit=@unit and B.aMonth='" & DateFormat(cmDate.Value) & "'  and B.salNo=3 and (b.adOTAmt>0 and b.AdOTAmt < 15000) order by A.eName"
+        StrSql = "select A.essNo,A.eName,A.hdfcNo,A.eDes,B.AdOTAmt as conv1 ,B.AdOtAmt as TotalE1,(B.AdOtAmt*@esiEmp) as  Esi1,(B.AdOtAmt*@esiEmp) as TotalD1,(B.AdOtAmt - (B.AdOtAmt*@esiEmp)) as FinalSal1,(B.exOTwdays * " & lFia & ") as exOTwdays from EmpMain AS A INNER JOIN AttnSal AS B ON A.essNo=B.essno and B.Unit=@unit and A.Unit=@unit and B.aMonth='" & DateFormat(cmDate.Value) & "'  and B.salNo=3 and (b.adOTAmt>0 and b.AdOTAmt < 15000) order by A.eName"
 
         If Conn.State = ConnectionState.Open Then Conn.Close()
         Conn.Open()
         Cmd1p = New SqlCommand(StrSql, Conn)
         Cmd1p.Parameters.AddWithValue("@unit", Combo1.Text)
+        Cmd1p.Parameters.AddWithValue("@esiEmp", ESIempPerVar)
         DR1p = Cmd1p.ExecuteReader
         Dim rowNo As Integer
         rowNo = 1

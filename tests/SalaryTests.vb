@@ -327,21 +327,58 @@ Public Class SalaryTests
         Assert.Single(Rows("select 1 from AttnSal"))
     End Sub
 
+    ' 30 days at Basic 13000, DA 3000, Travel 500: PF 12% of 13000 + 3000 + 500 + Conv 300 +
+    ' Washing 150 = 2034; with DA the ESI wages, 17400, are above 15000, so no ESI.
+    <Theory, InlineData("AddSal1Form"), InlineData("AddSal2Form")>
+    Public Sub AdditionalSheetPfCountsTravelAndEsiCountsDa(ByVal name As String)
+        Dim f As Form = AddSheet(name, days:="30")
+        Admin(TestDatabase, "update AttnSal set Basic1 = 13000, DaVda1 = 3000, TravAlw1 = 500")
+        Calculate(Ctl(Of Button)(f, "ButSalCal"), Ctl(Of Timer)(f, "Timer1"))
+        Assert.Equal(New Object() {13000D, 3000D, 500D, 2034D, 0D, 0D}, Sal("E1", "Basic, DaVda, TravAlw, PF, ESI, ESIComp"))
+        f.Close()
+    End Sub
+
+    ' A Unit/Des cell typed over is no other unit: a second save replaces the row of the unit chosen.
+    <Theory, InlineData("AddSal1Form"), InlineData("AddSal2Form")>
+    Public Sub AdditionalSheetSavesUnderTheChosenUnit(ByVal name As String)
+        Dim f As Form = AddSheet(name)
+        Click(f, "butDisDetails")
+        Row(Ctl(Of DataGridView)(f, "MSF"), "E1").Cells(2).Value = "Guard"
+        Click(f, "butSaveAttn")
+        Assert.Equal({New Object() {"E1", "U1"}}, Rows("select EssNo, Unit from AttnSal").ToArray())
+        f.Close()
+    End Sub
+
     <Theory, InlineData("AddSal1Form"), InlineData("AddSal2Form")>
     Public Sub AdditionalSheetDisplaysAndPrints(ByVal name As String)
         Dim f As Form = AddSheet(name)
         Dim grid As DataGridView = Ctl(Of DataGridView)(f, "MSF")
         Click(f, "butDisDetails")
         Assert.Equal({"9000", "1500", "600"}, {30, 31, 32}.Select(Function(c) CStr(Row(grid, "E1").Cells(c).Value)).ToArray())
+        ' One row more for each employee (E1, E3) than the 5 that the empty grid has.
+        Assert.Equal(7, grid.RowCount)
         Admin(TestDatabase, "update AttnSal set NFHAmt = 415")
         Click(f, "butUnitDis")
         Dim r As DataGridViewRow = Row(grid, "E1")
         Assert.Equal({"Basic:6000", "NFH:415", "Total:7900", "PF:876", "ESI:57", "TDS:100", "Total:1033", "Salary:6867", "Basic:9000"}, {11, 20, 21, 22, 23, 25, 26, 28, 30}.Select(Function(c) grid.Columns(c).HeaderText & ":" & CStr(r.Cells(c).Value)).ToArray())
+        Assert.Equal(6, grid.RowCount)
         Click(f, "butWagesheetNew")
         Dim page As String = Helpers.Page()
         Assert.Contains("Total Amount : 6867 ", page)
         Assert.Contains(">7900</td>", page)
         Assert.Contains(">HDFCE100<br>00</td>", page)
+        ' Sal Slip Print and the additional sheet's print are hidden buttons, shown here to click them.
+        ' The slip's medical allowance is the washing wage worked out, 20 * 150/30 = 100.
+        Ctl(Of Button)(f, "butUnitPrint").Visible = True
+        Ctl(Of Button)(f, "butAddSheetPrint").Visible = True
+        Click(f, "butUnitPrint")
+        Assert.Contains("MedAlw </td><td align=right>100</td>", Helpers.Page())
+        ' The additional sheet lists the extra amount less its ESI: 1000 - 7.5.
+        Admin(TestDatabase, "update AttnSal set adOtAmt = 1000")
+        Click(f, "butAddSheetPrint")
+        page = Helpers.Page()
+        Assert.Contains("Total Amount : 1000 ", page)
+        Assert.Contains(">992</td>", page)
         f.Close()
     End Sub
 
