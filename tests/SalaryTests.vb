@@ -391,25 +391,32 @@ Public Class SalaryTests
         Assert.Equal(New Object() {0D, 2D, 600D, 10D, 690D}, Sal("E1", "wDays, whDays, woAmt, WashingWage, TotalE"))
         Click(f, "butUnitDis")
         Assert.Equal("600", CStr(Row(Ctl(Of DataGridView)(f, "MSF"), "E1").Cells(15).Value))
+        ' The slip's medical allowance is that washing wage, not the washing allowance of the Days (0).
+        Ctl(Of Button)(f, "butUnitPrint").Visible = True
+        Click(f, "butUnitPrint")
+        Assert.Contains("MedAlw </td><td align=right>10</td>", Helpers.Page())
         f.Close()
     End Sub
 
     ' Duty fills Days (up to the month's length) and ExDays from the regular sheet between From and To.
-    <Fact>
-    Public Sub DutyTakesTheRegularSheetsDays()
+    <Theory, InlineData("AddSal1Form"), InlineData("AddSal2Form")>
+    Public Sub DutyTakesTheRegularSheetsDays(ByVal name As String)
         Unit("U1", "NORTH", "26", "Y", "26")
         Emp("E1", "U1", 10000)
         Emp("E3", "U1", 9000)
         Attn("E1", "U1", New Date(2024, 5, 1), 26)
         Attn("E1", "U1", June, 24)
         Attn("E1", "U1", New Date(2024, 7, 1), 25)
-        Dim f As New AddSal1Form
-        Pick(f, f.Combo1, f.cmDate, "U1", June)
-        f.butDisDetails.PerformClick()
-        f.f1Date.Value = New Date(2024, 5, 1)
-        f.f2Date.Value = June
-        f.Button1.PerformClick()
-        Assert.Equal({"30", "20", "0"}, {CStr(f.MSF.Rows(0).Cells(3).Value), CStr(f.MSF.Rows(0).Cells(4).Value), CStr(f.MSF.Rows(1).Cells(3).Value)})
+        Dim f As Form = CType(Activator.CreateInstance(GetType(AttForm).Assembly.GetType("PayrollMng." & name)), Form)
+        Pick(f, Ctl(Of ComboBox)(f, "Combo1"), Ctl(Of DateTimePicker)(f, "cmDate"), "U1", June)
+        Click(f, "butDisDetails")
+        Ctl(Of DateTimePicker)(f, "f1Date").Value = New Date(2024, 5, 1)
+        Ctl(Of DateTimePicker)(f, "f2Date").Value = June
+        ' Aditional Salary 2's Duty is a hidden button, shown here to click it.
+        Ctl(Of Button)(f, "Button1").Visible = True
+        Click(f, "Button1")
+        Dim grid As DataGridView = Ctl(Of DataGridView)(f, "MSF")
+        Assert.Equal({"30", "20", "0"}, {CStr(grid.Rows(0).Cells(3).Value), CStr(grid.Rows(0).Cells(4).Value), CStr(grid.Rows(1).Cells(3).Value)})
         f.Close()
     End Sub
 
