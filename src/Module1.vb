@@ -249,7 +249,8 @@ Module Module1
         ' Worked example: 125450 gives " Rupees One Lakh Twenty Five Thousand Four Hundred Fifty
         ' Only". The result is left in AmtString, and NumA, NumB, T2Amt and TempNum are
         ' module-level, so the Num1Pro and Num2Pro calls share state with this routine.
-        T2Amt = tAmt
+        ' Only whole rupees are written: paise (e.g. the .50 of 1234.50) would match no word below.
+        T2Amt = Int(tAmt)
         If T2Amt > 99999 Then
             NumA = Int(T2Amt / 100000)
             'this will give the first two digits of a number with 6 or more digits.
@@ -273,7 +274,8 @@ Module Module1
             'this will give first two digits of the number
             If NumA < 20 Then        'Sending first two digit value
                 Call Num1Pro()        'Calling Subroutine
-                AmtString = AmtString & " Thousand "
+                ' No thousands (e.g. 200000) gives no word, and then no " Thousand " either.
+                If NumA > 0 Then AmtString = AmtString & " Thousand "
             Else
                 NumB = Int(NumA / 10)         'Sending first digit value as tens
                 NumA = NumA Mod 10                'Sending last digit of number

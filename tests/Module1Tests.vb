@@ -8,6 +8,13 @@ Public Class Module1Tests
         Assert.Equal(" Rupees One Lakh Twenty Five Thousand Four Hundred Fifty  Only", AmtString)
         AmtWords(2019)
         Assert.Equal(" Rupees Two Thousand Nineteen Only", AmtString)
+        ' No thousands after the lakhs gives no " Thousand "; paise leave the rupees' words whole.
+        AmtWords(200000)
+        Assert.Equal(" Rupees Two Lakh  Only", AmtString)
+        AmtWords(1234.5D)
+        Assert.Equal(" Rupees One Thousand Two Hundred Thirty Four Only", AmtString)
+        AmtWords(1219.5D)
+        Assert.Equal(" Rupees One Thousand Two Hundred Nineteen Only", AmtString)
     End Sub
 
     <Fact>
