@@ -25,26 +25,34 @@ Public Class ChangeEssNoForm
     Private Sub ButUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButUpdate.Click
         If Conn.State = ConnectionState.Open Then Conn.Close()
         Conn.Open()
-        StrSql = "update empmain set essno=@NewEssNo where essno=@OldEssNo and unit=@Unit"
-        Dim cmd As New SqlCommand(StrSql, Conn)
-        ' Both ESS numbers are uppercased, so "ab12" is stored and matched as "AB12".
-        cmd.Parameters.AddWithValue("@NewEssNo", UCase(Text1.Text))
-        cmd.Parameters.AddWithValue("@OldEssNo", UCase(Text0.Text))
-        cmd.Parameters.AddWithValue("@Unit", Combo1.Text)
-        cmd.ExecuteNonQuery()
-        If Conn.State = ConnectionState.Open Then Conn.Close()
+        ' Both updates run in one transaction, so the number changes in empmain and attnsal
+        ' together or, if either fails, in neither.
+        Dim trans As SqlTransaction = Conn.BeginTransaction()
+        Try
+            StrSql = "update empmain set essno=@NewEssNo where essno=@OldEssNo and unit=@Unit"
+            Dim cmd As New SqlCommand(StrSql, Conn)
+            cmd.Transaction = trans
+            ' Both ESS numbers are uppercased, so "ab12" is stored and matched as "AB12".
+            cmd.Parameters.AddWithValue("@NewEssNo", UCase(Text1.Text))
+            cmd.Parameters.AddWithValue("@OldEssNo", UCase(Text0.Text))
+            cmd.Parameters.AddWithValue("@Unit", Combo1.Text)
+            cmd.ExecuteNonQuery()
 
 
-        If Conn.State = ConnectionState.Open Then Conn.Close()
-        Conn.Open()
-        ' The same old number and unit are applied to attnsal as a separate statement after
-        ' empmain.
-        StrSql = "update attnsal set essno=@NewEssNo where essno=@OldEssNo and unit=@Unit"
-        Dim cmd1 As New SqlCommand(StrSql, Conn)
-        cmd1.Parameters.AddWithValue("@NewEssNo", UCase(Text1.Text))
-        cmd1.Parameters.AddWithValue("@OldEssNo", UCase(Text0.Text))
-        cmd1.Parameters.AddWithValue("@Unit", Combo1.Text)
-        cmd1.ExecuteNonQuery()
+            ' The same old number and unit are applied to attnsal as a separate statement after
+            ' empmain.
+            StrSql = "update attnsal set essno=@NewEssNo where essno=@OldEssNo and unit=@Unit"
+            Dim cmd1 As New SqlCommand(StrSql, Conn)
+            cmd1.Transaction = trans
+            cmd1.Parameters.AddWithValue("@NewEssNo", UCase(Text1.Text))
+            cmd1.Parameters.AddWithValue("@OldEssNo", UCase(Text0.Text))
+            cmd1.Parameters.AddWithValue("@Unit", Combo1.Text)
+            cmd1.ExecuteNonQuery()
+            trans.Commit()
+        Catch
+            trans.Rollback()
+            Throw
+        End Try
         If Conn.State = ConnectionState.Open Then Conn.Close()
         MsgBox("Successfully Changed Please Continue")
     End Sub
