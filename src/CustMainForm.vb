@@ -43,8 +43,8 @@ Public Class CustMainForm
         Dim CmdCheck As SqlCommand = New SqlCommand("select * from customer where custno=@CustNo", Conn)
         CmdCheck.Parameters.AddWithValue("@CustNo", CustNoVar)
         Dim DrCheck As SqlDataReader = CmdCheck.ExecuteReader
-        ' On Modify the old row is deleted before this point, so keeping the same code passes this
-        ' check.
+        ' On Modify the old row is deleted before this point (only when this check and the two
+        ' above pass), so keeping the same code passes this check.
         If DrCheck.Read = True Then
             MsgBox("This CustCode is allready present in the database")
             Exit Sub
@@ -79,8 +79,9 @@ Public Class CustMainForm
         If Conn.State = ConnectionState.Open Then Conn.Close()
         Conn.Open()
         ' Rows under the old unit code follow the unit to its new code. If the code did not
-        ' change, this writes the same value back.
-        StrSql = "update attnsal set unit=@NewUnit where unit =@OldUnit"
+        ' change, this writes the same value back. A new unit (ModifyVar empty) takes no rows, not
+        ' even those that have no unit.
+        StrSql = "update attnsal set unit=@NewUnit where unit =@OldUnit and unit<>''"
         Dim cmd1 As SqlCommand = New SqlCommand(StrSql, Conn)
         cmd1.Parameters.AddWithValue("@NewUnit", CustNoVar)
         cmd1.Parameters.AddWithValue("@OldUnit", ModifyVar)
@@ -89,7 +90,7 @@ Public Class CustMainForm
         If Conn.State = ConnectionState.Open Then Conn.Close()
         If Conn.State = ConnectionState.Open Then Conn.Close()
         Conn.Open()
-        StrSql = "update EMPMAIN set unit=@NewUnit where unit =@OldUnit"
+        StrSql = "update EMPMAIN set unit=@NewUnit where unit =@OldUnit and unit<>''"
         Dim cmd2 As SqlCommand = New SqlCommand(StrSql, Conn)
         cmd2.Parameters.AddWithValue("@NewUnit", CustNoVar)
         cmd2.Parameters.AddWithValue("@OldUnit", ModifyVar)
@@ -105,12 +106,16 @@ Public Class CustMainForm
     Private Sub ButModify_Click(sender As Object, e As EventArgs) Handles ButModify.Click
 
         ' Modify deletes the row and then inserts it again, so a changed code needs no separate
-        ' key update.
+        ' key update. The row is deleted only when RecSave will insert it again: a code and a name
+        ' are given and no other unit has that code. Otherwise RecSave says what is wrong and the
+        ' row stays.
         If Conn.State = ConnectionState.Open Then Conn.Close()
         Conn.Open()
-        StrSql = "delete from customer where custNo=@CustNo"
+        StrSql = "delete from customer where custNo=@CustNo and @NewNo<>'' and @Name<>'' and not exists (select * from customer where custNo=@NewNo and custNo<>@CustNo)"
         Dim cmd As SqlCommand = New SqlCommand(StrSql, Conn)
         cmd.Parameters.AddWithValue("@CustNo", ModifyVar)
+        cmd.Parameters.AddWithValue("@NewNo", Text0.Text)
+        cmd.Parameters.AddWithValue("@Name", Text1.Text)
         cmd.ExecuteNonQuery()
 
         If Conn.State = ConnectionState.Open Then Conn.Close()
