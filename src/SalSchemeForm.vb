@@ -71,14 +71,18 @@ Public Class SalSchemeForm
     ''' <summary>
     ''' The old row (ModifyVar) must be deleted before RecSave runs. Otherwise the duplicate check
     ''' would reject an unchanged name. Deleting by the old name also lets the name itself be
-    ''' changed.
+    ''' changed. It is deleted only when RecSave will insert it again: a name and a basic are
+    ''' given and no other scheme has that name. Otherwise RecSave says what is wrong and the
+    ''' row stays.
     ''' </summary>
     Private Sub ButModify_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButModify.Click
         If Conn.State = ConnectionState.Open Then Conn.Close()
         Conn.Open()
-        StrSql = "delete from SalSchemeTab where SName=@SName"
+        StrSql = "delete from SalSchemeTab where SName=@SName and @NewName<>'' and @Basic<>'' and not exists (select * from SalSchemeTab where SName=@NewName and SName<>@SName)"
         Dim cmd As New SqlCommand(StrSql, Conn)
         cmd.Parameters.AddWithValue("@SName", ModifyVar)
+        cmd.Parameters.AddWithValue("@NewName", Text0.Text)
+        cmd.Parameters.AddWithValue("@Basic", Text1.Text)
         cmd.ExecuteNonQuery()
         If Conn.State = ConnectionState.Open Then Conn.Close()
         ButNew.Enabled = True : ButSave.Enabled = False
@@ -127,15 +131,16 @@ Public Class SalSchemeForm
         If rec.Read Then
             Text0.Text = CStr(rec(0))
             Text1.Text = CStr(rec(1))
-            ' Int drops fractions, e.g. 1234.75 shows as 1234.
-            Text2.Text = Int(rec(2)) & ""
-            Text3.Text = Int(rec(3)) & ""
-            Text4.Text = Int(rec(4)) & ""
-            Text5.Text = Int(rec(5)) & ""
-            Text6.Text = Int(rec(6)) & ""
-            Text7.Text = Int(rec(7)) & ""
-            Text8.Text = Int(rec(8)) & ""
-            TextWA.Text = Int(rec(9)) & ""
+            ' The amounts are shown as stored, fractions included, so Modify writes them back
+            ' unchanged.
+            Text2.Text = rec(2) & ""
+            Text3.Text = rec(3) & ""
+            Text4.Text = rec(4) & ""
+            Text5.Text = rec(5) & ""
+            Text6.Text = rec(6) & ""
+            Text7.Text = rec(7) & ""
+            Text8.Text = rec(8) & ""
+            TextWA.Text = rec(9) & ""
 
 
             ButNew.Enabled = True
