@@ -1,6 +1,9 @@
 Public Class EmpForm
     Dim essNoVar As String = ""
     Dim unitVar As String
+    ' Unit of the record on screen, as it was loaded: Modify and Delete act on this row even when
+    ' the unit box has been changed since.
+    Dim loadUnitVar As String = ""
     Dim BAVar As String
 
     ''' <summary>
@@ -81,10 +84,17 @@ Public Class EmpForm
         If Conn.State = ConnectionState.Open Then Conn.Close()
         Conn.Open()
         ' Modify is delete then re-insert through RecSave. The delete must run first, or RecSave's
-        ' duplicate check would find the old row and stop.
-        StrSql = "delete from EmpMain where ESSNo='" & SqlStr(essNoVar) & "' AND unit='" & SqlStr(unitVar) & "'"
+        ' duplicate check would find the old row and stop. The row is deleted only when RecSave
+        ' will insert it again: a code and a name are given and no other row has this ESS no in the
+        ' unit now chosen. Otherwise RecSave says what is wrong and the row stays.
+        StrSql = "delete from EmpMain where ESSNo=@EssNo AND unit=@OldUnit and @Code<>'' and @Name<>'' and not exists (select * from EmpMain where ESSNo=@EssNo and unit=@Unit and unit<>@OldUnit)"
         Dim cmd1 As SqlClient.SqlCommand
         cmd1 = New SqlClient.SqlCommand(StrSql, Conn)
+        cmd1.Parameters.AddWithValue("@EssNo", essNoVar)
+        cmd1.Parameters.AddWithValue("@OldUnit", loadUnitVar)
+        cmd1.Parameters.AddWithValue("@Code", Text0.Text)
+        cmd1.Parameters.AddWithValue("@Name", Text1.Text)
+        cmd1.Parameters.AddWithValue("@Unit", Combo1.Text)
         cmd1.ExecuteNonQuery()
         If Conn.State = ConnectionState.Open Then Conn.Close()
         ButNew.Enabled = True
@@ -98,7 +108,7 @@ Public Class EmpForm
         If MsgBoxResult.No = MsgBox("Are you sure you want delete this record", MsgBoxStyle.YesNo, "Delete") Then Exit Sub
         If Conn.State = ConnectionState.Open Then Conn.Close()
         Conn.Open()
-        StrSql = "delete from EmpMain where ESSNo='" & SqlStr(essNoVar) & "'  AND unit='" & SqlStr(unitVar) & "'"
+        StrSql = "delete from EmpMain where ESSNo='" & SqlStr(essNoVar) & "'  AND unit='" & SqlStr(loadUnitVar) & "'"
         Dim cmd1 As SqlClient.SqlCommand
         cmd1 = New SqlClient.SqlCommand(StrSql, Conn)
         cmd1.ExecuteNonQuery()
@@ -219,40 +229,43 @@ Public Class EmpForm
             Text10.Text = dr(11) & ""
             If Not IsDBNull(dr(12)) Then eDOJ.Value = DateFormat(dr(12))
             ComboQ.Text = dr(13) & ""
-            Text13.Text = Int(dr(14)) & ""
-            Text14.Text = Int(dr(15)) & ""
-            Text15.Text = Int(dr(16)) & ""
-            Text16.Text = Int(dr(17)) & ""
+            ' Amounts are shown as stored, fractions included, so Modify writes them back unchanged.
+            Text13.Text = dr(14) & ""
+            Text14.Text = dr(15) & ""
+            Text15.Text = dr(16) & ""
+            Text16.Text = dr(17) & ""
             ' The stored leave wage and bonus are also shown in labels, so they stay visible after
             ' the text boxes are recalculated.
             LabelLeaveWag.Text = Int(dr(18)) & ""
-            Text17.Text = Int(dr(18)) & ""
-            Text18.Text = Int(dr(19)) & ""
-            Text19.Text = Int(dr(20)) & ""
+            Text17.Text = dr(18) & ""
+            Text18.Text = dr(19) & ""
+            Text19.Text = dr(20) & ""
             LabelBonusAmt.Text = Int(dr(20)) & ""
             Text20.Text = dr(21) & ""
             Text21.Text = dr(22) & ""
             Text22.Text = dr(23) & ""
             Combo2.Text = dr(24) & ""
             Combo1.Text = dr(25) & ""
+            loadUnitVar = dr(25) & ""
             tRefNo.Text = dr("ICICIRefNo") & ""
             If Not IsDBNull(dr(26)) Then eDOL.Value = DateFormat(dr(26))
             Combo3.Text = dr(27) & ""
-            Text23.Text = Int(dr("TravAlw")) & ""
+            Text23.Text = dr("TravAlw") & ""
             Text24.Text = dr("TDS") & ""
             Text25.Text = dr("InsAmt") & ""
             ComboActive.Text = dr("Active")
-            TxtDAVDA.Text = Int(dr("daVda")) & ""
+            TxtDAVDA.Text = dr("daVda") & ""
             ComboGender.Text = dr("gender") & ""
             txtPolicyNo.Text = dr("policyno") & ""
             ' A null WashingAllowance is shown as 0.
-            TxtWA.Text = Int(IIf(IsDBNull(dr("WashingAllowance")), 0, dr("WashingAllowance"))) & ""
+            TxtWA.Text = IIf(IsDBNull(dr("WashingAllowance")), 0, dr("WashingAllowance")) & ""
             TextNewPFNo.Text = dr("NewPFNo") & ""
         Else
             ' No row found: fields are cleared but the typed ESS no is kept, so a new record can
             ' be entered for it.
             ClearTxtControls(Me, CtrlType.TextBox, Nothing)
             Text0.Text = essNoVar
+            loadUnitVar = ""
         End If
     End Sub
 
@@ -290,8 +303,8 @@ Public Class EmpForm
     End Sub
 
     Private Sub Combo1_Leave(ByVal sender As Object, ByVal e As System.EventArgs) Handles Combo1.Leave
-        ' Sets the unit used by Modify and Delete and refreshes bonus eligibility for the unit
-        ' typed or chosen.
+        ' Sets the unit that a lookup by ESS no narrows to (Modify and Delete keep the unit the
+        ' record was loaded with) and refreshes bonus eligibility for the unit typed or chosen.
         unitVar = Combo1.Text.ToUpper
         If Conn.State = ConnectionState.Open Then Conn.Close()
         Conn.Open()
@@ -323,15 +336,15 @@ Public Class EmpForm
         If dr.Read Then
             ' SalSchemeTab columns are read by position: 1 Basic, 2 DA, 3 HRA, 4 Conv, 5 R/W, 6
             ' Leave Wage, 7 Medical, 8 Travel.
-            Text13.Text = Int(dr(1)) & ""
-            TxtDAVDA.Text = Int(dr(2)) & ""
-            Text14.Text = Int(dr(3)) & ""
-            Text15.Text = Int(dr(4)) & ""
-            Text16.Text = Int(dr(5)) & ""
-            Text17.Text = Int(dr(6)) & ""
-            Text18.Text = Int(dr(7)) & ""
-            Text23.Text = Int(dr(8)) & ""
-            TxtWA.Text = Int(dr("WashingAllowance")) & ""
+            Text13.Text = dr(1) & ""
+            TxtDAVDA.Text = dr(2) & ""
+            Text14.Text = dr(3) & ""
+            Text15.Text = dr(4) & ""
+            Text16.Text = dr(5) & ""
+            Text17.Text = dr(6) & ""
+            Text18.Text = dr(7) & ""
+            Text23.Text = dr(8) & ""
+            TxtWA.Text = dr("WashingAllowance") & ""
             ' The bonus is worked out after Basic and DA are filled, since it depends on both.
             cal1001()
         End If
