@@ -149,9 +149,9 @@ Public Class EmpDetEntryForm
         rNo = MSF.RowCount - 1
         For I = 0 To rNo
             If (MSF.Rows(I).Cells(10).Value = "x") Then
-                ' With no DOB in the grid the update leaves dob out, so the stored date stays as
-                ' it is.
-                If MSF.Rows(I).Cells(8).Value = "" Then
+                ' With no DOB in the grid (an empty cell or a null loaded from the database) the
+                ' update leaves dob out, so the stored date stays as it is.
+                If "" & MSF.Rows(I).Cells(8).Value = "" Then
                     StrVar = "update empMain set hdfcno=@hdfcno, IciciRefNo=@refno, ESINo=@esino, PFNo=@pfno, fName=@fname, PolicyNo=@policyno, NewPFNo=@newpfno where essno=@essno and unit=@unit"
                 Else
                     StrVar = "update empMain set hdfcno=@hdfcno, IciciRefNo=@refno, ESINo=@esino, PFNo=@pfno, fName=@fname, dob=@dob,  PolicyNo=@policyno, NewPFNo=@newpfno where essno=@essno and unit=@unit"
