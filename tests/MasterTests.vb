@@ -92,6 +92,38 @@ Public Class MasterTests
         Assert.Single(Rows("select * from Customer"))
         f.Close()
     End Sub
+
+    ' A Modify that RecSave refuses keeps the unit as it was; a new unit takes no staff or
+    ' attendance that has no unit.
+    <Fact>
+    Public Sub UnitEntryKeepsTheUnitWhenModifyIsRefusedAndANewUnitTakesNoStaff()
+        AddUnit("U1", "ZETA LTD", "NORTH")
+        AddUnit("U2", "ALPHA", "SOUTH")
+        AddEmployee("E1", "RAM", "")
+        Admin(TestDatabase, "insert into AttnSal (aMonth, EssNo, eName, Unit) values ('2020-01-01', 'E1', 'RAM', '')")
+        Dim f As New CustMainForm
+        f.Show()
+        ClickRow(f.DG1, 0)
+        f.Text1.Text = ""
+        f.ButModify.PerformClick()
+        ClickRow(f.DG1, 0)
+        f.Text0.Text = "u1"
+        f.ButModify.PerformClick()
+        ClickRow(f.DG1, 0)
+        f.Text0.Text = ""
+        f.ButModify.PerformClick()
+        Assert.Equal({"Please Enter the Customer Name", "This CustCode is allready present in the database", "Please Enter the Customer Code"}, Messages)
+        Assert.Equal({"U1 ZETA LTD", "U2 ALPHA"}, Rows("select custNo || ' ' || cName from Customer order by 1").Select(Function(r) r(0).ToString()).ToArray())
+
+        f.ButNew.PerformClick()
+        f.Text0.Text = "U5"
+        f.Text1.Text = "NEW UNIT"
+        f.ButSave.PerformClick()
+        Assert.Equal(3, Rows("select * from Customer").Count)
+        Assert.Equal("", Rows("select Unit from EmpMain").Single()(0))
+        Assert.Equal("", Rows("select Unit from AttnSal").Single()(0))
+        f.Close()
+    End Sub
     <Fact>
     Public Sub SalSchemeEntrySavesListsPicksModifiesAndDeletesSchemes()
         Dim f As New SalSchemeForm
@@ -129,6 +161,32 @@ Public Class MasterTests
         f.ButSave.PerformClick()
         Assert.Equal({"Are you sure you want delete this record", "Please Enter the Customer Code", "This Sal Scheme is allready present in the database"}, Messages)
         Assert.Single(Rows("select * from SalSchemeTab"))
+        f.Close()
+    End Sub
+
+    ' Modify writes the amounts back as stored, fractions included; a Modify that RecSave refuses
+    ' keeps the scheme.
+    <Fact>
+    Public Sub SalSchemeEntryModifyKeepsFractionsAndARefusedModifyKeepsTheScheme()
+        Admin(TestDatabase, "insert into SalSchemeTab values ('GUARD', 9000, 2000.5, 1500, 800, 300, 700, 250, 400, 120.75), ('CLERK', 12000, 0, 0, 0, 0, 0, 0, 0, 0)")
+        Dim f As New SalSchemeForm
+        f.Show()
+        ClickRow(f.DG1, 1)
+        Assert.Equal({"2000.5", "120.75"}, {f.Text2.Text, f.TextWA.Text})
+        f.ButModify.PerformClick()
+        Assert.Equal({"9000", "2000.5", "120.75"}, Rows("select Basic, DA, WashingAllowance from SalSchemeTab where SName = 'GUARD'").Single().Select(Function(v) v.ToString()).ToArray())
+
+        ClickRow(f.DG1, 1)
+        f.Text0.Text = "clerk"
+        f.ButModify.PerformClick()
+        ClickRow(f.DG1, 1)
+        f.Text0.Text = ""
+        f.ButModify.PerformClick()
+        ClickRow(f.DG1, 1)
+        f.Text1.Text = ""
+        f.ButModify.PerformClick()
+        Assert.Equal({"This Sal Scheme is allready present in the database", "Please Enter the Customer Code", "Please Enter the Customer Name"}, Messages)
+        Assert.Equal({"CLERK", "GUARD"}, Rows("select SName from SalSchemeTab order by 1").Select(Function(r) r(0).ToString()).ToArray())
         f.Close()
     End Sub
 
@@ -243,6 +301,45 @@ Public Class MasterTests
         Assert.Equal("00", f.Text19.Text)
         f.Close()
     End Sub
+
+    ' Modify and Delete act on the row as it was loaded, even after the unit box is changed; a
+    ' Modify that RecSave refuses keeps the row; amounts keep their fractions.
+    <Fact>
+    Public Sub EmpDetEntryModifyAndDeleteActOnTheLoadedRowAndARefusedModifyKeepsIt()
+        AddUnit("U1", "ALPHA", "NORTH")
+        AddEmployee("E1", "RAM", "U1")
+        AddEmployee("E1", "RAVI", "U2")
+        Admin(TestDatabase, "update EmpMain set Basic = 9000.5 where eName = 'RAM'")
+        Dim f As New EmpForm
+        f.Show()
+        ClickRow(f.DG1, Array.IndexOf(Cells(f.DG1, 0), "RAM"))
+        Assert.Equal("9000.5", f.Text13.Text)
+        f.Combo1.Text = "U2"
+        Leave(f.Combo1)
+        f.ButModify.PerformClick()
+        ClickRow(f.DG1, Array.IndexOf(Cells(f.DG1, 0), "RAM"))
+        f.Text1.Text = ""
+        f.ButModify.PerformClick()
+        Assert.Equal({"RAM U1", "RAVI U2"}, Rows("select eName || ' ' || Unit from EmpMain order by 1").Select(Function(r) r(0).ToString()).ToArray())
+
+        ClickRow(f.DG1, Array.IndexOf(Cells(f.DG1, 0), "RAM"))
+        f.Combo1.Text = "U3"
+        Leave(f.Combo1)
+        f.ButModify.PerformClick()
+        Assert.Equal({"RAM U3 9000.5", "RAVI U2 0"}, Rows("select eName || ' ' || Unit || ' ' || Basic from EmpMain order by 1").Select(Function(r) r(0).ToString()).ToArray())
+        ClickRow(f.DG1, Array.IndexOf(Cells(f.DG1, 0), "RAVI"))
+        f.Combo1.Text = "U3"
+        Leave(f.Combo1)
+        Answer("Yes")
+        f.ButDelete.PerformClick()
+        Assert.Equal({"RAM U3"}, Rows("select eName || ' ' || Unit from EmpMain").Select(Function(r) r(0).ToString()).ToArray())
+        Assert.Equal({"This ESS Code is allready present in the database", "Please Enter the Emp Name", "Are you sure you want delete this record"}, Messages)
+        Admin(TestDatabase, "insert into SalSchemeTab (SName, Basic, DA) values ('GUARD', 9000, 2000.5)")
+        f.ComSalScheme.Text = "GUARD"
+        PressEnter(f.ComSalScheme)
+        Assert.Equal({"9000", "2000.5"}, {f.Text13.Text, f.TxtDAVDA.Text})
+        f.Close()
+    End Sub
     <Fact>
     Public Sub EmpModificationsDisplaysByUnitEssNoOrAllAndSavesTheEditedCells()
         AddEmployee("E2", "SITA", "U1")
@@ -277,6 +374,23 @@ Public Class MasterTests
         f.Close()
     End Sub
 
+    ' A marked row whose date of birth is null in the database is saved, and keeps no date.
+    <Fact>
+    Public Sub EmpModificationsSavesARowWithNoDateOfBirth()
+        AddEmployee("E1", "RAM", "U1")
+        Admin(TestDatabase, "update EmpMain set dob = null")
+        Dim f As New EmpDetEntryForm
+        f.Show()
+        f.ButDisAll.PerformClick()
+        f.MSF.CurrentCell = f.MSF.Rows(0).Cells(3)
+        f.MSF.Rows(0).Cells(3).Value = "AC9"
+        f.MSF.CurrentCell = f.MSF.Rows(1).Cells(1)
+        f.ButtonSave.PerformClick()
+        Assert.Equal({"Completed "}, Messages)
+        Assert.Equal({"AC9", "True"}, Rows("select HDFCNo, dob is null from EmpMain").Single().Select(Function(v) v.ToString()).ToArray())
+        f.Close()
+    End Sub
+
     <Fact>
     Public Sub ChangeEssNoChecksTheOldNumberAndMovesTheEmployeeAndAttendance()
         AddUnit("U1", "ALPHA", "NORTH")
@@ -295,6 +409,18 @@ Public Class MasterTests
         Assert.Equal({"Successfully Changed Please Continue"}, Messages)
         Assert.Equal({"E1 U2", "E9 U1"}, Rows("select ESSNo || ' ' || Unit from EmpMain order by 1").Select(Function(r) r(0).ToString()).ToArray())
         Assert.Equal({"E1 U2", "E9 U1"}, Rows("select EssNo || ' ' || Unit from AttnSal order by 1").Select(Function(r) r(0).ToString()).ToArray())
+        ' When the attendance update fails, the employee keeps the old number too.
+        Admin(TestDatabase, "alter table AttnSal add constraint NoE8 check (EssNo <> 'E8')")
+        Try
+            f.Text0.Text = "e9"
+            f.Text1.Text = "e8"
+            Assert.ThrowsAny(Of Exception)(Sub() f.ButUpdate.PerformClick())
+        Finally
+            Admin(TestDatabase, "alter table AttnSal drop constraint NoE8")
+        End Try
+        Assert.Equal({"E1 U2", "E9 U1"}, Rows("select ESSNo || ' ' || Unit from EmpMain order by 1").Select(Function(r) r(0).ToString()).ToArray())
+        Assert.Equal({"Successfully Changed Please Continue"}, Messages)
+        f.Text0.Text = "e1"
         f.Button1.PerformClick()
         Assert.Equal("Record Not Found ", f.TxtDet.Text)
         f.Close()
