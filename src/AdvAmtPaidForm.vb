@@ -229,16 +229,17 @@ Public Class AdvAmtPaidForm
                 StrVar = StrVar & "<html>" & vbCrLf & "<body>" & vbCrLf
                 StrVar = StrVar & "<table align=center border=1 bordercolor=#DDDDDD width=80% cellpadding=0 cellspacing=0>" & vbCrLf
                 StrVar = StrVar & "<tr> <td width=50% colspan=3>=========== Company Name ===========</td>"
-                StrVar = StrVar & "<td width=50% colspan=3> Monthly Statement of Advances Paid </td></tr>" & vbCrLf
+                StrVar = StrVar & "<td width=50% colspan=4> Monthly Statement of Advances Paid </td></tr>" & vbCrLf
                 StrVar = StrVar & "<tr> <td colspan=3>=========== Address Line1  ===========</td>"
-                StrVar = StrVar & "<td colspan=1> Month  " & Format(cmDate.Value, "MM/yyyy") & "</td> <td colspan=2 align=right>PageNo : " & n2Var & "</td></tr>" & vbCrLf
+                StrVar = StrVar & "<td colspan=1> Month  " & Format(cmDate.Value, "MM/yyyy") & "</td> <td colspan=3 align=right>PageNo : " & n2Var & "</td></tr>" & vbCrLf
                 StrVar = StrVar & "<tr> <td colspan=3>=========== Address Line2  ===========</td>"
-                StrVar = StrVar & "<td colspan=3> Unit : " & Combo1.Text & "</td></tr>" & vbCrLf
+                StrVar = StrVar & "<td colspan=4> Unit : " & Combo1.Text & "</td></tr>" & vbCrLf
                 StrVar = StrVar & "<tr> <td width=10% align=center>EssNo</td>"
                 StrVar = StrVar & "<td  width=20% align=center>Name</td>"
                 StrVar = StrVar & "<td  width=10% align=center>Unit</td>"
                 StrVar = StrVar & "<td width=10% align=center>Days</td>"
                 StrVar = StrVar & "<td width=10% align=center>AdvAmt</td>"
+                StrVar = StrVar & "<td width=10% align=center>Total</td>"
                 StrVar = StrVar & "<td width=20% align=center>Signature</td>" & vbCrLf
             End If
             StrVar = StrVar & "<tr> <td align=left>" & MSF.Rows(n1Var).Cells(1).Value & "</td>"
@@ -246,7 +247,8 @@ Public Class AdvAmtPaidForm
             StrVar = StrVar & "<td  align=left>" & Microsoft.VisualBasic.Left(MSF.Rows(n1Var).Cells(3).Value & "", 25) & "</td>"
             StrVar = StrVar & "<td align=right>" & MSF.Rows(n1Var).Cells(5).Value & "</td>"
             StrVar = StrVar & "<td align=right>" & MSF.Rows(n1Var).Cells(4).Value & "</td>"
-            StrVar = StrVar & "<td  align=right>" & MSF.Rows(n1Var).Cells(6).Value & "</td>" & vbCrLf
+            StrVar = StrVar & "<td  align=right>" & MSF.Rows(n1Var).Cells(6).Value & "</td>"
+            StrVar = StrVar & "<td></td>" & vbCrLf
             n1Var = n1Var + 1
             If n1Var Mod 45 = 0 Then
                 n2Var = n2Var + 1
@@ -275,6 +277,12 @@ Public Class AdvAmtPaidForm
         PS1 = New System.Drawing.Printing.PaperSize("LegalSize", 700, 1050)
         PrintDocument1.DefaultPageSettings.PaperSize = PS1
         PrintDocument1.DefaultPageSettings.Landscape = False
+    End Sub
+
+    Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
+        ' Each print job starts again at the grid's first row.
+        n1Var = 0
+        rnoVar = MSF.RowCount - 1
     End Sub
 
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
@@ -307,20 +315,25 @@ Public Class AdvAmtPaidForm
         e.Graphics.DrawString("Unit", MyFont, Brushes.Black, 180, y_pos)
         e.Graphics.DrawString("Days", MyFont, Brushes.Black, 350, y_pos)
         e.Graphics.DrawString("AdvAmt", MyFont, Brushes.Black, 400, y_pos)
-        e.Graphics.DrawString("Signature", MyFont, Brushes.Black, 450, y_pos)
+        e.Graphics.DrawString("Total", MyFont, Brushes.Black, 450, y_pos)
+        e.Graphics.DrawString("Signature", MyFont, Brushes.Black, 500, y_pos)
         e.Graphics.DrawLine(Pens.Gray, 20, y_pos + 15, 1000, y_pos + 15)
-        For I = 0 To rnoVar
+        ' Rows are drawn from n1Var on, 45 to a page, leaving out the grid's last row as the HTML
+        ' print does.
+        Do While n1Var < rnoVar
             y_pos = y_pos + 20
-            e.Graphics.DrawString(MSF.Rows(I).Cells(1).Value, MyFont, Brushes.Black, 120, y_pos)
-            e.Graphics.DrawString(MSF.Rows(I).Cells(2).Value, MyFont, Brushes.Black, 180, y_pos)
-            e.Graphics.DrawString(MSF.Rows(I).Cells(3).Value, MyFont, Brushes.Black, 350, y_pos)
-            e.Graphics.DrawString(MSF.Rows(I).Cells(5).Value, MyFont, Brushes.Black, 450, y_pos)
-            e.Graphics.DrawString(MSF.Rows(I).Cells(6).Value, MyFont, Brushes.Black, 20, y_pos)
-        Next
+            e.Graphics.DrawString(MSF.Rows(n1Var).Cells(1).Value, MyFont, Brushes.Black, 20, y_pos)
+            e.Graphics.DrawString(MSF.Rows(n1Var).Cells(2).Value, MyFont, Brushes.Black, 120, y_pos)
+            e.Graphics.DrawString(MSF.Rows(n1Var).Cells(3).Value, MyFont, Brushes.Black, 180, y_pos)
+            e.Graphics.DrawString(MSF.Rows(n1Var).Cells(5).Value, MyFont, Brushes.Black, 350, y_pos)
+            e.Graphics.DrawString(MSF.Rows(n1Var).Cells(4).Value, MyFont, Brushes.Black, 400, y_pos)
+            e.Graphics.DrawString(MSF.Rows(n1Var).Cells(6).Value, MyFont, Brushes.Black, 450, y_pos)
+            n1Var = n1Var + 1
+            If n1Var Mod 45 = 0 Then Exit Do
+        Loop
         e.Graphics.DrawLine(Pens.Gray, 20, y_pos, 1000, y_pos)
-        n1Var = n1Var + 1
-        ' Another page is requested only when the counter is a multiple of 45 and has not reached
-        ' rnoVar. Otherwise HasMorePages stays False.
+        ' Another page is requested only when this one is full, the counter a multiple of 45, and
+        ' has not reached rnoVar. Otherwise HasMorePages stays False.
         If n1Var = rnoVar Then
             e.HasMorePages = False
         Else
@@ -346,15 +359,15 @@ Public Class AdvAmtPaidForm
         ws.Range("A2").Value = "Month  " & Format(cmDate.Value, "MM/yyyy")
         For I = 0 To 6
             ' Chr(I + 65) maps column index 0..6 to the letters A..G. This scheme only reaches
-            ' column Z.
-            StrVar = Chr(I + 65) & "1"
+            ' column Z. The headers go in row 3, below the title and month lines.
+            StrVar = Chr(I + 65) & "3"
             ws.Range(StrVar).Value = MSF.Columns(I).HeaderText
         Next
         While n1Var < rnoVar
             For K = 0 To 6
-                ' Grid row n1Var goes to sheet row n1Var + 2, below the header row. Only grid
+                ' Grid row n1Var goes to sheet row n1Var + 4, below the header row. Only grid
                 ' columns 0 to 6 are exported.
-                StrVar = Chr(K + 65) & (n1Var + 2).ToString
+                StrVar = Chr(K + 65) & (n1Var + 4).ToString
                 ws.Range(StrVar).Value = MSF.Rows(n1Var).Cells(K).Value
             Next
             n1Var = n1Var + 1

@@ -163,9 +163,33 @@ Public Class ReportTests1
         Assert.Equal("1250", g(3)(6))
         f.ButtonPrint.PerformClick()
         Assert.Contains("Monthly Statement of Advances Paid", Page())
-        Assert.Contains("<td  align=left>Anil Das</td><td  align=left>U1</td><td align=right>16</td><td align=right>833</td><td  align=right>417</td>", Page())
+        ' The month's amount goes under Total, and the Signature cell is left to be signed.
+        Assert.Contains("<td width=10% align=center>AdvAmt</td><td width=10% align=center>Total</td><td width=20% align=center>Signature</td>", Page())
+        Assert.Contains("<td  align=left>Anil Das</td><td  align=left>U1</td><td align=right>16</td><td align=right>833</td><td  align=right>417</td><td></td>", Page())
         f.ButExcel.PerformClick()
-        Assert.Equal(417.0, CDbl(Sheet("eagleExcelSheet.xlsx")(2)("G")))
+        ' The title and month lines stay above the headers in row 3.
+        Dim s = Sheet("eagleExcelSheet.xlsx")
+        Assert.Equal({"Monthly Statement of Advances Paid ", "Month  03/2021", "Sl No"}, s.Take(3).Select(Function(r) CStr(r("A"))))
+        Assert.Equal(417.0, CDbl(s(4)("G")))
+        f.Close()
+    End Sub
+
+    <Fact>
+    Public Sub BonusPrintDocumentRunsOnToASecondPageAfterFortyFiveRows()
+        Admin(TestDatabase, "insert into EmpMain(ESSNo, eName, Unit, BonusAmt) select 'F' || n, 'Worker ' || n, 'U1', 833 from generate_series(10, 59) n")
+        Admin(TestDatabase, "insert into AttnSal(aMonth, EssNo, eName, Unit, wDays, salNo, LBAmt) select '2021-03-01', 'F' || n, 'Worker ' || n, 'U1', 31, 1, 833 from generate_series(10, 59) n")
+        Dim f = Opened(New AdvAmtPaidForm, "U1")
+        f.butDisDetails.PerformClick()
+        f.ButtonPrint.PerformClick()
+        ' 52 employees and the total: 45 rows on the first page and the rest on a second, in each job.
+        Dim pages As Integer
+        AddHandler f.PrintDocument1.PrintPage, Sub(o, e) pages += 1
+        f.PrintDocument1.PrintController = New Drawing.Printing.PreviewPrintController()
+        f.PrintDocument1.Print()
+        Assert.Equal(2, pages)
+        pages = 0
+        f.PrintDocument1.Print()
+        Assert.Equal(2, pages)
         f.Close()
     End Sub
 
