@@ -295,7 +295,7 @@ Public Class AdvAmtPaidForm
         MyFont = New Font("Arial", 10)
         e.Graphics.DrawString("=========== Company Name ===========", MyFont, Brushes.Black, x_pos, y_pos)
         x_pos = 400
-        e.Graphics.DrawString("PT MONTHLY STATEMENT", MyFont, Brushes.Black, x_pos, y_pos)
+        e.Graphics.DrawString("Monthly Statement of Advances Paid", MyFont, Brushes.Black, x_pos, y_pos)
         y_pos = y_pos + 20
         x_pos = 20
         e.Graphics.DrawString("=========== Address Line1  ===========", MyFont, Brushes.Black, x_pos, y_pos)
