@@ -271,26 +271,30 @@ Public Class BonusReportForm
 				StrVar = StrVar & "<body>" & vbCrLf
 				StrVar = StrVar & "<table align=center border=1 bordercolor=#DDDDDD width=80% cellpadding=0 cellspacing=0>" & vbCrLf
 				StrVar = StrVar & "<tr> <td width=50% colspan=4>=========== Company Name ===========</td>"
-				StrVar = StrVar & "<td width=50% colspan=4> PT MONTHLY STATEMENT </td></tr>" & vbCrLf
+				StrVar = StrVar & "<td width=50% colspan=4> Bonus STATEMENT </td></tr>" & vbCrLf
 				StrVar = StrVar & "<tr> <td colspan=4>=========== Address Line1  ===========</td>"
 				StrVar = StrVar & "<td colspan=2> Month  " & Format(FromDate.Value, "MM/yyyy") & "</td> <td colspan=2 align=right>PageNo : " & n2Var & "</td></tr>" & vbCrLf
 				StrVar = StrVar & "<tr> <td colspan=4>=========== Address Line2  ===========</td>"
 				StrVar = StrVar & "<td colspan=4> " & Combo1.Text & "</td></tr>" & vbCrLf
-				StrVar = StrVar & "<tr> <td width=12% align=center>PT No</td>"
-				StrVar = StrVar & "<td  width=10% align=center>ESSNo</td>"
-				StrVar = StrVar & "<td colspan=3 align=center>Name</td>"
-				StrVar = StrVar & "<td width=5% align=center>Days</td>"
-				StrVar = StrVar & "<td width=10% align=center>Salary</td>"
-				StrVar = StrVar & "<td width=10% align=center>PT Amt</td>" & vbCrLf
+				' The headings are the grid's own, so they name the columns of whichever view is shown;
+				' the Summary view has only three columns.
+				StrVar = StrVar & "<tr> <td width=12% align=center>" & MSF.Columns(0).HeaderText & "</td>"
+				StrVar = StrVar & "<td  width=10% align=center>" & MSF.Columns(1).HeaderText & "</td>"
+				StrVar = StrVar & "<td colspan=3 align=center>" & MSF.Columns(2).HeaderText & "</td>"
+				StrVar = StrVar & "<td width=5% align=center>" & If(MSF.ColumnCount > 3, MSF.Columns(3).HeaderText, "") & "</td>"
+				StrVar = StrVar & "<td width=10% align=center>" & If(MSF.ColumnCount > 4, MSF.Columns(4).HeaderText, "") & "</td>"
+				StrVar = StrVar & "<td width=10% align=center>" & If(MSF.ColumnCount > 5, MSF.Columns(5).HeaderText, "") & "</td>" & vbCrLf
 			End If
 
 			StrVar = StrVar & "<tr> <td width=15% align=left>" & MSF.Rows(n1Var).Cells(0).Value & "</td>"
 			StrVar = StrVar & "<td  align=left>" & MSF.Rows(n1Var).Cells(1).Value & "</td>"
 			' Appending "" turns an empty cell into text before it is cut to 25 characters.
 			StrVar = StrVar & "<td colspan=3  align=left>" & Strings.Left((MSF.Rows(n1Var).Cells(2).Value & ""), 25) & "</td>"
-			StrVar = StrVar & "<td align=right>" & Math.Round(MSF.Rows(n1Var).Cells(3).Value, 0) & "</td>"
-			StrVar = StrVar & "<td align=right>" & MSF.Rows(n1Var).Cells(4).Value & "</td>"
-			StrVar = StrVar & "<td  align=right>" & MSF.Rows(n1Var).Cells(5).Value & "</td>" & vbCrLf
+			' The views round their amounts as they fill the grid, and their text cells (a name, "Yes")
+			' print as they are.
+			StrVar = StrVar & "<td align=right>" & If(MSF.ColumnCount > 3, MSF.Rows(n1Var).Cells(3).Value, "") & "</td>"
+			StrVar = StrVar & "<td align=right>" & If(MSF.ColumnCount > 4, MSF.Rows(n1Var).Cells(4).Value, "") & "</td>"
+			StrVar = StrVar & "<td  align=right>" & If(MSF.ColumnCount > 5, MSF.Rows(n1Var).Cells(5).Value, "") & "</td>" & vbCrLf
 			n1Var += 1
 			If n1Var Mod 45 = 0 Then
 				n2Var = n2Var + 1
@@ -391,16 +395,16 @@ Public Class BonusReportForm
 		excelSheet.Range("A2").Value = "Month  " & Format(FromDate.Value, "MM/yyyy")
 
 		For I = 0 To n2Var
-			' Column letters come from the character code: I = 3 gives "D1". This only covers
-			' columns A to Z.
-			StrVar = Chr(I + 65) & "1"
+			' Column letters come from the character code: I = 3 gives "D3". This only covers
+			' columns A to Z. The headers go in row 3, below the title and month lines.
+			StrVar = Chr(I + 65) & "3"
 			excelSheet.Range(StrVar).Value = MSF.Columns(I).HeaderText
 		Next I
 
 		While n1Var < rnoVar
 			For K = 0 To n2Var
-				' Grid row n is written to sheet row n + 2.
-				StrVar = Chr(K + 65) & (n1Var + 2)
+				' Grid row n is written to sheet row n + 4.
+				StrVar = Chr(K + 65) & (n1Var + 4)
 				excelSheet.Range(StrVar).Value = MSF.Rows(n1Var).Cells(K).Value
 			Next K
 
@@ -461,7 +465,7 @@ Public Class BonusReportForm
 			For J = 0 To I
 				TotalVar = TotalVar + MSF.Rows(J).Cells(K).Value
 			Next J
-			MSF.Rows(J).Cells(2).Value = "Total"
+			MSF.Rows(J).Cells(0).Value = "Total"
 			MSF.Rows(J).Cells(K).Value = TotalVar
 		Next K
 	End Sub

@@ -164,15 +164,15 @@ Public Class LBPeriodwiseForm
             If Conn02.State = ConnectionState.Open Then Conn02.Close()
             Conn02.Open()
             Cmd1 = New SqlClient.SqlCommand("select wDays,LBAmt,(ExwDays+ ExotwDays) as Exwdays1 from attnsal" _
-           & " where essno=@essno and Unit = @Unit" _
+           & " where essno=@essno and Unit = @Unit and LBAmt > 0" _
            & " and (aMonth >=@fromMonth and aMonth <= @toMonth)", Conn02)
             Cmd1.Parameters.AddWithValue("@essno", DR2.Item("EssNo"))
             Cmd1.Parameters.AddWithValue("@Unit", UnitVar)
             Cmd1.Parameters.AddWithValue("@fromMonth", DateFormat(cmDate.Value))
-            Cmd1.Parameters.AddWithValue("@toMonth", DateFormat(cmDate.Value.AddMonths(6)))
+            Cmd1.Parameters.AddWithValue("@toMonth", DateFormat(cmDate.Value.AddMonths(5)))
             DR1 = Cmd1.ExecuteReader
-            ' An employee is listed only when the first row this range query returns has a
-            ' positive LBAmt. A NULL LBAmt counts as 0.
+            ' An employee is listed when any of the six months shown has a row with a positive
+            ' LBAmt. A NULL LBAmt counts as 0.
             If DR1.Read Then
                 If IIf(IsDBNull(DR1.Item(1)), 0, DR1.Item(1)) > 0 Then
                     MSF.Rows(I).Cells(0).Value = DR2.Item("ESSNo").ToString
@@ -201,7 +201,7 @@ Public Class LBPeriodwiseForm
                 Conn.Open()
                 Dim Cmd1 As SqlClient.SqlCommand
                 Dim DR1 As SqlClient.SqlDataReader
-                Cmd1 = New SqlClient.SqlCommand("select wDays,LBAmt,(ExwDays+ ExotwDays) as Exwdays1 from attnsal where essno=@essno and Unit = @Unit and aMonth=@aMonth", Conn)
+                Cmd1 = New SqlClient.SqlCommand("select wDays,LBAmt,(ExwDays+ ExotwDays) as Exwdays1 from attnsal where essno=@essno and Unit = @Unit and aMonth=@aMonth and salNo=1", Conn)
                 Cmd1.Parameters.AddWithValue("@essno", MSF.Rows(I).Cells(0).Value)
                 Cmd1.Parameters.AddWithValue("@Unit", MSF.Rows(I).Cells(1).Value)
                 Cmd1.Parameters.AddWithValue("@aMonth", DateFormat(mDate))
@@ -280,10 +280,10 @@ Public Class LBPeriodwiseForm
             If Conn02.State = ConnectionState.Open Then Conn02.Close()
             Conn02.Open()
             Cmd1 = New SqlClient.SqlCommand("select wDays,LBAmt,(ExwDays+ ExotwDays) as Exwdays1 from attnsal" _
-           & " where essno=@essno and (aMonth >=@fromMonth and aMonth <= @toMonth)", Conn02)
+           & " where essno=@essno and LBAmt > 0 and (aMonth >=@fromMonth and aMonth <= @toMonth)", Conn02)
             Cmd1.Parameters.AddWithValue("@essno", DR2.Item("EssNo"))
             Cmd1.Parameters.AddWithValue("@fromMonth", DateFormat(cmDate.Value))
-            Cmd1.Parameters.AddWithValue("@toMonth", DateFormat(cmDate.Value.AddMonths(6)))
+            Cmd1.Parameters.AddWithValue("@toMonth", DateFormat(cmDate.Value.AddMonths(5)))
             DR1 = Cmd1.ExecuteReader
             If DR1.Read Then
                 If IIf(IsDBNull(DR1.Item(1)), 0, DR1.Item(1)) > 0 Then
@@ -305,7 +305,7 @@ Public Class LBPeriodwiseForm
                 Conn.Open()
                 Dim Cmd1 As SqlClient.SqlCommand
                 Dim DR1 As SqlClient.SqlDataReader
-                Cmd1 = New SqlClient.SqlCommand("select wDays,LBAmt,(ExwDays+ ExotwDays) as Exwdays1 from attnsal where essno=@essno and Unit = @Unit and aMonth=@aMonth", Conn)
+                Cmd1 = New SqlClient.SqlCommand("select wDays,LBAmt,(ExwDays+ ExotwDays) as Exwdays1 from attnsal where essno=@essno and Unit = @Unit and aMonth=@aMonth and salNo=1", Conn)
                 Cmd1.Parameters.AddWithValue("@essno", MSF.Rows(I).Cells(0).Value)
                 Cmd1.Parameters.AddWithValue("@Unit", MSF.Rows(I).Cells(1).Value)
                 Cmd1.Parameters.AddWithValue("@aMonth", DateFormat(mDate))
@@ -452,17 +452,17 @@ Public Class LBPeriodwiseForm
         For I = 0 To 16
             If I Mod 3 = 0 Then
                 ' Chr(I + 68) maps I = 0 to "D", so sheet column D lines up with grid column 3.
-                ' The other headers go to G, J, M, P and S.
-                StrVar = Chr(I + 68) & "1"
+                ' The other headers go to G, J, M, P and S, in row 3 below the title and month.
+                StrVar = Chr(I + 68) & "3"
                 exSheet.Range(StrVar).Value = MSF.Columns(I + 3).HeaderText
             End If
         Next
 
         While n1Var < rnoVar
             For K = 0 To 20
-                ' Chr(K + 65) maps K = 0 to "A" and K = 20 to "U". Grid row 0 goes to sheet row 2,
+                ' Chr(K + 65) maps K = 0 to "A" and K = 20 to "U". Grid row 0 goes to sheet row 4,
                 ' below the header row.
-                StrVar = Chr(K + 65) & n1Var + 2
+                StrVar = Chr(K + 65) & n1Var + 4
                 exSheet.Range(StrVar).Value = MSF.Rows(n1Var).Cells(K).Value
             Next
             n1Var = n1Var + 1

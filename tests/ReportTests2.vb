@@ -157,7 +157,34 @@ Public Class ReportTests2
         Assert.Contains("<td align=right>31</td><td align=right>666</td>", Page())
         f.ButExcel.PerformClick()
         Dim s = Sheet("reportExcelSheet.xlsx")
-        Assert.Equal({"Jan", "E3", "666"}, {Cell(s, "D1"), Cell(s, "A3"), Cell(s, "K3")})
+        ' The title and month lines stay above the month headers in row 3.
+        Assert.Equal({"BONUS Period STATEMENT ", "Month  01/2020", "Jan", "E3", "666"}, {Cell(s, "A1"), Cell(s, "A2"), Cell(s, "D3"), Cell(s, "A5"), Cell(s, "K5")})
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub BonusPeriodwiseListsWhoeverHasBonusInTheSixMonthsShown()
+        ' Sita Devi's bonus of February counts though her January row has none, and February shows
+        ' her monthly sheet, not the additional one saved before it; E4's bonus of July lies past
+        ' the six months from January.
+        Admin(TestDatabase, "insert into EmpMain (ESSNo, eName, Unit) values ('E4', 'Ravi Shankar', 'U1');" &
+            "insert into AttnSal (aMonth, EssNo, eName, Unit, salNo, wDays, LBAmt) values " &
+            "('2020-02-01', 'E2', 'Sita Devi', 'U1', 2, 3, 0), ('2020-02-01', 'E2', 'Sita Devi', 'U1', 1, 29, 700)," &
+            "('2020-07-01', 'E4', 'Ravi Shankar', 'U1', 1, 31, 833)")
+        Dim f = Open(Of LBPeriodwiseForm)("Bonus Periodwise")
+        f.Combo1.Text = "U1"
+        f.cmDate.Value = New Date(2020, 1, 1)
+        f.butDisDetails.PerformClick()
+        Dim g = Grid(f.MSF)
+        Assert.Equal({"E2", "U1", "Sita Devi", "31", "0", "1", "29", "700", "0", "31", "0", "0"}, g(1).Take(12).ToArray())
+        Assert.Equal({"80", "2203", "0"}, g(0).Skip(25).Take(3).ToArray())
+        Assert.Equal({"91", "700", "1"}, g(1).Skip(25).Take(3).ToArray())
+        Assert.DoesNotContain("E4", g.Select(Function(r) r(0)))
+        f.butDisAll.PerformClick()
+        g = Grid(f.MSF)
+        Assert.Equal({"E1", "E2", "E3"}, g.Take(3).Select(Function(r) r(0)).ToArray())
+        Assert.Equal({"29", "700"}, g(1).Skip(6).Take(2).ToArray())
+        Assert.DoesNotContain("E4", g.Select(Function(r) r(0)))
         Main.Close()
     End Sub
 
@@ -183,7 +210,7 @@ Public Class ReportTests2
         g = Grid(f.MSF)
         Assert.Equal({"U1", "26447", "2203"}, g(0))
         Assert.Equal({"U2", "7995", "666"}, g(1))
-        Assert.Equal({"", "34442", "2869"}, g(3))
+        Assert.Equal({"Total", "34442", "2869"}, g(3))
         f.DateTimePicker1.Value = New Date(2020, 4, 10)
         f.butDisCForm.PerformClick()
         g = Grid(f.MSF)
@@ -193,7 +220,37 @@ Public Class ReportTests2
         Assert.Contains("<td  align=right>2203</td><td  align=right>2203</td><td  align=right>10/Apr/2020</td>", Page())
         f.ButExcel.PerformClick()
         Dim s = Sheet("eagleExcelSheet.xlsx")
-        Assert.Equal({"E1", "Sita Devi", "2203"}, {Cell(s, "A2"), Cell(s, "B3"), Cell(s, "O5")})
+        ' The title and month lines stay above the headers in row 3.
+        Assert.Equal({"Bonus STATEMENT ", "Month  01/2020", "E1", "Sita Devi", "2203"}, {Cell(s, "A1"), Cell(s, "A2"), Cell(s, "A4"), Cell(s, "B5"), Cell(s, "O7")})
+        Main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub BonusPrintShowsEachViewUnderItsOwnHeadings()
+        Dim f = Open(Of BonusReportForm)("Bonus Payslip and Form C")
+        Dim print = Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.ButtonPrint, {EventArgs.Empty})
+        f.Combo1.Text = "U1"
+        f.FromDate.Value = New Date(2020, 1, 1)
+        f.ToDate.Value = New Date(2020, 3, 1)
+        f.butDisDetails.PerformClick()
+        print()
+        Dim html As String = Page()
+        Assert.Contains("Bonus STATEMENT", html)
+        Assert.Contains("<td width=12% align=center>ESS No</td><td  width=10% align=center>Name</td><td colspan=3 align=center>Basic</td><td width=5% align=center>Bonus</td>", html)
+        Assert.Contains("<td width=15% align=left>E1</td><td  align=left>Ram Kumar</td><td colspan=3  align=left>26447</td><td align=right>2203</td>", html)
+        f.butDisAll.PerformClick()
+        print()
+        html = Page()
+        Assert.Contains("<td width=12% align=center>A/c No</td><td  width=10% align=center>RefNo</td><td colspan=3 align=center>EssNo</td><td width=5% align=center>Name</td><td width=10% align=center>Unit</td><td width=10% align=center>Bonus</td>", html)
+        Assert.Contains("<td width=15% align=left>AC1</td><td  align=left>R1</td><td colspan=3  align=left>E1</td><td align=right>Ram Kumar</td><td align=right>U1</td><td  align=right>2203</td>", html)
+        f.ButtonSummary.PerformClick()
+        print()
+        html = Page()
+        Assert.Contains("<td width=12% align=center>Unit</td><td  width=10% align=center>Amount</td><td colspan=3 align=center>Bonus</td><td width=5% align=center></td>", html)
+        Assert.Contains("<td width=15% align=left>U2</td><td  align=left>7995</td><td colspan=3  align=left>666</td><td align=right></td><td align=right></td><td  align=right></td>", html)
+        f.butDisCForm.PerformClick()
+        print()
+        Assert.Contains("<td colspan=3  align=left></td><td align=right>Yes</td>", Page())
         Main.Close()
     End Sub
 
