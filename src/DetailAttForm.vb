@@ -372,6 +372,13 @@ Public Class DetailAttForm
         StrPath = "file:///" & System.IO.Path.GetFullPath(".\htmlfile.htm")
         Process.Start(StrPath)
     End Sub
+    Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
+        ' The unit print button closes Conn under DR1p once its page is written, so each print job
+        ' runs the button's query again on an open connection.
+        If Conn.State = ConnectionState.Open Then Conn.Close()
+        Conn.Open()
+        DR1p = Cmd1p.ExecuteReader
+    End Sub
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Dim AssemblyPath As String = System.Reflection.Assembly.GetExecutingAssembly().Location
         Dim dir As String = System.IO.Path.GetDirectoryName(AssemblyPath)
@@ -415,6 +422,7 @@ Public Class DetailAttForm
                 End If
             End If
         End While
+        If Conn.State = ConnectionState.Open Then Conn.Close()
     End Sub
     Private Sub PP1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PP1.Load
         ' PaperSize is in hundredths of an inch, so this is 15 by 10.5 inches.

@@ -260,6 +260,22 @@ Public Class ReportTests1
         Assert.Contains("Mar/2021", html)
         Assert.Contains("<td align=left valign=top>2</td><td align=left valign=top>E1</td><td align=left valign=top>Ram Kumar<br>Sita Ram </td><td align=left valign=top>M</td><td align=left valign=top>Gu </td>", html)
         Assert.Contains("<td align=right valign=top>10000</td><td align=center valign=top>" & g(1)(11) & "</td>", html)
+        ' The print document reads the unit print's rows again after that button closed them. Its
+        ' form image, which the program finds beside itself on Windows, is put where this machine
+        ' looks for that path: GDI+ reads its backslash as part of a name, File.Exists as a separator.
+        Dim image As String = IO.Path.GetDirectoryName(GetType(DetailAttForm).Assembly.Location) & "\newformt2.png"
+        Using b As New Drawing.Bitmap(10, 10)
+            b.Save(image, Drawing.Imaging.ImageFormat.Png)
+            b.Save(image.Replace("\", "/"), Drawing.Imaging.ImageFormat.Png)
+        End Using
+        Dim pages As Integer
+        AddHandler f.PrintDocument1.PrintPage, Sub(o, e) pages += 1
+        f.PrintDocument1.PrintController = New Drawing.Printing.PreviewPrintController()
+        f.PrintDocument1.Print()
+        Assert.True(pages >= 2)
+        pages = 0
+        f.PrintDocument1.Print()
+        Assert.True(pages >= 2)
         f.Close()
     End Sub
 
