@@ -320,6 +320,12 @@ Public Class BonusReportForm
 	End Sub
 
 
+	Private Sub PrintDocument1_BeginPrint(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintEventArgs) Handles PrintDocument1.BeginPrint
+		' Each print job starts again at the grid's first row.
+		n1Var = 0
+		rnoVar = MSF.RowCount - 1
+	End Sub
+
 	Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
 		Dim Times As New Font("Verdana", 10)
 		Dim r1, c1 As Integer
@@ -329,7 +335,7 @@ Public Class BonusReportForm
 		Times = New Font("Arial", 10)
 		e.Graphics.DrawString("=========== Company Name ===========", Times, Brushes.Black, c1, r1)
 		c1 = 400
-		e.Graphics.DrawString("PT MONTHLY STATEMENT", Times, Brushes.Black, c1, r1)
+		e.Graphics.DrawString("Bonus STATEMENT", Times, Brushes.Black, c1, r1)
 
 		r1 = r1 + 20 : c1 = 20
 		e.Graphics.DrawString("=========== Address Line1  ===========", Times, Brushes.Black, c1, r1)
@@ -344,27 +350,30 @@ Public Class BonusReportForm
 		r1 = r1 + 20
 		e.Graphics.DrawLine(Pens.Gray, 20, r1, 1000, r1)
 		r1 = r1 + 5
-		e.Graphics.DrawString("PT No", Times, Brushes.Black, 20, r1)
-		e.Graphics.DrawString("ESS No", Times, Brushes.Black, 120, r1)
-		e.Graphics.DrawString("Name", Times, Brushes.Black, 180, r1)
-		e.Graphics.DrawString("Days", Times, Brushes.Black, 350, r1)
-		e.Graphics.DrawString("Salary", Times, Brushes.Black, 400, r1)
-		e.Graphics.DrawString("PTAmt", Times, Brushes.Black, 450, r1)
+		' As in the HTML print, the headings are the grid's own; the Summary view has three columns.
+		e.Graphics.DrawString(MSF.Columns(0).HeaderText, Times, Brushes.Black, 20, r1)
+		e.Graphics.DrawString(MSF.Columns(1).HeaderText, Times, Brushes.Black, 120, r1)
+		e.Graphics.DrawString(MSF.Columns(2).HeaderText, Times, Brushes.Black, 180, r1)
+		e.Graphics.DrawString(If(MSF.ColumnCount > 3, MSF.Columns(3).HeaderText, ""), Times, Brushes.Black, 350, r1)
+		e.Graphics.DrawString(If(MSF.ColumnCount > 4, MSF.Columns(4).HeaderText, ""), Times, Brushes.Black, 400, r1)
+		e.Graphics.DrawString(If(MSF.ColumnCount > 5, MSF.Columns(5).HeaderText, ""), Times, Brushes.Black, 450, r1)
 		e.Graphics.DrawLine(Pens.Gray, 20, r1 + 15, 1000, r1 + 15)
 
-		' Every row from 0 to rnoVar is drawn 20 units apart below the header on the same page.
-		For I = 0 To rnoVar
+		' Rows from n1Var on are drawn 20 units apart below the header, 45 to a page, leaving out
+		' the grid's last row as the HTML print does.
+		Do While n1Var < rnoVar
 			r1 = r1 + 20
-			e.Graphics.DrawString(MSF.Rows(I).Cells(0).Value, Times, Brushes.Black, 20, r1)
-			e.Graphics.DrawString(MSF.Rows(I).Cells(1).Value, Times, Brushes.Black, 120, r1)
-			e.Graphics.DrawString(MSF.Rows(I).Cells(2).Value, Times, Brushes.Black, 180, r1)
-			e.Graphics.DrawString(MSF.Rows(I).Cells(3).Value, Times, Brushes.Black, 350, r1)
-			e.Graphics.DrawString(MSF.Rows(I).Cells(4).Value, Times, Brushes.Black, 400, r1)
-			e.Graphics.DrawString(MSF.Rows(I).Cells(5).Value, Times, Brushes.Black, 450, r1)
-		Next I
+			e.Graphics.DrawString(MSF.Rows(n1Var).Cells(0).Value, Times, Brushes.Black, 20, r1)
+			e.Graphics.DrawString(MSF.Rows(n1Var).Cells(1).Value, Times, Brushes.Black, 120, r1)
+			e.Graphics.DrawString(MSF.Rows(n1Var).Cells(2).Value, Times, Brushes.Black, 180, r1)
+			e.Graphics.DrawString(If(MSF.ColumnCount > 3, MSF.Rows(n1Var).Cells(3).Value, ""), Times, Brushes.Black, 350, r1)
+			e.Graphics.DrawString(If(MSF.ColumnCount > 4, MSF.Rows(n1Var).Cells(4).Value, ""), Times, Brushes.Black, 400, r1)
+			e.Graphics.DrawString(If(MSF.ColumnCount > 5, MSF.Rows(n1Var).Cells(5).Value, ""), Times, Brushes.Black, 450, r1)
+			n1Var += 1
+			If n1Var Mod 45 = 0 Then Exit Do
+		Loop
 		e.Graphics.DrawLine(Pens.Gray, 20, r1, 1000, r1)
 
-		n1Var += 1
 		If n1Var = rnoVar Then
 			e.HasMorePages = False
 		Else

@@ -255,6 +255,27 @@ Public Class ReportTests2
     End Sub
 
     <Fact>
+    Public Sub BonusPrintDocumentRunsOnToASecondPageAfterFortyFiveRows()
+        Admin(TestDatabase, "insert into AttnSal (aMonth, EssNo, eName, Unit, salNo, wDays, LBAmt) select '2020-01-01', 'F' || n, 'Worker ' || n, 'U1', 1, 31, 833 from generate_series(10, 59) n")
+        Dim f = Open(Of BonusReportForm)("Bonus Payslip and Form C")
+        f.Combo1.Text = "U1"
+        f.FromDate.Value = New Date(2020, 1, 1)
+        f.ToDate.Value = New Date(2020, 3, 1)
+        f.butDisDetails.PerformClick()
+        Dim pages As Integer
+        AddHandler f.PrintDocument1.PrintPage, Sub(o, e) pages += 1
+        f.PrintDocument1.PrintController = New Drawing.Printing.PreviewPrintController()
+        f.PrintDocument1.Print()
+        Assert.Equal(2, pages)
+        ' The Summary's three columns print on one page.
+        f.ButtonSummary.PerformClick()
+        pages = 0
+        f.PrintDocument1.Print()
+        Assert.Equal(1, pages)
+        Main.Close()
+    End Sub
+
+    <Fact>
     Public Sub SummaryShowsTheMonthsSalaryESIPFPTBonusAdditionalSalaryAndLWF()
         Dim f = Open(Of SummaryReportForm)("Sal, ESI, PF Summary")
         f.cmDate.Value = New Date(2020, 3, 1)
