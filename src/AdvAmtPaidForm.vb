@@ -332,8 +332,8 @@ Public Class AdvAmtPaidForm
             If n1Var Mod 45 = 0 Then Exit Do
         Loop
         e.Graphics.DrawLine(Pens.Gray, 20, y_pos, 1000, y_pos)
-        ' Another page is requested only when this one is full, the counter a multiple of 45, and
-        ' has not reached rnoVar. Otherwise HasMorePages stays False.
+        ' Another page is requested only when this one is full (the counter a multiple of 45) and
+        ' the counter has not reached rnoVar. Otherwise HasMorePages stays False.
         If n1Var = rnoVar Then
             e.HasMorePages = False
         Else

@@ -172,7 +172,7 @@ Public Class LBPeriodwiseForm
             Cmd1.Parameters.AddWithValue("@toMonth", DateFormat(cmDate.Value.AddMonths(5)))
             DR1 = Cmd1.ExecuteReader
             ' An employee is listed when any of the six months shown has a row with a positive
-            ' LBAmt. A NULL LBAmt counts as 0.
+            ' LBAmt; a NULL LBAmt does not count.
             If DR1.Read Then
                 If IIf(IsDBNull(DR1.Item(1)), 0, DR1.Item(1)) > 0 Then
                     MSF.Rows(I).Cells(0).Value = DR2.Item("ESSNo").ToString
