@@ -213,9 +213,9 @@ Public Class EmpDetEntryForm
         For I = 0 To 12
             If (I > 25) Then
                 StrVar = "A"
-                StrVar = StrVar & Chr((I Mod 26) + 65) & "1"
+                StrVar = StrVar & Chr((I Mod 26) + 65) & "2"
             Else
-                StrVar = Chr(I + 65) & "1"
+                StrVar = Chr(I + 65) & "2"
             End If
 
             oSheet.Range(StrVar).Value = MSF.Columns(I).HeaderText
@@ -225,9 +225,9 @@ Public Class EmpDetEntryForm
             For K = 0 To 12
                 If K > 25 Then
                     StrVar = "A"
-                    StrVar = StrVar & Chr(K Mod 26 + 65) & Y + 2
+                    StrVar = StrVar & Chr(K Mod 26 + 65) & Y + 3
                 Else
-                    StrVar = Chr(K + 65) & Y + 2
+                    StrVar = Chr(K + 65) & Y + 3
                 End If
                 oSheet.Range(StrVar).Value = MSF.Rows(Y).Cells(K).Value
             Next

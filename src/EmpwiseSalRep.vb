@@ -130,14 +130,14 @@ Public Class EmpwiseSalRep
 
         For I = 0 To 10
             ' Chr(I + 65) maps columns 0 to 10 onto sheet letters A to K.
-            StrVar = (Chr(I + 65)) & "1"
+            StrVar = (Chr(I + 65)) & "2"
             Sheet.Range(StrVar).Value = MSF.Columns(I).HeaderText
         Next
         Do While r < c
             For K = 0 To 10
-                ' Row 1 holds headers, so grid row r goes to sheet row r + 2, for example row 0 to
-                ' A2.
-                StrVar = Chr(K + 65) & r + 2
+                ' Row 1 holds the title and row 2 the headers, so grid row r goes to sheet row r + 3,
+                ' for example row 0 to A3.
+                StrVar = Chr(K + 65) & r + 3
                 Sheet.Range(StrVar).Value = MSF.Rows(r).Cells(K).Value
             Next
             r = r + 1

@@ -391,15 +391,15 @@ Public Class HDFCRepForm
         For I = 0 To 8
             ' Chr(65 + I) maps columns 0 to 8 onto sheet letters A to I. This mapping only holds
             ' for up to 26 columns.
-            StrVar = Chr(I + 65) & "1"
+            StrVar = Chr(I + 65) & "3"
             xlWs.Range(StrVar).Value = MSF.Columns(I).HeaderText
         Next
 
         While n1Var < rnoVar
             For K = 0 To 8
-                ' Grid row n1Var goes to sheet row n1Var + 2, below the headers. Grid row 3,
-                ' column 5 lands in F5.
-                StrVar = Chr(K + 65) & CStr(n1Var + 2)
+                ' Grid row n1Var goes to sheet row n1Var + 4, below the title, the month and the
+                ' headers. Grid row 3, column 5 lands in F7.
+                StrVar = Chr(K + 65) & CStr(n1Var + 4)
                 xlWs.Range(StrVar).Value = MSF.Rows(n1Var).Cells(K).Value
             Next
             n1Var = n1Var + 1

@@ -382,13 +382,13 @@ Public Class InsPolicyRepForm
 
         For I = 0 To 4
             ' Chr(I + 65) maps column index 0 to "A" through 4 to "E".
-            StrVar = Chr(I + 65) & "1"
+            StrVar = Chr(I + 65) & "3"
             WorkSheets.Range(StrVar).Value = MSF.Columns(I).HeaderText
         Next
         Do While n1Var < rnoVar
             For K = 0 To 4
-                ' Grid row n goes to sheet row n + 2, so grid row 0 lands on sheet row 2.
-                StrVar = Chr(K + 65) & n1Var + 2
+                ' Grid row n goes to sheet row n + 4, so grid row 0 lands on sheet row 4.
+                StrVar = Chr(K + 65) & n1Var + 4
                 WorkSheets.Range(StrVar).Value = MSF.Rows(n1Var).Cells(K).Value
             Next
             n1Var += 1

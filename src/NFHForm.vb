@@ -85,14 +85,14 @@ Public Class NFHForm
         objSheets.Range("A1").Value = "Unitwise Salary STATEMENT "
 
         For I = 0 To 1
-            StrVar = Chr(I + Asc("A")) & "1"
+            StrVar = Chr(I + Asc("A")) & "2"
             objSheets.Range(StrVar).Value = MSF.Columns(I).HeaderText
         Next
 
         For Co As Integer = 0 To MSF.RowCount - 2
             For K = 0 To 1
-                ' Sheet row 1 holds the headers, so grid row 0 goes to sheet row 2.
-                StrVar = Chr(K + Asc("A")) & Co + 2
+                ' Sheet row 1 holds the title and row 2 the headers, so grid row 0 goes to sheet row 3.
+                StrVar = Chr(K + Asc("A")) & Co + 3
                 objSheets.Range(StrVar).Value = MSF.Rows(Co).Cells(K).Value
             Next
         Next Co

@@ -412,21 +412,21 @@ Public Class PFRepForm
         StrVar = ""
         oSheet.Range("A1").Value = "PF STATEMENT "
         oSheet.Range("A2").Value = "Month  " & Format(cmDate.Value, "MM/yyyy")
-        oSheet.Range("A1").Value = "PF No"
-        oSheet.Range("B1").Value = "Unit"
-        oSheet.Range("C1").Value = "Name"
+        oSheet.Range("A3").Value = "PF No"
+        oSheet.Range("B3").Value = "Unit"
+        oSheet.Range("C3").Value = "Name"
 
         For I = 0 To 10
             ' Chr(I + 65) turns column index 0 to 10 into letters A to K, so this only works while
             ' the grid has no more than 26 columns.
-            StrVar = Chr(I + 65) & "1"
+            StrVar = Chr(I + 65) & "3"
             oSheet.Range(StrVar).Value = MSF.Columns(I).HeaderText
         Next
         Do While n1Var < rnoVar
             For K = 0 To 10
-                ' Sheet row is grid row plus 2, because row 1 holds the headers and Excel rows
-                ' start at 1. For example, grid row 0 goes to sheet row 2.
-                StrVar = Chr(K + 65) & CStr(n1Var + 2)
+                ' Sheet row is grid row plus 4, because rows 1 to 3 hold the title, the month and
+                ' the headers and Excel rows start at 1. For example, grid row 0 goes to sheet row 4.
+                StrVar = Chr(K + 65) & CStr(n1Var + 4)
                 oSheet.Range(StrVar).Value = MSF.Rows(n1Var).Cells(K).Value
             Next K
             n1Var = n1Var + 1

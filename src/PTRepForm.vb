@@ -377,15 +377,15 @@ Public Class PTRepForm
         For I = 0 To 5
             ' Chr(I + 65) maps a column index to a letter: 0 becomes A and 5 becomes F. This holds
             ' for at most 26 columns.
-            StrVar = Chr(I + 65) & "1"
+            StrVar = Chr(I + 65) & "3"
             WS.Range(StrVar).Value = MSF.Columns(I).HeaderText
         Next
 
         Do While n1Var < rnoVar
             For K = 0 To 5
-                ' Grid row n1Var goes to sheet row n1Var + 2 because row 1 holds the headers. Grid
-                ' row 0 goes to row 2.
-                StrVar = Chr(K + 65) & (n1Var + 2)
+                ' Grid row n1Var goes to sheet row n1Var + 4 because rows 1 to 3 hold the title, the
+                ' month and the headers. Grid row 0 goes to row 4.
+                StrVar = Chr(K + 65) & (n1Var + 4)
                 WS.Range(StrVar).Value = MSF.Rows(n1Var).Cells(K).Value
             Next
             n1Var = n1Var + 1

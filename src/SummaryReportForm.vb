@@ -194,13 +194,13 @@ Public Class SummaryReportForm
         For I = 0 To n2Var
             ' Column letters come from adding to "A", which only covers 26 columns; the widest
             ' report here has 8.
-            StrVar = Chr(I + Asc("A")) & "1"
+            StrVar = Chr(I + Asc("A")) & "3"
             oSheet.Range(StrVar).Value = MSF.Columns(I).HeaderText
         Next
         While n1Var < rnoVar
             For K = 0 To n2Var
-                ' Grid row n goes to sheet row n + 2.
-                StrVar = Chr(K + Asc("A")) & n1Var + 2
+                ' Grid row n goes to sheet row n + 4, below the title, the month and the headers.
+                StrVar = Chr(K + Asc("A")) & n1Var + 4
                 oSheet.Range(StrVar).Value = MSF.Rows(n1Var).Cells(K).Value
             Next
             n1Var = n1Var + 1

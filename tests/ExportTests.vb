@@ -20,10 +20,11 @@ Public Class ExportTests
         f.ButtonExcel.PerformClick()
         Dim sheet = MiniExcel.Query(path).Select(Function(r) CType(r, IDictionary(Of String, Object))).ToList()
         Dim text = Function(row As Integer) "ABCDEFGHIJKLM".Select(Function(c) If(TypeOf sheet(row)(c) Is Date, CDate(sheet(row)(c)).ToString("yyyy-MM-dd"), Convert.ToString(sheet(row)(c)))).ToArray()
-        Assert.Equal({"ESSNo", "Name", "Unit", "AcNo", "RefNo", "ESINo", "PFNo", "Father Name", "DOB", "DOJ", "", "PolicyNo", "New PFNo"}, text(0))
-        Assert.Equal({"E1", "RAM", "U1", "AC1", "REF1", "ESI1", "KN/13723/1", "DASA", "01/01/1990", "2020-03-01", "", "POL1", "UAN1"}, text(1))
-        Assert.Equal({"E2", "SITA", "U1", "AC2", "REF2", "ESI2", "KN/13723/", "RAMA", "", "2021-04-02", "", "POL2", "UAN2"}, text(2))
-        Assert.Empty(sheet.Skip(3).SelectMany(Function(r) r.Values).Where(Function(v) v IsNot Nothing))
+        Assert.Equal("Emp List", text(0)(0))
+        Assert.Equal({"ESSNo", "Name", "Unit", "AcNo", "RefNo", "ESINo", "PFNo", "Father Name", "DOB", "DOJ", "", "PolicyNo", "New PFNo"}, text(1))
+        Assert.Equal({"E1", "RAM", "U1", "AC1", "REF1", "ESI1", "KN/13723/1", "DASA", "01/01/1990", "2020-03-01", "", "POL1", "UAN1"}, text(2))
+        Assert.Equal({"E2", "SITA", "U1", "AC2", "REF2", "ESI2", "KN/13723/", "RAMA", "", "2021-04-02", "", "POL2", "UAN2"}, text(3))
+        Assert.Empty(sheet.Skip(4).SelectMany(Function(r) r.Values).Where(Function(v) v IsNot Nothing))
         f.Close()
     End Sub
 End Class

@@ -362,7 +362,7 @@ Public Class ReportTests2
         Assert.Equal({"E3", "John Paul", "U2", "20"}, Grid(f.MSF)(0))
         f.ButExcel.PerformClick()
         Dim s = Sheet("eagleExcelSheet.xlsx")
-        Assert.Equal({"EssNo", "E3", "20", "20"}, {Cell(s, "A1"), Cell(s, "A2"), Cell(s, "D2"), Cell(s, "D3")})
+        Assert.Equal({"Unitwise Salary STATEMENT ", "Month  03/2020", "EssNo", "E3", "20", "20"}, {Cell(s, "A1"), Cell(s, "A2"), Cell(s, "A3"), Cell(s, "A4"), Cell(s, "D4"), Cell(s, "D5")})
         Main.Close()
     End Sub
 
@@ -379,7 +379,7 @@ Public Class ReportTests2
         Assert.Equal({"", "", "Total", "", "33945", "3174", "238", "0", "0", "3412", "30533"}, g(4))
         f.ButExcel.PerformClick()
         Dim s = Sheet("eagleExcelSheet.xlsx")
-        Assert.Equal({"Month", "Feb/2020", "30533"}, {Cell(s, "D1"), Cell(s, "D3"), Cell(s, "K6")})
+        Assert.Equal({"Unitwise Salary STATEMENT ", "Month", "Feb/2020", "30533"}, {Cell(s, "A1"), Cell(s, "D2"), Cell(s, "D4"), Cell(s, "K7")})
         Main.Close()
     End Sub
 
@@ -402,7 +402,7 @@ Public Class ReportTests2
         Assert.Contains("<td  align=left>E2</td><td  align=left>Sita Devi</td><td align=right>15865</td>", Page())
         f.ButExcel.PerformClick()
         Dim s = Sheet("eagleExcelSheet.xlsx")
-        Assert.Equal({"Arriars", "AC2", "577", "27152"}, {Cell(s, "H1"), Cell(s, "A3"), Cell(s, "H3"), Cell(s, "I5")})
+        Assert.Equal({"Bank STATEMENT ", "Arriars", "AC2", "577", "27152"}, {Cell(s, "A1"), Cell(s, "H3"), Cell(s, "A5"), Cell(s, "H5"), Cell(s, "I7")})
         Main.Close()
     End Sub
 
