@@ -322,8 +322,9 @@ Public Class ReportTests1
         Assert.Contains("<td align=left valign=top>2</td><td align=left valign=top>E1</td><td align=left valign=top>Ram Kumar<br>Sita Ram </td><td align=left valign=top>M</td><td align=left valign=top>Gu </td>", html)
         Assert.Contains("<td align=right valign=top>10000</td><td align=center valign=top>" & g(1)(11) & "</td>", html)
         ' The print document reads the unit print's rows again after that button closed them. Its
-        ' form image, which the program finds beside itself on Windows, is put where this machine
-        ' looks for that path: GDI+ reads its backslash as part of a name, File.Exists as a separator.
+        ' form image, which the program ships beside itself, is put beside the test host's shadow
+        ' copy of it, where this machine looks for that path: GDI+ reads its backslash as part of a
+        ' name, File.Exists as a separator.
         Dim image As String = IO.Path.GetDirectoryName(GetType(DetailAttForm).Assembly.Location) & "\newformt2.png"
         Using b As New Drawing.Bitmap(10, 10)
             b.Save(image, Drawing.Imaging.ImageFormat.Png)
