@@ -72,6 +72,14 @@ Public Module Helpers
         Return MiniExcelLibs.MiniExcel.Query(AppDomain.CurrentDomain.BaseDirectory & name, useHeaderRow:=False).Cast(Of IDictionary(Of String, Object)).ToList()
     End Function
 
+    ' The pages that one print job of a print document gives, run through a print preview.
+    Public Function PrintedPages(ByVal doc As Drawing.Printing.PrintDocument) As Integer
+        Dim preview As New Drawing.Printing.PreviewPrintController
+        doc.PrintController = preview
+        doc.Print()
+        Return preview.GetPreviewPageInfo().Length
+    End Function
+
     ' The next message boxes are answered with these buttons, in turn; any other gets OK or Yes.
     Public Sub Answer(ByVal ParamArray buttons() As String)
         For Each b As String In buttons

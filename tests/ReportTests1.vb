@@ -142,15 +142,10 @@ Public Class ReportTests1
         Admin(TestDatabase, "insert into AttnSal(aMonth, EssNo, eName, Unit, wDays, salNo, TotalE, ESI, ESIComp) select '2021-03-01', 'X' || g, 'Extra ' || g, 'U1', 30, 1, 9000, 68, 293 from generate_series(10, 59) g")
         Dim f = Opened(New ESIRepForm, "U1")
         f.butDisDetails.PerformClick()
-        Dim pages As Integer
-        AddHandler f.PrintDocument1.PrintPage, Sub(s, e) pages += 1
-        f.PrintDocument1.PrintController = New Drawing.Printing.PreviewPrintController
         ' 52 employees, a blank row and the totals: 45 rows on the first page, 9 on the second,
         ' and a second print starts again from the first row.
-        f.PrintDocument1.Print()
-        Assert.Equal(2, pages)
-        f.PrintDocument1.Print()
-        Assert.Equal(4, pages)
+        Assert.Equal(2, PrintedPages(f.PrintDocument1))
+        Assert.Equal(2, PrintedPages(f.PrintDocument1))
         f.Close()
     End Sub
 
@@ -189,13 +184,6 @@ Public Class ReportTests1
         f.Close()
     End Sub
 
-    Private Shared Function PrintedPages(ByVal doc As Drawing.Printing.PrintDocument) As Integer
-        Dim preview As New Drawing.Printing.PreviewPrintController
-        doc.PrintController = preview
-        doc.Print()
-        Return preview.GetPreviewPageInfo().Length
-    End Function
-
     <Fact>
     Public Sub BonusDisplayListsTheMonthsBonusWithTotal()
         Dim f = Opened(New AdvAmtPaidForm, "U1")
@@ -227,14 +215,8 @@ Public Class ReportTests1
         f.butDisDetails.PerformClick()
         f.ButtonPrint.PerformClick()
         ' 52 employees and the total: 45 rows on the first page and the rest on a second, in each job.
-        Dim pages As Integer
-        AddHandler f.PrintDocument1.PrintPage, Sub(o, e) pages += 1
-        f.PrintDocument1.PrintController = New Drawing.Printing.PreviewPrintController()
-        f.PrintDocument1.Print()
-        Assert.Equal(2, pages)
-        pages = 0
-        f.PrintDocument1.Print()
-        Assert.Equal(2, pages)
+        Assert.Equal(2, PrintedPages(f.PrintDocument1))
+        Assert.Equal(2, PrintedPages(f.PrintDocument1))
         f.Close()
     End Sub
 
@@ -330,14 +312,8 @@ Public Class ReportTests1
             b.Save(image, Drawing.Imaging.ImageFormat.Png)
             b.Save(image.Replace("\", "/"), Drawing.Imaging.ImageFormat.Png)
         End Using
-        Dim pages As Integer
-        AddHandler f.PrintDocument1.PrintPage, Sub(o, e) pages += 1
-        f.PrintDocument1.PrintController = New Drawing.Printing.PreviewPrintController()
-        f.PrintDocument1.Print()
-        Assert.True(pages >= 2)
-        pages = 0
-        f.PrintDocument1.Print()
-        Assert.True(pages >= 2)
+        Assert.True(PrintedPages(f.PrintDocument1) >= 2)
+        Assert.True(PrintedPages(f.PrintDocument1) >= 2)
         f.Close()
     End Sub
 

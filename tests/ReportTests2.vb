@@ -128,15 +128,10 @@ Public Class ReportTests2
         f.Combo1.Text = "U1"
         f.cmDate.Value = New Date(2020, 1, 1)
         f.butDisDetails.PerformClick()
-        Dim pages As Integer
-        AddHandler f.PrintDocument1.PrintPage, Sub(s, e) pages += 1
-        f.PrintDocument1.PrintController = New Drawing.Printing.PreviewPrintController
         ' 52 employees and the totals: 45 rows on the first page, 8 on the second, and a second
         ' print starts again from the first row.
-        f.PrintDocument1.Print()
-        Assert.Equal(2, pages)
-        f.PrintDocument1.Print()
-        Assert.Equal(4, pages)
+        Assert.Equal(2, PrintedPages(f.PrintDocument1))
+        Assert.Equal(2, PrintedPages(f.PrintDocument1))
         Main.Close()
     End Sub
 
@@ -182,15 +177,10 @@ Public Class ReportTests2
         f.Combo1.Text = "U1"
         f.cmDate.Value = New Date(2020, 3, 1)
         f.butDisDetails.PerformClick()
-        Dim pages As Integer
-        AddHandler f.PrintDocument1.PrintPage, Sub(s, e) pages += 1
-        f.PrintDocument1.PrintController = New Drawing.Printing.PreviewPrintController
         ' 52 employees and the totals: 45 rows on the first page, 8 on the second, and a second
         ' print starts again from the first row.
-        f.PrintDocument1.Print()
-        Assert.Equal(2, pages)
-        f.PrintDocument1.Print()
-        Assert.Equal(4, pages)
+        Assert.Equal(2, PrintedPages(f.PrintDocument1))
+        Assert.Equal(2, PrintedPages(f.PrintDocument1))
         Main.Close()
     End Sub
 
@@ -320,16 +310,10 @@ Public Class ReportTests2
         f.FromDate.Value = New Date(2020, 1, 1)
         f.ToDate.Value = New Date(2020, 3, 1)
         f.butDisDetails.PerformClick()
-        Dim pages As Integer
-        AddHandler f.PrintDocument1.PrintPage, Sub(o, e) pages += 1
-        f.PrintDocument1.PrintController = New Drawing.Printing.PreviewPrintController()
-        f.PrintDocument1.Print()
-        Assert.Equal(2, pages)
+        Assert.Equal(2, PrintedPages(f.PrintDocument1))
         ' The Summary's three columns print on one page.
         f.ButtonSummary.PerformClick()
-        pages = 0
-        f.PrintDocument1.Print()
-        Assert.Equal(1, pages)
+        Assert.Equal(1, PrintedPages(f.PrintDocument1))
         Main.Close()
     End Sub
 
@@ -416,10 +400,7 @@ Public Class ReportTests2
         f.butDisDetails.PerformClick()
         For Each print As Boolean In {False, True}
             If print Then f.ButtonPrint.PerformClick()
-            Dim preview As New Drawing.Printing.PreviewPrintController
-            f.PrintDocument1.PrintController = preview
-            f.PrintDocument1.Print()
-            Assert.Equal(2, preview.GetPreviewPageInfo().Length)
+            Assert.Equal(2, PrintedPages(f.PrintDocument1))
         Next
         Main.Close()
     End Sub
