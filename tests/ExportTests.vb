@@ -17,7 +17,7 @@ Public Class ExportTests
         Dim f As New EmpDetEntryForm
         f.Show()
         f.ButDisAll.PerformClick()
-        f.ButtonExcel.PerformClick()
+        ExportTwice(f.ButtonExcel)
         Dim sheet = MiniExcel.Query(path).Select(Function(r) CType(r, IDictionary(Of String, Object))).ToList()
         Dim text = Function(row As Integer) "ABCDEFGHIJKLM".Select(Function(c) If(TypeOf sheet(row)(c) Is Date, CDate(sheet(row)(c)).ToString("yyyy-MM-dd"), Convert.ToString(sheet(row)(c)))).ToArray()
         Assert.Equal("Emp List", text(0)(0))

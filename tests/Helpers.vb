@@ -72,6 +72,12 @@ Public Module Helpers
         Return MiniExcelLibs.MiniExcel.Query(AppDomain.CurrentDomain.BaseDirectory & name, useHeaderRow:=False).Cast(Of IDictionary(Of String, Object)).ToList()
     End Function
 
+    ' Exports twice, as a user who exports again: the second workbook replaces the first.
+    Public Sub ExportTwice(ByVal button As Button)
+        button.PerformClick()
+        button.PerformClick()
+    End Sub
+
     ' The pages that one print job of a print document gives, run through a print preview.
     Public Function PrintedPages(ByVal doc As Drawing.Printing.PrintDocument) As Integer
         Dim preview As New Drawing.Printing.PreviewPrintController

@@ -210,7 +210,7 @@ Public Class SalaryTests
         Assert.Equal({"WOAmt", "2000", "Salary", "28200"}, {15, 28}.SelectMany(Function(c) {f.MSF.Columns(c).HeaderText, CStr(f.MSF.Rows(0).Cells(c).Value)}).ToArray())
         Dim book As String = AppDomain.CurrentDomain.BaseDirectory + "eagleExcelSheet.xlsx"
         IO.File.Delete(book)
-        f.butTDSExcel.PerformClick()
+        ExportTwice(f.butTDSExcel)
         Dim cells = MiniExcel.Query(book).Cast(Of IDictionary(Of String, Object)).ToList()
         ' The title and the month stay above the headers.
         Assert.Equal({"Bonus STATEMENT ", "Month  06/2024"}, {cells(0)("A"), cells(1)("A")})
