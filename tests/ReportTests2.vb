@@ -120,18 +120,23 @@ Public Class ReportTests2
         Main.Close()
     End Sub
 
+    ' 52 employees and the totals: 45 rows on the first page, 8 on the second, and a second print
+    ' starts again from the first row.
     <Fact>
-    Public Sub ESIPeriodwisePrintGoesOnToTheNextPageAfter45Rows()
+    Public Sub ESIAndPFPeriodwisePrintsGoOnToTheNextPageAfter45Rows()
         Admin(TestDatabase, "insert into EmpMain (ESSNo, eName, Unit, PFNo, ESINo) select 'X' || g, 'Extra ' || g, 'U1', 'PFX' || g, 'ESIX' || g from generate_series(10, 59) g;" &
             "insert into AttnSal (aMonth, EssNo, eName, Unit, salNo, wDays, TotalE, PF, ESI) select '2020-03-01', 'X' || g, 'Extra ' || g, 'U1', 1, 30, 9000, 1080, 68 from generate_series(10, 59) g")
-        Dim f = Open(Of ESIPeriodwiseForm)("ESI Periodwise")
-        f.Combo1.Text = "U1"
-        f.cmDate.Value = New Date(2020, 1, 1)
-        f.butDisDetails.PerformClick()
-        ' 52 employees and the totals: 45 rows on the first page, 8 on the second, and a second
-        ' print starts again from the first row.
-        Assert.Equal(2, PrintedPages(f.PrintDocument1))
-        Assert.Equal(2, PrintedPages(f.PrintDocument1))
+        Dim esi = Open(Of ESIPeriodwiseForm)("ESI Periodwise")
+        esi.Combo1.Text = "U1"
+        esi.cmDate.Value = New Date(2020, 1, 1)
+        esi.butDisDetails.PerformClick()
+        Assert.Equal({2, 2}, {PrintedPages(esi.PrintDocument1), PrintedPages(esi.PrintDocument1)})
+        Main.Close()
+        Dim pf = Open(Of PFPeriodwiseForm)("PF Periodwise")
+        pf.Combo1.Text = "U1"
+        pf.cmDate.Value = New Date(2020, 3, 1)
+        pf.butDisDetails.PerformClick()
+        Assert.Equal({2, 2}, {PrintedPages(pf.PrintDocument1), PrintedPages(pf.PrintDocument1)})
         Main.Close()
     End Sub
 
@@ -166,21 +171,6 @@ Public Class ReportTests2
         f.butDisDetails.PerformClick()
         Assert.Equal({"PF1", "U1", "Ram Kumar", "20"}, Grid(f.MSF)(0).Take(4).ToArray())
         Assert.Equal({"PF2", "U1", "Sita Devi", "31"}, Grid(f.MSF)(1).Take(4).ToArray())
-        Main.Close()
-    End Sub
-
-    <Fact>
-    Public Sub PFPeriodwisePrintGoesOnToTheNextPageAfter45Rows()
-        Admin(TestDatabase, "insert into EmpMain (ESSNo, eName, Unit, PFNo, ESINo) select 'X' || g, 'Extra ' || g, 'U1', 'PFX' || g, 'ESIX' || g from generate_series(10, 59) g;" &
-            "insert into AttnSal (aMonth, EssNo, eName, Unit, salNo, wDays, TotalE, PF, ESI) select '2020-03-01', 'X' || g, 'Extra ' || g, 'U1', 1, 30, 9000, 1080, 68 from generate_series(10, 59) g")
-        Dim f = Open(Of PFPeriodwiseForm)("PF Periodwise")
-        f.Combo1.Text = "U1"
-        f.cmDate.Value = New Date(2020, 3, 1)
-        f.butDisDetails.PerformClick()
-        ' 52 employees and the totals: 45 rows on the first page, 8 on the second, and a second
-        ' print starts again from the first row.
-        Assert.Equal(2, PrintedPages(f.PrintDocument1))
-        Assert.Equal(2, PrintedPages(f.PrintDocument1))
         Main.Close()
     End Sub
 
