@@ -9,20 +9,20 @@ Partial Public Class AttForm
     Private Sub PP2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PP2.Load
         ' PaperSize is in hundredths of an inch, so this is 15 by 10.5 inches. The name is only a
         ' label.
-        Dim System1000x700P As New System.Drawing.Printing.PaperSize("LegalSize", 1500, 1050)
-        PrintDocument2.DefaultPageSettings.PaperSize = System1000x700P
+        Dim oPaperSize As New System.Drawing.Printing.PaperSize("LegalSize", 1500, 1050)
+        PrintDocument2.DefaultPageSettings.PaperSize = oPaperSize
         PrintDocument2.DefaultPageSettings.Landscape = True
     End Sub
 
     Private Sub butAddSheetPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butAddSheetPrint.Click
         Dim cmd1, cmd2, cmd3 As SqlCommand
         Dim dr1, dr2, dr3 As SqlDataReader
-        Dim OSpercent As Integer
+        Dim OtHoursPerDay As Integer
         ' This multiplier is applied to exOTwdays inside the row query.
         If Check1.Checked = True Then
-            OSpercent = 8
+            OtHoursPerDay = 8
         Else
-            OSpercent = 4
+            OtHoursPerDay = 4
         End If
         ' The printed row counter restarts here. The page handler compares it with rnoVar.
         n1Var = 0
@@ -51,7 +51,7 @@ Partial Public Class AttForm
         Conn.Open()
         cmd2 = New SqlCommand(StrSql, Conn)
         cmd2.Parameters.AddWithValue("@unit", Combo1.Text)
-        cmd2.Parameters.AddWithValue("@aMonth", CStr(DateFormat(cmDate.Value)))
+        cmd2.Parameters.AddWithValue("@aMonth", DateFormat(cmDate.Value))
         dr2 = cmd2.ExecuteReader
         If dr2.Read = True Then
             ' SUM returns NULL when no rows match, so the total falls back to 0.
@@ -70,7 +70,7 @@ Partial Public Class AttForm
         Conn.Open()
         cmd3 = New SqlCommand(StrSql, Conn)
         cmd3.Parameters.AddWithValue("@unit", Combo1.Text)
-        cmd3.Parameters.AddWithValue("@aMonth", CStr(DateFormat(cmDate.Value)))
+        cmd3.Parameters.AddWithValue("@aMonth", DateFormat(cmDate.Value))
         dr3 = cmd3.ExecuteReader
         If dr3.Read = True Then
             rnoVar = IIf(IsDBNull(dr3(0)), 0, dr3(0))
@@ -83,7 +83,7 @@ Partial Public Class AttForm
         StrSql = "select A.essNo,A.eName,A.hdfcNo,A.eDes," & _
         "B.AdOTAmt as conv1 ,B.AdOtAmt as TotalE1," & _
         "(B.AdOtAmt* " & ESIempPerVar & ") as  Esi1,(B.AdOtAmt* " & ESIempPerVar & ") as TotalD1,(B.AdOtAmt - (B.AdOtAmt* " & ESIempPerVar & ")) as FinalSal1," & _
-        "(B.exOTwdays * " & OSpercent & ") as exOTwdays" & _
+        "(B.exOTwdays * " & OtHoursPerDay & ") as exOTwdays" & _
         " from EmpMain AS A INNER JOIN AttnSal AS B ON A.essNo=B.essno and B.Unit=@unit" & _
         " and A.Unit=@unit and B.aMonth=@aMonth  and B.salNo=1 and (b.adOTAmt>0 and b.AdOTAmt < 15000) order by A.eName"
         If Conn.State = ConnectionState.Open Then
@@ -94,7 +94,7 @@ Partial Public Class AttForm
         ' across pages.
         Cmd1p = New SqlCommand(StrSql, Conn)
         Cmd1p.Parameters.AddWithValue("@unit", Combo1.Text)
-        Cmd1p.Parameters.AddWithValue("@aMonth", CStr(DateFormat(cmDate.Value)))
+        Cmd1p.Parameters.AddWithValue("@aMonth", DateFormat(cmDate.Value))
         DR1p = Cmd1p.ExecuteReader
         Dim j As Integer = 1
         StrVar = ""
@@ -199,8 +199,8 @@ Partial Public Class AttForm
     End Sub
 
     Private Sub PP3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PP3.Load
-        Dim System1000x700P As New System.Drawing.Printing.PaperSize("LegalSize", 1500, 1050)
-        PrintDocument3.DefaultPageSettings.PaperSize = System1000x700P
+        Dim oPaperSize As New System.Drawing.Printing.PaperSize("LegalSize", 1500, 1050)
+        PrintDocument3.DefaultPageSettings.PaperSize = oPaperSize
         PrintDocument3.DefaultPageSettings.Landscape = False
     End Sub
 
@@ -211,51 +211,51 @@ Partial Public Class AttForm
         Dim prFont As New System.Drawing.Font("Verdana", 10)
         Dim drawImage As Image = Image.FromFile(ApplicationPath & "\newformt1.png")
         e.Graphics.DrawImage(drawImage, 20, 10)
-        Dim Rn, Fn As Integer
+        Dim YPos, XPos As Integer
         ' Printer coordinates are in hundredths of an inch.
-        Rn = 10 : Fn = 1230
+        YPos = 10 : XPos = 1230
         prFont = New Drawing.Font("Arial", 10)
-        e.Graphics.DrawString(Format(cmDate.Value, "MM/yyyy"), prFont, Brushes.Black, Fn, Rn)
-        Rn = 25 : Fn = 645
-        e.Graphics.DrawString(Combo1.Text, prFont, Brushes.Black, Fn, Rn)
-        Rn = 45
-        e.Graphics.DrawString(AddVar, prFont, Brushes.Black, Fn, Rn)
-        Rn = 250 : Fn = 20
+        e.Graphics.DrawString(Format(cmDate.Value, "MM/yyyy"), prFont, Brushes.Black, XPos, YPos)
+        YPos = 25 : XPos = 645
+        e.Graphics.DrawString(Combo1.Text, prFont, Brushes.Black, XPos, YPos)
+        YPos = 45
+        e.Graphics.DrawString(AddVar, prFont, Brushes.Black, XPos, YPos)
+        YPos = 250 : XPos = 20
         Dim Colx As Integer()
         Colx = {70, 105, 136, 195, 245, 290, 335, 370, 410, 440, 485, 515, 555, 600, 640, 710, 750, 790, 830, 875, 900, 930, 965, 1000, 1030, 1065, 1115, 1165, 1230, 1280}
         prFont = New System.Drawing.Font("Arial", 8)
         ' Each row is 50 units tall. Fifteen rows starting at 250 end at 1000, inside the 1050
         ' page height.
         While DR1p.Read = True
-            e.Graphics.DrawString(Math.Round(Val(DR1p("exOTwdays")), 0), prFont, Brushes.Black, 105, Rn)
-            e.Graphics.DrawString(Math.Round(Val(DR1p("Conv1")), 0), prFont, Brushes.Black, 440, Rn)
-            e.Graphics.DrawString(Math.Round(Val(DR1p("TotalE1")), 0), prFont, Brushes.Black, 640, Rn)
-            e.Graphics.DrawString(Math.Round(Val(DR1p("ESI1")), 0), prFont, Brushes.Black, 710, Rn)
-            e.Graphics.DrawString(Math.Round(Val(DR1p("TotalD1")), 0), prFont, Brushes.Black, 1065, Rn)
-            e.Graphics.DrawString(Math.Round(Val(DR1p("FinalSal1")), 0), prFont, Brushes.Black, 1115, Rn)
-            e.Graphics.DrawString(DR1p("hdfcNo"), prFont, Brushes.Black, 1165, Rn)
-            e.Graphics.DrawString(DR1p("essNo"), prFont, Brushes.Black, 1165, Rn + 20)
-            e.Graphics.DrawString(DR1p("eName"), prFont, Brushes.Black, 1230, Rn + 20)
+            e.Graphics.DrawString(Math.Round(Val(DR1p("exOTwdays")), 0), prFont, Brushes.Black, Colx(1), YPos)
+            e.Graphics.DrawString(Math.Round(Val(DR1p("Conv1")), 0), prFont, Brushes.Black, Colx(9), YPos)
+            e.Graphics.DrawString(Math.Round(Val(DR1p("TotalE1")), 0), prFont, Brushes.Black, Colx(14), YPos)
+            e.Graphics.DrawString(Math.Round(Val(DR1p("ESI1")), 0), prFont, Brushes.Black, Colx(15), YPos)
+            e.Graphics.DrawString(Math.Round(Val(DR1p("TotalD1")), 0), prFont, Brushes.Black, Colx(25), YPos)
+            e.Graphics.DrawString(Math.Round(Val(DR1p("FinalSal1")), 0), prFont, Brushes.Black, Colx(26), YPos)
+            e.Graphics.DrawString(DR1p("hdfcNo"), prFont, Brushes.Black, Colx(27), YPos)
+            e.Graphics.DrawString(DR1p("essNo"), prFont, Brushes.Black, Colx(27), YPos + 20)
+            e.Graphics.DrawString(DR1p("eName"), prFont, Brushes.Black, Colx(28), YPos + 20)
 
-            e.Graphics.DrawString(DR1p("eName"), prFont, Brushes.Black, 40, Rn + 20)
+            e.Graphics.DrawString(DR1p("eName"), prFont, Brushes.Black, 40, YPos + 20)
 
             'for each line
-            e.Graphics.DrawLine(Pens.Gray, 20, Rn + 40, 1500, Rn + 40)
+            e.Graphics.DrawLine(Pens.Gray, 20, YPos + 40, 1500, YPos + 40)
 
-            Rn = Rn + 50
+            YPos = YPos + 50
 
             n1Var = n1Var + 1
             ' n1Var counts rows across all pages. On the last row the totals are drawn and
             ' printing stops.
             If n1Var = rnoVar Then
                 prFont = New System.Drawing.Font("Arial", 10)
-                Rn = Rn + 50
-                e.Graphics.DrawString("Total Amount : " & TotalAmtVar, prFont, Brushes.Black, 20, Rn + 15)
+                YPos = YPos + 50
+                e.Graphics.DrawString("Total Amount : " & TotalAmtVar, prFont, Brushes.Black, 20, YPos + 15)
                 ' AmtString is recomputed here, so the footer does not depend on an earlier call.
                 AmtWords(TotalAmtVar)
-                e.Graphics.DrawString(AmtString, prFont, Brushes.Black, 250, Rn + 15)
-                e.Graphics.DrawString("Date of Payment : 7/" & Format(DateAdd("m", 1, cmDate.Value), "MMM/yyyy"), prFont, Brushes.Black, 1000, Rn + 15)
-                e.Graphics.DrawString("Manager/Proprietor Signature", prFont, Brushes.Black, 1300, Rn + 15)
+                e.Graphics.DrawString(AmtString, prFont, Brushes.Black, 250, YPos + 15)
+                e.Graphics.DrawString("Date of Payment : 7/" & Format(DateAdd("m", 1, cmDate.Value), "MMM/yyyy"), prFont, Brushes.Black, 1000, YPos + 15)
+                e.Graphics.DrawString("Manager/Proprietor Signature", prFont, Brushes.Black, 1300, YPos + 15)
 
                 e.HasMorePages = False
                 Return

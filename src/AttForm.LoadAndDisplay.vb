@@ -7,11 +7,11 @@ Partial Public Class AttForm
 
         ' The screen defaults to the first day of the previous month. January rolls back to
         ' December of the year before, because Month - 1 would give 0 and DateTime rejects that.
-        cmDate.Value = (Date.Today)
+        cmDate.Value = Date.Today
         If (cmDate.Value.Month = 1) Then
-            Me.cmDate.Value = New DateTime(CDate(cmDate.Value).Year - 1, 12, 1)
+            Me.cmDate.Value = New DateTime(cmDate.Value.Year - 1, 12, 1)
         Else
-            Me.cmDate.Value = New DateTime(CDate(cmDate.Value).Year, CDate(cmDate.Value).Month - 1, 1)
+            Me.cmDate.Value = New DateTime(cmDate.Value.Year, cmDate.Value.Month - 1, 1)
         End If
 
         Call MsfInit()

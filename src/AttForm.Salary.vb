@@ -62,13 +62,13 @@ Partial Public Class AttForm
         Cmd0.Parameters.AddWithValue("@unit", unitVar & "")
         Dr0 = Cmd0.ExecuteReader()
         If Dr0.Read Then
-            tnumVar = CByte(Dr0(0))
+            OTCalDaysVar = CByte(Dr0(0))
         End If
         If Conn.State = ConnectionState.Open Then Conn.Close()
         ' The unit's otcaldays replaces the month length as the divisor for the extra-day rate
         ' when it is above zero.
-        If tnumVar > 0 Then
-            adVar = adVar / tnumVar
+        If OTCalDaysVar > 0 Then
+            adVar = adVar / OTCalDaysVar
         Else
             adVar = adVar / dVar
         End If
@@ -162,9 +162,8 @@ Partial Public Class AttForm
         ' already exist. FinalSal is gross minus total deductions.
         StrSql = "update AttnSal set basic=" & BasicVar & ", davda=" & daVdaVar & ",hra=" & HRAVar & ", conv=" & ConvVar & ",alw=" & AlwVar & ",leavewage=" & LeaveWageVar & ",washingwage=" & WashingWageVar & ",woAmt=" & woVar & ",adAmt=" & adVar & ", totalE=" & tAmtVar & ",pf=" & PFVar & ",pfcomp=" & PF1Var & ",esi=" & ESIVar & ",esicomp=" & ESI1Var & ",pt=" & PTVar & ", TotalD=" & TotDedVar & ", FinalSal=" & tAmtVar - TotDedVar & ",LBAmt=" & LBAmtVar & ",TravAlw=" & TravAlwVar & ",TravAlw1=" & TravAlw1Var & ",tdsAmt=" & TDSVar & " ,NFHAmt=" & NFHVar & ",insAmt=" & InsAmtVar & ",BonusPaidAmt=" & BMAmtVar & ",adOtAmt=" & adOTamtVar & ",washingallowance=" & WAVar & ",lwfamt=" & LWFAmtVar & ",DaVda1=0  where unit=@unit and essNo=@essNo and aMonth=@aMonth  and salNo=1"
 
-        Dim UsqlString As String = StrSql
         Dim Cmd As SqlCommand
-        Cmd = New SqlCommand(UsqlString, Conn)
+        Cmd = New SqlCommand(StrSql, Conn)
         Cmd.Parameters.AddWithValue("@unit", unitVar & "")
         Cmd.Parameters.AddWithValue("@essNo", essNoVar & "")
         Cmd.Parameters.AddWithValue("@aMonth", DateFormat(cmDate.Value))

@@ -25,7 +25,7 @@ Partial Public Class AttForm
         cmdDeldetailAtt.ExecuteNonQuery()
         If Conn.State = ConnectionState.Open Then Conn.Close()
 
-        Dim maxDays As Double
+        Dim totalDays As Double
         ' The grid columns are read as 0 ESS No, 1 Name, 2 Unit, 3 Days, 4 ExDays, 5 WHalf, 6 NFH,
         ' 7 AdvAmt and 8 FineAmt, the layout set in MsfInit.
         For rNo = 0 To MSF.RowCount - 1
@@ -51,8 +51,8 @@ Partial Public Class AttForm
             End If
             ' NFH and overtime extra days are not counted here. A worker with only NFH days gets
             ' no AttnSal or DetailAttTab row.
-            maxDays = wDaysVar + exWdaysVar + whDaysVar
-            If maxDays > 0 Then
+            totalDays = wDaysVar + exWdaysVar + whDaysVar
+            If totalDays > 0 Then
                 If Conn.State = ConnectionState.Open Then Conn.Close()
                 Conn.Open()
                 StrSql = "insert into AttnSal(aMonth,EssNo,ename,Unit,wDays,ExwDays,whDays,NFHDays,salNo,exOtwdays,AdvanceAmt,FineAmt) values(@aMonth,@EssNo,@ename,@Unit," & wDaysVar & "," & exWdaysVar & "," & whDaysVar & "," & Val(MSF.Rows(rNo).Cells(6).Value) & ",1," & exOTwdaysVar & "," & Val(MSF.Rows(rNo).Cells(7).Value) & "," & Val(MSF.Rows(rNo).Cells(8).Value) & ")"
@@ -250,7 +250,7 @@ Partial Public Class AttForm
     End Sub
 
     Private Sub ButSalCal_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles ButSalCal.Click
-        Array.Clear(essnoArray, 0, (essnoArray.Length))
+        Array.Clear(essnoArray, 0, essnoArray.Length)
         If Conn.State = ConnectionState.Open Then Conn.Close()
         Conn.Open()
         ' unitVar comes from the combo, set on save or when the combo loses focus, and is matched

@@ -5,7 +5,7 @@ Partial Public Class AttForm
     Inherits System.Windows.Forms.Form
 
     Private Sub butTDSList_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butTDSList.Click
-        Dim TDS As SqlClient.SqlCommand, aa As Double, r As SqlClient.SqlDataReader
+        Dim cmdTDS As SqlClient.SqlCommand, Tot As Double, r As SqlClient.SqlDataReader
         MsfInit()
         MsfInit1()
         ' The grid now holds salary rows, which Save Attn must not write back as attendance.
@@ -19,9 +19,9 @@ Partial Public Class AttForm
         Conn.Open()
 
         ' Lists only sheet 1 rows with a final salary of 21000 or more, ordered by ESS number.
-        TDS = New SqlClient.SqlCommand("select * from AttnSal where  aMonth=@aMonth  and salNo=1 and finalsal >= 21000 order by essNo", Conn)
-        TDS.Parameters.AddWithValue("@aMonth", CStr(DateFormat(cmDate.Value)))
-        r = TDS.ExecuteReader
+        cmdTDS = New SqlClient.SqlCommand("select * from AttnSal where  aMonth=@aMonth  and salNo=1 and finalsal >= 21000 order by essNo", Conn)
+        cmdTDS.Parameters.AddWithValue("@aMonth", DateFormat(cmDate.Value))
+        r = cmdTDS.ExecuteReader
         Do While r.Read
 
             MSF.Rows(I).Cells(0).Value = r.Item(1).ToString
@@ -58,14 +58,14 @@ Partial Public Class AttForm
         K = 3
         ' Columns 3 to 28 are summed; Val turns blank or non-numeric cells into 0.
         Do While K <= 28
-            aa = 0
+            Tot = 0
             For J = 0 To I
-                aa = aa + Val(MSF.Rows(J).Cells(K).Value)
+                Tot = Tot + Val(MSF.Rows(J).Cells(K).Value)
             Next
             ' After the For loop J is I + 1, so J - 1 is the spare row just below the last record,
             ' or row 0 when nothing was read.
             MSF.Rows(J - 1).Cells(2).Value = "Total"
-            MSF.Rows(J - 1).Cells(K).Value = aa
+            MSF.Rows(J - 1).Cells(K).Value = Tot
             K = K + 1
         Loop
 
@@ -158,7 +158,7 @@ Partial Public Class AttForm
             ' With no unit set, an empty string is sent, so only rows whose Unit is empty would be
             ' deleted.
             cmd.Parameters.AddWithValue("@unit", If(unitVar, ""))
-            cmd.Parameters.AddWithValue("@aMonth", CStr(DateFormat(cmDate.Value)))
+            cmd.Parameters.AddWithValue("@aMonth", DateFormat(cmDate.Value))
             cmd.ExecuteNonQuery()
             If Conn.State = ConnectionState.Open Then Conn.Close()
         End If

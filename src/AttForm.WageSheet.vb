@@ -6,12 +6,12 @@ Partial Public Class AttForm
     Inherits System.Windows.Forms.Form
 
     Private Sub butWagesheetNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butWagesheetNew.Click
-        Dim p As Integer
+        Dim OtHoursPerDay As Integer
         ' The checkbox sets the multiplier applied to ExwDays in column C11, either 8 or 4.
         If Check1.Checked = True Then
-            p = 8
+            OtHoursPerDay = 8
         Else
-            p = 4
+            OtHoursPerDay = 4
         End If
         n1Var = 0
         n2Var = 0
@@ -38,7 +38,7 @@ Partial Public Class AttForm
         Conn.Open()
         Dim Cmd2 As New SqlCommand(StrSql, Conn)
         Cmd2.Parameters.AddWithValue("@Unit", Combo1.Text)
-        Cmd2.Parameters.AddWithValue("@aMonth", CStr(DateFormat(cmDate.Value)))
+        Cmd2.Parameters.AddWithValue("@aMonth", DateFormat(cmDate.Value))
         Dim DR2 As SqlDataReader = Cmd2.ExecuteReader
         If DR2.Read = True Then
             ' SUM returns NULL when no rows match, which is stored as a total of 0.
@@ -57,7 +57,7 @@ Partial Public Class AttForm
         Conn.Open()
         Dim Cmd3 As New SqlCommand(StrSql, Conn)
         Cmd3.Parameters.AddWithValue("@Unit", Combo1.Text)
-        Cmd3.Parameters.AddWithValue("@aMonth", CStr(DateFormat(cmDate.Value)))
+        Cmd3.Parameters.AddWithValue("@aMonth", DateFormat(cmDate.Value))
         Dim DR3 As SqlDataReader = Cmd3.ExecuteReader
         If DR3.Read = True Then
             rnoVar = IIf(IsDBNull(DR3(0)), 0, DR3(0))
@@ -66,7 +66,7 @@ Partial Public Class AttForm
         ' Readers take these columns by index. Indexes 0 to 26 (C10 to C36) are numeric and get
         ' totalled, 27 is hdfcNo, 28 is essNo and 29 is eName. Adding, removing or reordering a
         ' column shifts every later index here and in PrintDocument1_PrintPage.
-        StrSql = "select (B.wDays) as C10, ((ExwDays) * " & p & ") as C11, " & _
+        StrSql = "select (B.wDays) as C10, ((ExwDays) * " & OtHoursPerDay & ") as C11, " & _
                 "B.Basic as C12, B.daVda as C13, (B.HRA) as C14, B.Conv as C15,b.WashingWage as C16, B.woAmt as C17, (B.Alw + B.travAlw1) as C18, " & _
                 "B.adAmt as C19,B.NFHAmt as C20,B.WashingAllowance as C21, B.LeaveWage as C22, B.BonusPaidAmt as C23, B.TotalE as C24, B.ESI as C25, " & _
                 "B.Pf as C26, B.PT as C27, B.TDSAmt as C28, B.ZeroAmt as C29,B.InsAmt as C30,B.AdvanceAmt as C31,B.FineAmt as C32,B.ZeroAmt as C33," & _
@@ -77,7 +77,7 @@ Partial Public Class AttForm
         Conn.Open()
         Cmd1p = New SqlCommand(StrSql, Conn)
         Cmd1p.Parameters.AddWithValue("@Unit", Combo1.Text)
-        Cmd1p.Parameters.AddWithValue("@aMonth", CStr(DateFormat(cmDate.Value)))
+        Cmd1p.Parameters.AddWithValue("@aMonth", DateFormat(cmDate.Value))
         DR1p = Cmd1p.ExecuteReader
         ' With no rows, the method returns before writing anything, so any earlier htmlfile.htm
         ' stays as it was and nothing is opened.
@@ -87,7 +87,7 @@ Partial Public Class AttForm
         End If
         Dim Ncount As Integer = 1
         ' Only slots 0 to 26 are used, one per numeric column.
-        Dim ColCount(30) As Integer
+        Dim ColTotal(30) As Integer
         StrVar = ""
         While DR1p.Read
 
@@ -135,7 +135,7 @@ Partial Public Class AttForm
                 Else
                     StrVar &= "<td align=Right valign=top>" & Math.Round(Val(DR1p(I)), 0) & "</td>"
                 End If
-                ColCount(I) += Math.Round(Val(DR1p(I)), 0)
+                ColTotal(I) += Math.Round(Val(DR1p(I)), 0)
             Next
             StrVar &= "<td align=left valign=top>" & Microsoft.VisualBasic.Left(DR1p(27), 8) & "<br>" & Microsoft.VisualBasic.Mid(DR1p(27), 9) & "</td>"
             StrVar &= "<td align=left valign=top>" & DR1p(28) & "<br>"
@@ -160,7 +160,7 @@ Partial Public Class AttForm
         StrVar &= "<tr>"
         StrVar &= "<td align=left valign=top>........  </td>"
         For I = 0 To 26
-            StrVar &= "<td align=Right valign=top>" & Math.Round((ColCount(I)), 0) & "</td>"
+            StrVar &= "<td align=Right valign=top>" & Math.Round(ColTotal(I), 0) & "</td>"
         Next
         StrVar &= "<td align=right valign=top colspan=2>"
         ' The payment date is always the 7th of the month after cmDate. A December month gives
@@ -198,16 +198,16 @@ Partial Public Class AttForm
     End Sub
 
     Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        Dim year1 As String
+        Dim filepath As String
 
         Dim str As String = System.Reflection.Assembly.GetExecutingAssembly().Location()
-        year1 = System.IO.Path.GetDirectoryName(str)
+        filepath = System.IO.Path.GetDirectoryName(str)
         Dim printfont As New Font("Verdana", 10)
         Dim X, Y As Integer
         ' The form image is loaded from the executable's folder, not from the current directory
         ' used for the HTML file.
-        Dim z As Image = Image.FromFile(year1 + "\newformt1.png")
-        e.Graphics.DrawImage(z, 20, 10)
+        Dim prImage As Image = Image.FromFile(filepath + "\newformt1.png")
+        e.Graphics.DrawImage(prImage, 20, 10)
         Y = 10
         X = 1230
         printfont = New Font("Arial", 10)
@@ -220,53 +220,53 @@ Partial Public Class AttForm
         e.Graphics.DrawString(AddVar, printfont, Brushes.Black, X, Y)
         ' These are the x positions of each printed column, not their widths. Each gray separator
         ' is drawn 5 units to the left of its column.
-        Dim ColW(29) As Integer
+        Dim XCor(29) As Integer
         Y = 250
         X = 20
-        ColW(0) = 70
-        ColW(1) = 105
-        ColW(2) = 136
-        ColW(3) = 195
-        ColW(4) = 245
-        ColW(5) = 290
-        ColW(6) = 335
-        ColW(7) = 370
-        ColW(8) = 410
-        ColW(9) = 440
-        ColW(10) = 485
-        ColW(11) = 515
-        ColW(12) = 555
-        ColW(13) = 600
-        ColW(14) = 640
-        ColW(15) = 710
-        ColW(16) = 750
-        ColW(17) = 790
-        ColW(18) = 830
-        ColW(19) = 875
-        ColW(20) = 900
-        ColW(21) = 930
-        ColW(22) = 965
-        ColW(23) = 1000
-        ColW(24) = 1030
-        ColW(25) = 1065
-        ColW(26) = 1115
-        ColW(27) = 1165
-        ColW(28) = 1230
-        ColW(29) = 1280
+        XCor(0) = 70
+        XCor(1) = 105
+        XCor(2) = 136
+        XCor(3) = 195
+        XCor(4) = 245
+        XCor(5) = 290
+        XCor(6) = 335
+        XCor(7) = 370
+        XCor(8) = 410
+        XCor(9) = 440
+        XCor(10) = 485
+        XCor(11) = 515
+        XCor(12) = 555
+        XCor(13) = 600
+        XCor(14) = 640
+        XCor(15) = 710
+        XCor(16) = 750
+        XCor(17) = 790
+        XCor(18) = 830
+        XCor(19) = 875
+        XCor(20) = 900
+        XCor(21) = 930
+        XCor(22) = 965
+        XCor(23) = 1000
+        XCor(24) = 1030
+        XCor(25) = 1065
+        XCor(26) = 1115
+        XCor(27) = 1165
+        XCor(28) = 1230
+        XCor(29) = 1280
         printfont = New Font("Arial", 8)
         ' Rows advance 50 units from y 250, so ten rows fit on a page. n1Var counts rows across
         ' all pages and is reset only by the wagesheet button.
         While DR1p.Read
             For I = 0 To 26
-                e.Graphics.DrawString(Math.Round(Val(DR1p(I)), 0), printfont, Brushes.Black, ColW(I), Y)
-                e.Graphics.DrawLine(Pens.Gray, ColW(I) - 5, Y - 10, ColW(I) - 5, Y + 40)
+                e.Graphics.DrawString(Math.Round(Val(DR1p(I)), 0), printfont, Brushes.Black, XCor(I), Y)
+                e.Graphics.DrawLine(Pens.Gray, XCor(I) - 5, Y - 10, XCor(I) - 5, Y + 40)
             Next
 
             For I = 27 To 28
-                e.Graphics.DrawString(DR1p(I), printfont, Brushes.Black, ColW(I), Y)
-                e.Graphics.DrawLine(Pens.Gray, ColW(I) - 5, Y - 10, ColW(I) - 5, Y + 40)
+                e.Graphics.DrawString(DR1p(I), printfont, Brushes.Black, XCor(I), Y)
+                e.Graphics.DrawLine(Pens.Gray, XCor(I) - 5, Y - 10, XCor(I) - 5, Y + 40)
             Next
-            e.Graphics.DrawString(DR1p(29), printfont, Brushes.Black, ColW(29), Y + 15)
+            e.Graphics.DrawString(DR1p(29), printfont, Brushes.Black, XCor(29), Y + 15)
             e.Graphics.DrawString("Nil", printfont, Brushes.Black, 20, Y)
             e.Graphics.DrawString(DR1p(29), printfont, Brushes.Black, 20, Y + 15)
             e.Graphics.DrawLine(Pens.Gray, 20, Y + 40, 1500, Y + 40)

@@ -219,7 +219,7 @@ Partial Public Class AttForm
             StrVar = StrVar & "<td colspan=2></td>"
             ' Payment is always shown as the 7th of the month after cmDate. A December slip rolls
             ' over to January of the next year.
-            StrVar = StrVar & "<td colspan=2> Date of Payment     7/" & Format(DateAdd("m", 1, CDate(cmDate.Value)), "MMM/yyyy") & "</td></tr>" & vbCrLf
+            StrVar = StrVar & "<td colspan=2> Date of Payment     7/" & Format(DateAdd("m", 1, cmDate.Value), "MMM/yyyy") & "</td></tr>" & vbCrLf
 
             StrVar = StrVar & "<tr> <td colspan=2>" & "PF No  " & DR1p("PFNo2") & "<br>" & "   UAN No  " & DR1p("UANNo") & "</td>"
             StrVar = StrVar & "<td colspan=2>" & "ESI No  " & DR1p("ESINo2") & "</td>"

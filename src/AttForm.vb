@@ -26,7 +26,7 @@ Partial Public Class AttForm
     ''' Byte holds only 0 to 255. With VB's default overflow checking, a larger or negative value
     ''' throws instead of wrapping.
     ''' </summary>
-    Dim tnumVar As Byte
+    Dim OTCalDaysVar As Byte
     Dim bfDate, btDate As Date
     Dim allCatVar, BMChVar As Byte
 
