@@ -402,7 +402,7 @@ Partial Public Class AddSal1Form
         ConvVar = System.Math.Round(ConvVar * wDays1Var, 0)
 
 
-        If Not IsDBNull(AlwVar) Then AlwVar = AlwVar / dVar
+        AlwVar = AlwVar / dVar
         AlwVar = System.Math.Round(AlwVar * wDays1Var, 0)
 
         WAVar = System.Math.Round(wDaysVar * (WAVar / dVar), 0)

@@ -86,7 +86,7 @@ Partial Public Class AddSal2Form
             ' saved, so an all-zero record is shown as not yet entered.
             cmd04 = New SqlCommand("select * from AttnSal where essno=@essno and aMonth=@aMonth and Unit=@unit and  (wDays + exWdays + whDays) > 0  and salNo=3 order by essNo", Conn02)
             cmd04.Parameters.AddWithValue("@essno", DR01(0))
-            cmd04.Parameters.AddWithValue("@aMonth", If(DateFormat(cmDate.Value), ""))
+            cmd04.Parameters.AddWithValue("@aMonth", DateFormat(cmDate.Value))
             cmd04.Parameters.AddWithValue("@unit", If(unitVar, ""))
             DR04 = cmd04.ExecuteReader
 

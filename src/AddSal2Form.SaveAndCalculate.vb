@@ -25,7 +25,7 @@ Partial Public Class AddSal2Form
                 StrSql = "delete from AttnSal where essno=@essno and amonth=@amonth and unit=@unit and salNo=3"
                 Dim DelCmd2 As New SqlClient.SqlCommand(StrSql, Conn)
                 DelCmd2.Parameters.AddWithValue("@essno", "" & MSF.Rows(rNo).Cells(0).Value)
-                DelCmd2.Parameters.AddWithValue("@amonth", DateFormat((cmDate.Value)))
+                DelCmd2.Parameters.AddWithValue("@amonth", DateFormat(cmDate.Value))
                 DelCmd2.Parameters.AddWithValue("@unit", "" & unitVar)
                 DelCmd2.ExecuteNonQuery()
                 If Conn.State = ConnectionState.Open Then Conn.Close()
@@ -40,7 +40,7 @@ Partial Public Class AddSal2Form
                          "values(@aMonth,@EssNo,@ename,@Unit,@wDays," & exWdaysVar & "," & Val(MSF.Rows(rNo).Cells(5).Value) & "," & Val(MSF.Rows(rNo).Cells(6).Value) & ",3," & exOTwdaysVar & "," & Val(MSF.Rows(rNo).Cells(7).Value) & "," & Val(MSF.Rows(rNo).Cells(8).Value) & ""
                 StrSql = StrSql & "," & Val(MSF.Rows(rNo).Cells(30).Value) & "," & Val(MSF.Rows(rNo).Cells(31).Value) & "," & Val(MSF.Rows(rNo).Cells(32).Value) & "," & Val(MSF.Rows(rNo).Cells(33).Value) & "," & Val(MSF.Rows(rNo).Cells(34).Value) & "," & Val(MSF.Rows(rNo).Cells(35).Value) & "," & Val(MSF.Rows(rNo).Cells(36).Value) & "," & Val(MSF.Rows(rNo).Cells(37).Value) & "," & Val(MSF.Rows(rNo).Cells(38).Value) & ")"
                 Dim CmdSaveSal2 As New SqlClient.SqlCommand(StrSql, Conn)
-                CmdSaveSal2.Parameters.AddWithValue("@aMonth", DateFormat((cmDate.Value)))
+                CmdSaveSal2.Parameters.AddWithValue("@aMonth", DateFormat(cmDate.Value))
                 CmdSaveSal2.Parameters.AddWithValue("@EssNo", "" & MSF.Rows(rNo).Cells(0).Value)
                 CmdSaveSal2.Parameters.AddWithValue("@ename", "" & MSF.Rows(rNo).Cells(1).Value)
                 CmdSaveSal2.Parameters.AddWithValue("@Unit", "" & unitVar)
@@ -347,7 +347,7 @@ Partial Public Class AddSal2Form
                 Dim DelCmd02 As New SqlClient.SqlCommand(StrSql, Conn02)
                 DelCmd02.Parameters.AddWithValue("@essNo", "" & essNoVar)
                 DelCmd02.Parameters.AddWithValue("@Unit", "" & unitVar)
-                DelCmd02.Parameters.AddWithValue("@aMonth", DateFormat((cmDate.Value)))
+                DelCmd02.Parameters.AddWithValue("@aMonth", DateFormat(cmDate.Value))
                 DelCmd02.ExecuteNonQuery()
                 If Conn02.State = ConnectionState.Open Then Conn02.Close()
             Else

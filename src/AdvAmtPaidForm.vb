@@ -141,7 +141,7 @@ Public Class AdvAmtPaidForm
         ' Only employees with LbAmt above zero for the chosen month and unit are listed. aMonth
         ' must match the text that DateFormat produces for the picker date.
         cmd00 = New SqlClient.SqlCommand("select wDays,exWdays,whDays,LBAmt,essno from AttnSal where  LbAmt > 0 and aMonth=@aMonth and  unit=@unit  order by essNo", Conn)
-        cmd00.Parameters.AddWithValue("@aMonth", CStr(DateFormat(cmDate.Value)))
+        cmd00.Parameters.AddWithValue("@aMonth", DateFormat(cmDate.Value))
         cmd00.Parameters.AddWithValue("@unit", Combo1.Text)
         DR00 = cmd00.ExecuteReader
         Do While DR00.Read
@@ -191,7 +191,7 @@ Public Class AdvAmtPaidForm
         ' Lists every employee with PT above zero for the month across all units; this button is
         ' hidden in the designer. Totals are summed for columns 4 and 5.
         Dim cmd00 As New SqlClient.SqlCommand("select EssNo,eName,wDays,FinalSal,PT from AttnSal where aMonth=@aMonth and PT > 0 order by essNo", Conn)
-        cmd00.Parameters.AddWithValue("@aMonth", CStr(DateFormat(cmDate.Value)))
+        cmd00.Parameters.AddWithValue("@aMonth", DateFormat(cmDate.Value))
         Dim DR00 As SqlClient.SqlDataReader
         Dim rowTot As Long
         DR00 = cmd00.ExecuteReader

@@ -130,8 +130,8 @@ Public Class BonusReportForm
 		' DateFormat.
 		Cmd1 = New SqlClient.SqlCommand("select EssNo,eName, sum(LBAmt), (sum(lbAmt) * 100 / 8.33) as total1 from AttnSal where  Unit=@Unit and salno=1 and (aMonth >=@FromMonth and aMonth <=@ToMonth) group by essno, eName order by eName", Conn)
 		Cmd1.Parameters.AddWithValue("@Unit", UnitVar)
-		Cmd1.Parameters.AddWithValue("@FromMonth", CStr(DateFormat(FromDate.Value)))
-		Cmd1.Parameters.AddWithValue("@ToMonth", CStr(DateFormat(ToDate.Value)))
+		Cmd1.Parameters.AddWithValue("@FromMonth", DateFormat(FromDate.Value))
+		Cmd1.Parameters.AddWithValue("@ToMonth", DateFormat(ToDate.Value))
 		DR1 = Cmd1.ExecuteReader
 		While DR1.Read
 			MSF.Rows(I).Cells(0).Value = DR1(0).ToString
@@ -212,8 +212,8 @@ Public Class BonusReportForm
 		Conn.Open()
 		' Grouping also by unit means an employee who worked in two units appears once per unit.
 		Cmd1 = New SqlClient.SqlCommand("select EssNo,ename,unit,sum(lbAmt)  as Total1,sum(wDays) as wdays1,sum(ExwDays+ ExotwDays) as Exwdays1  from AttnSal where (aMonth >=@FromMonth and aMonth <=@ToMonth) group by unit,essno,ename  order by unit,essNo", Conn)
-		Cmd1.Parameters.AddWithValue("@FromMonth", CStr(DateFormat(FromDate.Value)))
-		Cmd1.Parameters.AddWithValue("@ToMonth", CStr(DateFormat(ToDate.Value)))
+		Cmd1.Parameters.AddWithValue("@FromMonth", DateFormat(FromDate.Value))
+		Cmd1.Parameters.AddWithValue("@ToMonth", DateFormat(ToDate.Value))
 		DR1 = Cmd1.ExecuteReader
 		While DR1.Read
 			' Conn still has DR1 open, so the EmpMain lookup needs its own connection.
@@ -453,8 +453,8 @@ Public Class BonusReportForm
 		If Conn.State = ConnectionState.Open Then Conn.Close()
 		Conn.Open()
 		Cmd1 = New SqlClient.SqlCommand("select Unit,SUM(lbAmt) as totalE from AttnSal where  (aMonth >=@FromMonth and aMonth <=@ToMonth) group by Unit  order by Unit", Conn)
-		Cmd1.Parameters.AddWithValue("@FromMonth", CStr(DateFormat(FromDate.Value)))
-		Cmd1.Parameters.AddWithValue("@ToMonth", CStr(DateFormat(ToDate.Value)))
+		Cmd1.Parameters.AddWithValue("@FromMonth", DateFormat(FromDate.Value))
+		Cmd1.Parameters.AddWithValue("@ToMonth", DateFormat(ToDate.Value))
 
 		DR1 = Cmd1.ExecuteReader
 		While DR1.Read
@@ -498,8 +498,8 @@ Public Class BonusReportForm
 		Conn.Open()
 		Cmd1 = New SqlClient.SqlCommand("select EssNo,eName,sum(wDays) as days1, sum(LBAmt) as LbAmt1,(sum(lbAmt) * 100 / 8.33) as total1 from AttnSal where  Unit=@Unit and (aMonth >=@FromMonth and aMonth <=@ToMonth) and salno=1 group by essno,eName order by eName", Conn)
 		Cmd1.Parameters.AddWithValue("@Unit", UnitVar)
-		Cmd1.Parameters.AddWithValue("@FromMonth", CStr(DateFormat(FromDate.Value)))
-		Cmd1.Parameters.AddWithValue("@ToMonth", CStr(DateFormat(ToDate.Value)))
+		Cmd1.Parameters.AddWithValue("@FromMonth", DateFormat(FromDate.Value))
+		Cmd1.Parameters.AddWithValue("@ToMonth", DateFormat(ToDate.Value))
 		DR1 = Cmd1.ExecuteReader
 		While DR1.Read
 			MSF.Rows(I).Cells(0).Value = DR1("essNo").ToString

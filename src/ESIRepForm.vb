@@ -164,7 +164,7 @@ Public Class ESIRepForm
         Dim Cmd1 As New SqlCommand("select EssNo,eName,wDays,((TotalE-washingallowance - washingwage)+adotAmt) AS TotalE, (ESI + (adotamt* " + CStr(ESIempPerVar) + ")) as ESI,WashingWage,(ESIcomp + (adotamt* " + CStr(ESIcompPerVar) + " )) as ESIComp,Unit,totale,washingallowance,washingwage1,adotamt from AttnSal where aMonth=@aMonth and Unit=@Unit order by essNo", Conn)
         ' aMonth is matched by equality, so DateFormat's output must match how months are stored
         ' in AttnSal.
-        Cmd1.Parameters.AddWithValue("@aMonth", CStr(DateFormat(cmDate.Value)))
+        Cmd1.Parameters.AddWithValue("@aMonth", DateFormat(cmDate.Value))
         Cmd1.Parameters.AddWithValue("@Unit", Combo1.Text)
         Dim DR1 As SqlDataReader
         DR1 = Cmd1.ExecuteReader
@@ -227,7 +227,7 @@ Public Class ESIRepForm
         If Conn.State = ConnectionState.Open Then Conn.Close()
         Conn.Open()
         Dim Cmd1 As New SqlCommand("select EssNo,eName,wDays,((TotalE-washingallowance - washingwage)+adotAmt) AS TotalE, (ESI + (adotamt* " + CStr(ESIempPerVar) + ")) as ESI,WashingWage,(ESIcomp + (adotamt* " + CStr(ESIcompPerVar) + " )) as ESIComp,Unit,totale,washingallowance,washingwage1,adotamt from AttnSal where aMonth=@aMonth  order by essNo", Conn)
-        Cmd1.Parameters.AddWithValue("@aMonth", CStr(DateFormat(cmDate.Value)))
+        Cmd1.Parameters.AddWithValue("@aMonth", DateFormat(cmDate.Value))
         Dim DR1 As SqlDataReader
         DR1 = Cmd1.ExecuteReader
         While DR1.Read

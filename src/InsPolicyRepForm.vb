@@ -131,7 +131,7 @@ Public Class InsPolicyRepForm
         Cmd = New SqlClient.SqlCommand("Select EssNo,eName,Unit,InsAmt from AttnSal where Insamt>0 and   aMonth=@aMonth and Unit=@Unit order by essNo", Conn)
         ' aMonth is matched as text, so DateFormat must give the same form that is stored in
         ' AttnSal.
-        Cmd.Parameters.AddWithValue("@aMonth", CStr(DateFormat(cmDate.Value)))
+        Cmd.Parameters.AddWithValue("@aMonth", DateFormat(cmDate.Value))
         Cmd.Parameters.AddWithValue("@Unit", Combo1.Text)
         DR = Cmd.ExecuteReader
         While DR.Read
@@ -198,7 +198,7 @@ Public Class InsPolicyRepForm
         If Conn.State = ConnectionState.Open Then Conn.Close()
         Conn.Open()
         Cmd = New SqlClient.SqlCommand("Select  EssNo,eName,Unit,InsAmt from AttnSal where Insamt>0 and   aMonth=@aMonth  order by essNo", Conn)
-        Cmd.Parameters.AddWithValue("@aMonth", CStr(DateFormat(cmDate.Value)))
+        Cmd.Parameters.AddWithValue("@aMonth", DateFormat(cmDate.Value))
         DR = Cmd.ExecuteReader
         While DR.Read
             MSF.Rows.Add(1)

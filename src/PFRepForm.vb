@@ -153,7 +153,7 @@ Public Class PFRepForm
         cmd = New SqlCommand("select EssNo,eName,wDays,(Basic + DAVDA +  TravAlw1+ conv +washingallowance) as TotalSal1,PF,PFcomp,(TotalE+adotamt) as TotalSal from AttnSal where aMonth=@aMonth and Unit=@unit  and finalsal > 0 order by essNo", Conn)
         ' aMonth is matched against the string DateFormat returns for the chosen month, so both
         ' must use the same format.
-        cmd.Parameters.AddWithValue("@aMonth", CStr(DateFormat(cmDate.Value)))
+        cmd.Parameters.AddWithValue("@aMonth", DateFormat(cmDate.Value))
         cmd.Parameters.AddWithValue("@unit", Combo1.Text)
         DR = cmd.ExecuteReader
 
@@ -220,7 +220,7 @@ Public Class PFRepForm
         If Conn.State = ConnectionState.Open Then Conn.Close()
         Conn.Open()
         cmd = New SqlCommand("select EssNo,eName,unit,(wDays) as wDays1,(Basic + DAVDA +  TravAlw1 + conv + washingallowance) as TotalSal1, (PF) as PF1, (PFcomp) as PF2, (TotalE+ adotamt) as TotalSal2 from AttnSal where aMonth=@aMonth   order by essNo", Conn)
-        cmd.Parameters.AddWithValue("@aMonth", CStr(DateFormat(cmDate.Value)))
+        cmd.Parameters.AddWithValue("@aMonth", DateFormat(cmDate.Value))
         DR = cmd.ExecuteReader
 
         Dim cmd1 As SqlCommand, DR1 As SqlDataReader

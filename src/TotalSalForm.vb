@@ -58,7 +58,7 @@ Public Class TotalSalForm
         ' 1000 and @EsiPer 0.01, net is 11000 - 10 = 10990.
         Cmdv = New SqlCommand("select Unit,SUM(TOTALE+adotamt) as totalE,(sum(FinalSal+adotamt) - sum(adotamt* @EsiPer)) as FinalSal,sum(BonusPaidAmt) AS  BonusPaidAmt from AttnSal where aMonth=@aMonth and FinalSal > 0 group by Unit  order by Unit", Conn)
         Cmdv.Parameters.AddWithValue("@EsiPer", ESIempPerVar)
-        Cmdv.Parameters.AddWithValue("@aMonth", CStr(DateFormat(cmDate.Value)))
+        Cmdv.Parameters.AddWithValue("@aMonth", DateFormat(cmDate.Value))
 
         Drv = Cmdv.ExecuteReader
         I = 0
