@@ -6,10 +6,10 @@ Partial Public Class AddSal1Form
 
         Dim Cmd1, Cmd1A, Cmd2 As SqlCommand
         Dim DR1, DR1a, DR2 As SqlDataReader
-        Dim Abc As Integer
+        Dim OtHoursPerDay As Integer
         ' The factor applied to exOTwdays in the listing query is 8 when Check1 is ticked and 4
         ' otherwise.
-        If Check1.Checked = True Then Abc = 8 Else Abc = 4
+        If Check1.Checked = True Then OtHoursPerDay = 8 Else OtHoursPerDay = 4
         n1Var = 0
         n2Var = 0
 
@@ -66,10 +66,10 @@ Partial Public Class AddSal1Form
         End If
         Conn.Close()
 
-        ' Abc is only ever 8 or 4, set from Check1 above. conv1 and TotalE1 both come from
+        ' OtHoursPerDay is only ever 8 or 4, set from Check1 above. conv1 and TotalE1 both come from
         ' AdOtAmt, and Esi1 and TotalD1 are the same product. FinalSal1 is AdOtAmt minus that
         ' product.
-        StrSql = "select A.essNo,A.eName,A.hdfcNo,A.eDes,B.AdOTAmt as conv1 ,B.AdOtAmt as TotalE1,(B.AdOtAmt*@esiEmp) as  Esi1,(B.AdOtAmt*@esiEmp) as TotalD1,(B.AdOtAmt - (B.AdOtAmt*@esiEmp)) as FinalSal1,(B.exOTwdays * " & Abc & ") as exOTwdays " _
+        StrSql = "select A.essNo,A.eName,A.hdfcNo,A.eDes,B.AdOTAmt as conv1 ,B.AdOtAmt as TotalE1,(B.AdOtAmt*@esiEmp) as  Esi1,(B.AdOtAmt*@esiEmp) as TotalD1,(B.AdOtAmt - (B.AdOtAmt*@esiEmp)) as FinalSal1,(B.exOTwdays * " & OtHoursPerDay & ") as exOTwdays " _
                  & "from EmpMain AS A INNER JOIN AttnSal AS B " _
                  & "ON A.essNo=B.essno and B.Unit=@unit and A.Unit=@unit and B.aMonth=@aMonth " _
                  & " and B.salNo=2 and (b.adOTAmt>0 and b.AdOTAmt < 15000) order by A.eName"
@@ -81,13 +81,13 @@ Partial Public Class AddSal1Form
         Cmd1p.Parameters.AddWithValue("@aMonth", DateFormat(cmDate.Value))
         Cmd1p.Parameters.AddWithValue("@esiEmp", ESIempPerVar)
         DR1p = Cmd1p.ExecuteReader
-        Dim x As Integer
-        x = 1
+        Dim rowNo As Integer
+        rowNo = 1
         StrVar = ""
         Do While DR1p.Read
             ' Each page holds 15 rows, and a new page header is written on rows 1, 16, 31 and so
             ' on. For example, 31 rows give three pages, and the last page has one row.
-            If x Mod 15 = 1 Then
+            If rowNo Mod 15 = 1 Then
                 StrVar = StrVar & "<html>" & vbCrLf
                 StrVar = StrVar & "<body>" & vbCrLf
 
@@ -160,10 +160,10 @@ Partial Public Class AddSal1Form
             StrVar = StrVar & "<td align=left valign=top>" & DR1p("essNo") & "<br>" & "" & Strings.Left(DR1p("eName"), 15) & "</td>"
 
             StrVar = StrVar & "</tr>" & vbCrLf
-            x = x + 1
+            rowNo = rowNo + 1
             ' After the count goes up, this is true only when a page has just received its 15th
             ' row. The page table and document are closed and a page break is added.
-            If x Mod 15 = 1 Then
+            If rowNo Mod 15 = 1 Then
                 StrVar = StrVar & "</table>" & vbCrLf
                 StrVar = StrVar & "</body>" & vbCrLf & "</html>"
 
@@ -282,38 +282,38 @@ Partial Public Class AddSal1Form
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
-        ' Duty days above lopDay are split. Cell 3 is capped at lopDay and the excess goes to cell
-        ' 4. For example, with lopDay 30 and 34 duty days, the cells get 30 and 4.
-        Dim lopDay As Integer = mDays(cmDate.Value.Month)
+        ' Duty days above monthDays are split. Cell 3 is capped at monthDays and the excess goes to
+        ' cell 4. For example, with monthDays 30 and 34 duty days, the cells get 30 and 4.
+        Dim monthDays As Integer = mDays(cmDate.Value.Month)
         TextBox2.Text = "From : " & Format(f1Date.Value, "MMM/yyyy") & "  To : " & Format(f2Date.Value, "MMM/yyyy")
         For I = 0 To MSF.RowCount - 1
             If Not MSF.Rows(I).Cells(0).Value = "" Then
-                Dim aBasic As Integer
+                Dim DutyVar As Integer
                 If Conn.State = ConnectionState.Open Then Conn.Close()
                 Conn.Open()
                 ' This sums salNo=1 rows for the employee over the inclusive month range. An
                 ' aggregate with no GROUP BY always returns exactly one row.
-                Dim da As New SqlCommand("select (sum(wdays) + sum(exwDays) + sum(exOtwDays)) as duty1 from AttnSal where essNo=@essNo and (aMonth >=@fromMonth and aMonth <=@toMonth)  and  Unit=@unit and  SalNo=1", Conn)
-                da.Parameters.AddWithValue("@essNo", "" & MSF.Rows(I).Cells(0).Value)
-                da.Parameters.AddWithValue("@fromMonth", DateFormat(f1Date.Value))
-                da.Parameters.AddWithValue("@toMonth", DateFormat(f2Date.Value))
-                da.Parameters.AddWithValue("@unit", unitVar & "")
-                Dim cmDr As SqlDataReader = da.ExecuteReader
-                Do While cmDr.Read
+                Dim cmd3 As New SqlCommand("select (sum(wdays) + sum(exwDays) + sum(exOtwDays)) as duty1 from AttnSal where essNo=@essNo and (aMonth >=@fromMonth and aMonth <=@toMonth)  and  Unit=@unit and  SalNo=1", Conn)
+                cmd3.Parameters.AddWithValue("@essNo", "" & MSF.Rows(I).Cells(0).Value)
+                cmd3.Parameters.AddWithValue("@fromMonth", DateFormat(f1Date.Value))
+                cmd3.Parameters.AddWithValue("@toMonth", DateFormat(f2Date.Value))
+                cmd3.Parameters.AddWithValue("@unit", unitVar & "")
+                Dim dr3 As SqlDataReader = cmd3.ExecuteReader
+                Do While dr3.Read
                     ' NULL, when no months match, becomes 0.
-                    aBasic = IIf(IsDBNull(cmDr(0)), 0, cmDr(0))
+                    DutyVar = IIf(IsDBNull(dr3(0)), 0, dr3(0))
 
                 Loop
                 If Conn.State = ConnectionState.Open Then Conn.Close()
-                If aBasic > lopDay Then
+                If DutyVar > monthDays Then
 
 
-                    aBasic = aBasic - lopDay
+                    DutyVar = DutyVar - monthDays
 
-                    MSF.Rows(I).Cells(3).Value = lopDay
-                    MSF.Rows(I).Cells(4).Value = aBasic
+                    MSF.Rows(I).Cells(3).Value = monthDays
+                    MSF.Rows(I).Cells(4).Value = DutyVar
                 Else
-                    MSF.Rows(I).Cells(3).Value = aBasic
+                    MSF.Rows(I).Cells(3).Value = DutyVar
                 End If
 
             End If

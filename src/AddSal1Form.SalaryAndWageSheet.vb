@@ -81,17 +81,17 @@ Partial Public Class AddSal1Form
         'In last row write Total 
         'and also write total of every column
         For K = 3 To 28
-            Dim SubIVar As Double = 0
+            Dim Total As Double = 0
             ' Column 2 of this row gets "Total". When this loop ends, J is I + 1, one past the
             ' blank row at index I, so the totals land one row below the last record. Rows summed
             ' on earlier passes of K stay below index I + 1 and are not counted twice.
             For J = 0 To I
                 ' Val reads only leading numeric characters, so each cell must start with plain
                 ' digits to be counted in full.
-                SubIVar = SubIVar + Val(MSF.Rows(J).Cells(K).Value)
+                Total = Total + Val(MSF.Rows(J).Cells(K).Value)
             Next
             MSF.Rows(J).Cells(2).Value = "Total"
-            MSF.Rows(J).Cells(K).Value = forCur(SubIVar)
+            MSF.Rows(J).Cells(K).Value = forCur(Total)
         Next
     End Sub
 
@@ -135,12 +135,12 @@ Partial Public Class AddSal1Form
     End Sub
 
     Private Sub butWagesheetNew_Click(sender As System.Object, e As System.EventArgs) Handles butWagesheetNew.Click
-        Dim JDays As Integer
+        Dim OtHoursPerDay As Integer
         ' Check1 picks the multiplier for ExwDays in column C11.
         If Check1.Checked = True Then
-            JDays = 8
+            OtHoursPerDay = 8
         Else
-            JDays = 4
+            OtHoursPerDay = 4
         End If
         n1Var = 0
         n2Var = 0
@@ -195,7 +195,7 @@ Partial Public Class AddSal1Form
 
         ' Only 4 or 8 is concatenated into the SQL, so C11 is ExwDays times that figure; 3 extra
         ' days give 24 or 12.
-        StrSql = "select (B.wDays) as C10, ((ExwDays) * " & JDays & ") as C11, " _
+        StrSql = "select (B.wDays) as C10, ((ExwDays) * " & OtHoursPerDay & ") as C11, " _
                 & "B.Basic as C12, " _
                 & "B.daVda as C13, " _
                 & "(B.HRA) as C14, " _
@@ -235,12 +235,12 @@ Partial Public Class AddSal1Form
             Exit Sub
         End If
 
-        Dim Columnn As Integer = 1
+        Dim rowNo As Integer = 1
         StrVar = ""
-        Dim TotalDA(30) As Integer
+        Dim Total(30) As Integer
         While DR1p.Read
             '-----------------------------------------------------------
-            If Columnn Mod 15 = 1 Then
+            If rowNo Mod 15 = 1 Then
                 StrVar = StrVar + "<html>" & vbCrLf
                 StrVar = StrVar + "<body>" & vbCrLf
                 StrVar = StrVar + "<table border=0 bordercolor=#DDDDDD width=100% cellspacing=0>" & vbCrLf
@@ -279,16 +279,16 @@ Partial Public Class AddSal1Form
                 ' Math.Round rounds halves to even and the totals add rounded values, so 10.5 +
                 ' 10.5 gives 10 + 10 = 20, not 21.
                 StrVar = StrVar + "<td align=Right valign=top>" & Math.Round(Val(DR1p(I)), 0) & "</td>"
-                TotalDA(I) = TotalDA(I) + Math.Round(Val(DR1p(I)), 0)
+                Total(I) = Total(I) + Math.Round(Val(DR1p(I)), 0)
             Next
             ' The account number is split after 8 characters onto a second line.
             StrVar = StrVar + "<td align=left valign=top>" & Strings.Left(DR1p(27), 8) & "<br>" & Mid(DR1p(27), 9) & "</td>"
             ' Only the first 15 characters of the name are printed, under the essNo.
             StrVar = StrVar + "<td align=left valign=top>" & DR1p(28) & "<br>" & "" & Strings.Left(DR1p(29), 15) & "</td>"
             StrVar = StrVar + "</tr>" & vbCrLf
-            Columnn = Columnn + 1
+            rowNo = rowNo + 1
             '--------------------------------------------------
-            If Columnn Mod 15 = 1 Then
+            If rowNo Mod 15 = 1 Then
                 StrVar = StrVar + "</table>" & vbCrLf
                 StrVar = StrVar + "</body>" & vbCrLf & "</html>"
 
@@ -304,7 +304,7 @@ Partial Public Class AddSal1Form
         StrVar = StrVar + "<tr>"
         StrVar = StrVar + "<td align=left valign=top>........  </td>"
         For I = 0 To 26
-            StrVar = StrVar + "<td align=Right valign=top>" & Math.Round(TotalDA(I), 0) & "</td>"
+            StrVar = StrVar + "<td align=Right valign=top>" & Math.Round(Total(I), 0) & "</td>"
         Next
         StrVar = StrVar + "<td align=right valign=top colspan=2>"
         ' The payment date is always the 7th of the month after cmDate, so March gives "7/Apr/"
@@ -328,9 +328,9 @@ Partial Public Class AddSal1Form
         ' The path is relative to the working directory, and the .\images references in the page
         ' resolve against this file's folder. StreamWriter overwrites any earlier file.
         Dim fName As String = ".\htmlfile.htm"
-        Dim sWSW As New System.IO.StreamWriter(fName)
-        sWSW.Write(StrVar)
-        sWSW.Close()
+        Dim sw As New System.IO.StreamWriter(fName)
+        sw.Write(StrVar)
+        sw.Close()
         ' Process.Start opens the file URL with the default handler.
         fName = "file:///" & System.IO.Path.GetFullPath(".\htmlfile.htm")
         Process.Start(fName)

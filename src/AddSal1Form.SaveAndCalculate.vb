@@ -239,12 +239,12 @@ Partial Public Class AddSal1Form
         Conn.Open()
         Dim cmd5 As New SqlCommand("select LWapp,eMail,conPer from customer where custNo=@custNo", Conn)
         cmd5.Parameters.AddWithValue("@custNo", If(unitVar, ""))
-        Dim ds5 As SqlDataReader
-        ds5 = cmd5.ExecuteReader
-        If ds5.Read Then
-            PFChVar = ds5.Item(0)
-            NFHAlwChVar = ds5.Item(1)
-            NFHCalDaysVar = Val(ds5.Item(2))
+        Dim dr5 As SqlDataReader
+        dr5 = cmd5.ExecuteReader
+        If dr5.Read Then
+            PFChVar = dr5.Item(0)
+            NFHAlwChVar = dr5.Item(1)
+            NFHCalDaysVar = Val(dr5.Item(2))
 
         Else
             ' With no customer row for the unit, both options default to Y and NFHCalDaysVar keeps

@@ -9,13 +9,13 @@ Partial Public Class AddSal1Form
     ''' </summary>
     Private Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Dim XCor() As Integer
-        Dim startCut As String
+        Dim filepath As String
         Dim XCordinate As Integer
-        startCut = System.Reflection.Assembly.GetExecutingAssembly.Location()
-        startCut = System.IO.Path.GetDirectoryName(startCut)
+        filepath = System.Reflection.Assembly.GetExecutingAssembly.Location()
+        filepath = System.IO.Path.GetDirectoryName(filepath)
         Dim f As New Font("Verdana", 10)
         Dim image As System.Drawing.Image
-        image = System.Drawing.Image.FromFile(startCut + "\newformt1.png")
+        image = System.Drawing.Image.FromFile(filepath + "\newformt1.png")
         e.Graphics.DrawImage(image, 20, 10)
         Dim YCordinate As Integer = 10
 

@@ -195,15 +195,15 @@ Partial Public Class AddSal1Form
         If Conn.State = ConnectionState.Open Then Conn.Close()
         ' The relative path resolves against the current working directory. Each run overwrites
         ' the previous file.
-        Dim n As String = ".\htmlfile.htm"
-        Dim objWriter As New System.IO.StreamWriter(n)
+        Dim FILE_NAME As String = ".\htmlfile.htm"
+        Dim objWriter As New System.IO.StreamWriter(FILE_NAME)
         objWriter.Write(StrVar)
         objWriter.Close()
         ' A file URI from the full path lets Process.Start open the page with the default handler
         ' for .htm files.
-        n = "file:///" & Path.GetFullPath(n)
+        FILE_NAME = "file:///" & Path.GetFullPath(FILE_NAME)
         ' When no employee rows match, StrVar stays empty and an empty page is written and opened.
-        System.Diagnostics.Process.Start(n)
+        System.Diagnostics.Process.Start(FILE_NAME)
 
     End Sub
 

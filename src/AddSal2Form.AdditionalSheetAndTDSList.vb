@@ -5,13 +5,13 @@ Partial Public Class AddSal2Form
 
 
     Private Sub butAddSheetPrint_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butAddSheetPrint.Click
-        Dim lFia As Integer
+        Dim OtHoursPerDay As Integer
         If Check1.Checked = True Then
             ' Multiplier applied to exOTwdays in the detail query. For example, 3 days print as 24
             ' when Check1 is ticked and as 12 when it is not.
-            lFia = 8
+            OtHoursPerDay = 8
         Else
-            lFia = 4
+            OtHoursPerDay = 4
         End If
 
         Dim Cmd As SqlCommand
@@ -72,7 +72,7 @@ Partial Public Class AddSal2Form
         End If
         Conn.Close()
 
-        StrSql = "select A.essNo,A.eName,A.hdfcNo,A.eDes,B.AdOTAmt as conv1 ,B.AdOtAmt as TotalE1,(B.AdOtAmt*@esiEmp) as  Esi1,(B.AdOtAmt*@esiEmp) as TotalD1,(B.AdOtAmt - (B.AdOtAmt*@esiEmp)) as FinalSal1,(B.exOTwdays * " & lFia & ") as exOTwdays from EmpMain AS A INNER JOIN AttnSal AS B ON A.essNo=B.essno and B.Unit=@unit and A.Unit=@unit and B.aMonth='" & DateFormat(cmDate.Value) & "'  and B.salNo=3 and (b.adOTAmt>0 and b.AdOTAmt < 15000) order by A.eName"
+        StrSql = "select A.essNo,A.eName,A.hdfcNo,A.eDes,B.AdOTAmt as conv1 ,B.AdOtAmt as TotalE1,(B.AdOtAmt*@esiEmp) as  Esi1,(B.AdOtAmt*@esiEmp) as TotalD1,(B.AdOtAmt - (B.AdOtAmt*@esiEmp)) as FinalSal1,(B.exOTwdays * " & OtHoursPerDay & ") as exOTwdays from EmpMain AS A INNER JOIN AttnSal AS B ON A.essNo=B.essno and B.Unit=@unit and A.Unit=@unit and B.aMonth='" & DateFormat(cmDate.Value) & "'  and B.salNo=3 and (b.adOTAmt>0 and b.AdOTAmt < 15000) order by A.eName"
 
         If Conn.State = ConnectionState.Open Then Conn.Close()
         Conn.Open()
@@ -160,14 +160,14 @@ Partial Public Class AddSal2Form
 
 
         Dim htmlfilename As String
-        Dim fhPdf As System.IO.StreamWriter
+        Dim writer As System.IO.StreamWriter
         htmlfilename = ".\htmlfile.htm"
 
         ' This overwrites htmlfile.htm in the current working directory. The .\images paths in the
         ' page resolve relative to that file.
-        fhPdf = New System.IO.StreamWriter(htmlfilename)
-        fhPdf.Write(StrVar)
-        fhPdf.Close()
+        writer = New System.IO.StreamWriter(htmlfilename)
+        writer.Write(StrVar)
+        writer.Close()
 
         ' Process.Start opens the file URL with the default browser.
         htmlfilename = "file:///" & IO.Path.GetFullPath(".\htmlfile.htm")
@@ -252,13 +252,11 @@ Partial Public Class AddSal2Form
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
-        Dim DutyVar, monthDays, h1, h2 As Integer
+        Dim DutyVar, monthDays As Integer
         monthDays = mDays(cmDate.Value.Month)
         TextBox2.Text = "From : " & Format(f1Date.Value, "MMM/yyyy") & "  To : " & Format(f2Date.Value, "MMM/yyyy")
 
-        h1 = 0
-        h2 = MSF.RowCount - 1
-        For I = h1 To h2
+        For I = 0 To MSF.RowCount - 1
             ' Rows with an empty employee number are skipped.
             If MSF.Rows(I).Cells(0).Value <> "" Then
                 Dim cmd3 As SqlCommand

@@ -138,7 +138,7 @@ Partial Public Class AddSal2Form
     End Sub
 
     Private Sub butWagesheetNew_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butWagesheetNew.Click
-        Dim TotalN As Integer
+        Dim OtHoursPerDay As Integer
         Dim Total(30) As Integer
 
 
@@ -154,9 +154,9 @@ Partial Public Class AddSal2Form
         If Check1.Checked = True Then
             ' Scales ExwDays for C11. For example, 3 extra days give 24 when Check1 is ticked and
             ' 12 when it is not.
-            TotalN = 8
+            OtHoursPerDay = 8
         Else
-            TotalN = 4
+            OtHoursPerDay = 4
         End If
         n1Var = 0
         n2Var = 0
@@ -203,7 +203,7 @@ Partial Public Class AddSal2Form
         ' Column order is relied on below. Ordinals 0 to 26 (C10 to C36) are printed and totalled
         ' as numbers, 27 is hdfcNo, 28 is essNo and 29 is eName. Reordering the select shifts
         ' every printed column.
-        StrSql = "select (B.wDays) as C10, ((ExwDays) * " & TotalN & ") as C11, B.Basic as C12, B.daVda as C13, (B.HRA) as C14," &
+        StrSql = "select (B.wDays) as C10, ((ExwDays) * " & OtHoursPerDay & ") as C11, B.Basic as C12, B.daVda as C13, (B.HRA) as C14," &
                 " B.Conv as C15,(B.Alw + B.travAlw1) as C16, B.woAmt as C17, b.WashingAllowance as C18, B.adAmt as C19," &
                 "B.NFHAmt as C20,B.WashingWage as C21, B.LeaveWage as C22," &
                 " B.BonusPaidAmt as C23, B.TotalE as C24," &
@@ -226,14 +226,14 @@ Partial Public Class AddSal2Form
         End If
 
 
-        Dim Cnt As Integer
-        Cnt = 1
+        Dim rowNo As Integer
+        rowNo = 1
         StrVar = ""
         While DR1p.Read()
 
-            ' Starts a new page of 15 employees. Because Cnt starts at 1, headers go before
+            ' Starts a new page of 15 employees. Because rowNo starts at 1, headers go before
             ' records 1, 16, 31 and so on.
-            If Cnt Mod 15 = 1 Then
+            If rowNo Mod 15 = 1 Then
                 StrVar = StrVar & "<html>" & vbCrLf & "<body>" & vbCrLf
                 StrVar = StrVar & "<table border=0 bordercolor=#DDDDDD width=100% cellspacing=0>" & vbCrLf
                 StrVar = StrVar & "<tr> <td> <B> Form T </B> </td><td> <B> =========== Company Name ===========  </B> </td><td> <B> Name and Address of Employer </B> </td><td> <B> Month / Year </B> </td> </tr>" & vbCrLf
@@ -282,10 +282,10 @@ Partial Public Class AddSal2Form
 
             StrVar = StrVar & "</tr>" & vbCrLf
 
-            Cnt = Cnt + 1
+            rowNo = rowNo + 1
             ' After records 15, 30 and so on, this closes the page's table and forces a page
             ' break. A last partial page is closed after the loop.
-            If Cnt Mod 15 = 1 Then
+            If rowNo Mod 15 = 1 Then
                 StrVar = StrVar & "</table>" & vbCrLf
                 StrVar = StrVar & "</body>" & vbCrLf & "</html>"
                 StrVar = StrVar & "<br><br>" & vbCrLf

@@ -42,51 +42,51 @@ Partial Public Class AddSal2Form
         x = 20
         ' These are the x positions of the 30 columns. Columns 0 to 26 print as rounded numbers,
         ' 27 and 28 as text, and 29 is printed lower in its cell.
-        Dim sh(29) As Integer
-        sh(0) = 70
-        sh(1) = 105
-        sh(2) = 136
-        sh(3) = 195
-        sh(4) = 245
-        sh(5) = 290
-        sh(6) = 335
-        sh(7) = 370
-        sh(8) = 410
-        sh(9) = 440
-        sh(10) = 485
-        sh(11) = 515
-        sh(12) = 555
-        sh(13) = 600
-        sh(14) = 640
-        sh(15) = 710
-        sh(16) = 750
-        sh(17) = 790
-        sh(18) = 830
-        sh(19) = 875
-        sh(20) = 900
-        sh(21) = 930
-        sh(22) = 965
-        sh(23) = 1000
-        sh(24) = 1030
-        sh(25) = 1065
-        sh(26) = 1115
-        sh(27) = 1165
-        sh(28) = 1230
-        sh(29) = 1280
+        Dim XCor(29) As Integer
+        XCor(0) = 70
+        XCor(1) = 105
+        XCor(2) = 136
+        XCor(3) = 195
+        XCor(4) = 245
+        XCor(5) = 290
+        XCor(6) = 335
+        XCor(7) = 370
+        XCor(8) = 410
+        XCor(9) = 440
+        XCor(10) = 485
+        XCor(11) = 515
+        XCor(12) = 555
+        XCor(13) = 600
+        XCor(14) = 640
+        XCor(15) = 710
+        XCor(16) = 750
+        XCor(17) = 790
+        XCor(18) = 830
+        XCor(19) = 875
+        XCor(20) = 900
+        XCor(21) = 930
+        XCor(22) = 965
+        XCor(23) = 1000
+        XCor(24) = 1030
+        XCor(25) = 1065
+        XCor(26) = 1115
+        XCor(27) = 1165
+        XCor(28) = 1230
+        XCor(29) = 1280
 
 
         prFont = New Font("Arial", 8)
 
         While DR1p.Read
             For I = 0 To 26
-                e.Graphics.DrawString(Math.Round(Val(DR1p(I))), prFont, Brushes.Black, sh(I), Y)
-                e.Graphics.DrawLine(Pens.Gray, sh(I) - 5, Y - 10, sh(I) - 5, Y + 40)
+                e.Graphics.DrawString(Math.Round(Val(DR1p(I))), prFont, Brushes.Black, XCor(I), Y)
+                e.Graphics.DrawLine(Pens.Gray, XCor(I) - 5, Y - 10, XCor(I) - 5, Y + 40)
             Next
             For I = 27 To 28
-                e.Graphics.DrawString(DR1p(I), prFont, Brushes.Black, sh(I), Y)
-                e.Graphics.DrawLine(Pens.Gray, sh(I) - 5, Y - 10, sh(I) - 5, Y + 40)
+                e.Graphics.DrawString(DR1p(I), prFont, Brushes.Black, XCor(I), Y)
+                e.Graphics.DrawLine(Pens.Gray, XCor(I) - 5, Y - 10, XCor(I) - 5, Y + 40)
             Next
-            e.Graphics.DrawString(DR1p(29), prFont, Brushes.Black, sh(29), Y + 15)
+            e.Graphics.DrawString(DR1p(29), prFont, Brushes.Black, XCor(29), Y + 15)
 
             e.Graphics.DrawString("Nil", prFont, Brushes.Black, 20, Y)
             e.Graphics.DrawString(DR1p(29), prFont, Brushes.Black, 20, Y + 15)

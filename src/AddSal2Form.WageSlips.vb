@@ -44,10 +44,10 @@ Partial Public Class AddSal2Form
         Dim cmd1 = New SqlCommand(StrSql, Conn)
         cmd1.Parameters.AddWithValue("@unit", Combo1.Text)
         cmd1.Parameters.AddWithValue("@month", DateFormat(cmDate.Value))
-        Dim dR12 = cmd1.ExecuteReader
-        If dR12.Read Then
+        Dim DR1 = cmd1.ExecuteReader
+        If DR1.Read Then
             ' A DBNull count is stored as 0.
-            rnoVar = IIf(IsDBNull(dR12.Item(0)), 0, dR12.Item(0))
+            rnoVar = IIf(IsDBNull(DR1.Item(0)), 0, DR1.Item(0))
         End If
         Conn.Close()
 
