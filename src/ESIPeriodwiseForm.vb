@@ -38,8 +38,8 @@ Public Class ESIPeriodwiseForm
 
         MsfInit()
 
-        Dim da2, da3 As SqlCommand
-        Dim da, da1 As SqlDataReader
+        Dim Cmd1, Cmd2 As SqlCommand
+        Dim DR1, DR2 As SqlDataReader
 
         ' Earlier readers on Conn are left open, so each query closes and reopens the connection
         ' first.
@@ -47,11 +47,11 @@ Public Class ESIPeriodwiseForm
             Conn.Close()
         End If
         Conn.Open()
-        da2 = New SqlCommand("select custNo from Customer order by custNo", Conn)
-        da = da2.ExecuteReader()
+        Cmd1 = New SqlCommand("select custNo from Customer order by custNo", Conn)
+        DR1 = Cmd1.ExecuteReader()
 
-        While da.Read()
-            Combo1.Items.Add(da.Item(0))
+        While DR1.Read()
+            Combo1.Items.Add(DR1.Item(0))
         End While
         If Conn.State = ConnectionState.Open Then
             Conn.Close()
@@ -64,11 +64,11 @@ Public Class ESIPeriodwiseForm
             Conn.Close()
         End If
         Conn.Open()
-        da3 = New SqlCommand("select distinct uarea from Customer order by uArea", Conn)
-        da1 = da3.ExecuteReader()
+        Cmd2 = New SqlCommand("select distinct uarea from Customer order by uArea", Conn)
+        DR2 = Cmd2.ExecuteReader()
 
-        While da1.Read()
-            Combo2.Items.Add(da1.Item(0))
+        While DR2.Read()
+            Combo2.Items.Add(DR2.Item(0))
         End While
         If Conn.State = ConnectionState.Open Then
             Conn.Close()
@@ -172,38 +172,38 @@ Public Class ESIPeriodwiseForm
         Combo1.Items.Clear()
 
         If Combo2.Text = "ALL" Then
-            Dim da5 As SqlCommand
-            Dim da4 As SqlDataReader
+            Dim Cmd1 As SqlCommand
+            Dim DR1 As SqlDataReader
 
 
             If Conn.State = ConnectionState.Open Then
                 Conn.Close()
             End If
             Conn.Open()
-            da5 = New SqlCommand("select custNo from Customer order by custNo", Conn)
-            da4 = da5.ExecuteReader()
+            Cmd1 = New SqlCommand("select custNo from Customer order by custNo", Conn)
+            DR1 = Cmd1.ExecuteReader()
 
-            While da4.Read()
-                Combo1.Items.Add(da4.Item(0))
+            While DR1.Read()
+                Combo1.Items.Add(DR1.Item(0))
             End While
             If Conn.State = ConnectionState.Open Then
                 Conn.Close()
             End If
         Else
-            Dim da5 As SqlCommand
-            Dim da4 As SqlDataReader
+            Dim Cmd1 As SqlCommand
+            Dim DR1 As SqlDataReader
 
 
             If Conn.State = ConnectionState.Open Then
                 Conn.Close()
             End If
             Conn.Open()
-            da5 = New SqlCommand("select custNo from Customer where uArea=@uArea order by custNo", Conn)
-            da5.Parameters.AddWithValue("@uArea", Combo2.Text)
-            da4 = da5.ExecuteReader()
+            Cmd1 = New SqlCommand("select custNo from Customer where uArea=@uArea order by custNo", Conn)
+            Cmd1.Parameters.AddWithValue("@uArea", Combo2.Text)
+            DR1 = Cmd1.ExecuteReader()
 
-            While da4.Read()
-                Combo1.Items.Add(da4.Item(0))
+            While DR1.Read()
+                Combo1.Items.Add(DR1.Item(0))
             End While
             If Conn.State = ConnectionState.Open Then
                 Conn.Close()
@@ -219,8 +219,8 @@ Public Class ESIPeriodwiseForm
         Dim Cmd11 As SqlCommand
         Dim DR As SqlDataReader
         Dim DR11 As SqlDataReader
-        Dim wDaysVar, washingAllowVar, totalEvar As Integer
-        Dim ESIDaysVar As Long
+        Dim wDaysVar, TotSal, TotESI As Integer
+        Dim sum As Long
 
         ' The text of Combo1 is used as typed, not only a listed item.
         UnitVar = Combo1.Text
@@ -319,21 +319,21 @@ Public Class ESIPeriodwiseForm
         Next I
 
         For K = 3 To 28
-            ESIDaysVar = 0
+            sum = 0
             For J = 0 To n1Var
                 ' Blank cells add as zero. Cell 25 may hold text from ToString, which is converted
                 ' to a number here.
-                ESIDaysVar = ESIDaysVar + MSF.Rows(J).Cells(K).Value
+                sum = sum + MSF.Rows(J).Cells(K).Value
             Next J
             ' After the inner loop J equals n1Var + 1, so each column total lands in the row just
             ' below the last employee. With no employees n1Var is -1, and zeros land in row 0.
-            MSF.Rows(J).Cells(K).Value = ESIDaysVar
+            MSF.Rows(J).Cells(K).Value = sum
         Next K
 
         For J = 0 To n1Var
             wDaysVar = 0
-            washingAllowVar = 0
-            totalEvar = 0
+            TotSal = 0
+            TotESI = 0
             For K = 3 To 20
                 ' (K - 3) Mod 3 selects the slot within each month triple: 0 is days, 1 is wage,
                 ' and 2 is ESI. Val turns blank cells into 0.
@@ -341,18 +341,18 @@ Public Class ESIPeriodwiseForm
                     Case 0, 3, 6, 9, 12, 15
                         wDaysVar += Val(MSF.Rows(J).Cells(K).Value)
                     Case 1, 4, 7, 10, 13, 16
-                        washingAllowVar += Val(MSF.Rows(J).Cells(K).Value)
+                        TotSal += Val(MSF.Rows(J).Cells(K).Value)
                     Case 2, 5, 8, 11, 14, 17
-                        totalEvar += Val(MSF.Rows(J).Cells(K).Value)
+                        TotESI += Val(MSF.Rows(J).Cells(K).Value)
                 End Select
             Next K
             MSF.Rows(J).Cells(25).Value = wDaysVar
-            MSF.Rows(J).Cells(26).Value = washingAllowVar
-            MSF.Rows(J).Cells(27).Value = totalEvar
+            MSF.Rows(J).Cells(26).Value = TotSal
+            MSF.Rows(J).Cells(27).Value = TotESI
             ' DaySal is total wage over total days, for example 30000 / 75 = 400. With zero days
             ' the cell stays blank instead of holding an infinite or NaN value.
             If wDaysVar > 0 Then
-                MSF.Rows(J).Cells(28).Value = Math.Round(washingAllowVar / wDaysVar, 0)
+                MSF.Rows(J).Cells(28).Value = Math.Round(TotSal / wDaysVar, 0)
             End If
         Next J
 
@@ -360,11 +360,11 @@ Public Class ESIPeriodwiseForm
         ' This runs again after the row totals are filled, so the totals row also covers columns
         ' 25 to 28.
         For K = 3 To 28
-            ESIDaysVar = 0
+            sum = 0
             For J = 0 To n1Var
-                ESIDaysVar = ESIDaysVar + MSF.Rows(J).Cells(K).Value
+                sum = sum + MSF.Rows(J).Cells(K).Value
             Next J
-            MSF.Rows(J).Cells(K).Value = ESIDaysVar
+            MSF.Rows(J).Cells(K).Value = sum
         Next K
 
     End Sub
@@ -382,8 +382,8 @@ Public Class ESIPeriodwiseForm
         Dim Cmd11 As SqlCommand
         Dim DR As SqlDataReader
         Dim DR11 As SqlDataReader
-        Dim wDaysVar, washingAllowVar, totalEvar As Integer
-        Dim ESIDaysVar As Long
+        Dim wDaysVar, TotSal, TotESI As Integer
+        Dim sum As Long
 
         If Conn.State = ConnectionState.Open Then
             Conn.Close()
@@ -458,41 +458,41 @@ Public Class ESIPeriodwiseForm
         Next I
 
         For K = 3 To 28
-            ESIDaysVar = 0
+            sum = 0
             For J = 0 To n1Var
-                ESIDaysVar = ESIDaysVar + MSF.Rows(J).Cells(K).Value
+                sum = sum + MSF.Rows(J).Cells(K).Value
             Next J
-            MSF.Rows(J).Cells(K).Value = ESIDaysVar
+            MSF.Rows(J).Cells(K).Value = sum
         Next K
 
         For J = 0 To n1Var
             wDaysVar = 0
-            washingAllowVar = 0
-            totalEvar = 0
+            TotSal = 0
+            TotESI = 0
             For K = 3 To 20
                 Select Case K - 3
                     Case 0, 3, 6, 9, 12, 15
                         wDaysVar += Val(MSF.Rows(J).Cells(K).Value)
                     Case 1, 4, 7, 10, 13, 16
-                        washingAllowVar += Val(MSF.Rows(J).Cells(K).Value)
+                        TotSal += Val(MSF.Rows(J).Cells(K).Value)
                     Case 2, 5, 8, 11, 14, 17
-                        totalEvar += Val(MSF.Rows(J).Cells(K).Value)
+                        TotESI += Val(MSF.Rows(J).Cells(K).Value)
                 End Select
             Next K
             MSF.Rows(J).Cells(25).Value = wDaysVar
-            MSF.Rows(J).Cells(26).Value = washingAllowVar
-            MSF.Rows(J).Cells(27).Value = totalEvar
+            MSF.Rows(J).Cells(26).Value = TotSal
+            MSF.Rows(J).Cells(27).Value = TotESI
             If wDaysVar > 0 Then
-                MSF.Rows(J).Cells(28).Value = Math.Round(washingAllowVar / wDaysVar, 0)
+                MSF.Rows(J).Cells(28).Value = Math.Round(TotSal / wDaysVar, 0)
             End If
         Next J
 
         For K = 3 To 28
-            ESIDaysVar = 0
+            sum = 0
             For J = 0 To n1Var
-                ESIDaysVar = ESIDaysVar + MSF.Rows(J).Cells(K).Value
+                sum = sum + MSF.Rows(J).Cells(K).Value
             Next J
-            MSF.Rows(J).Cells(K).Value = ESIDaysVar
+            MSF.Rows(J).Cells(K).Value = sum
         Next K
     End Sub
 
@@ -517,9 +517,9 @@ Public Class ESIPeriodwiseForm
                 StrVar = StrVar + "<tr> <td width=50% colspan=11>=========== Company Name ===========</td>"
                 StrVar = StrVar + "<td width=50% colspan=11> ESI Period STATEMENT </td></tr>" & vbCrLf
                 StrVar = StrVar + "<tr> <td colspan=11>=========== Address Line1  ===========</td>"
-                StrVar = StrVar + "<td colspan=5> Month  " & CStr(Format(cmDate.Value, "MM/yyyy")) & "</td> <td colspan=6 align=right>PageNo : " & CStr(n2Var) & "</td></tr>" & vbCrLf
+                StrVar = StrVar + "<td colspan=5> Month  " & Format(cmDate.Value, "MM/yyyy") & "</td> <td colspan=6 align=right>PageNo : " & n2Var & "</td></tr>" & vbCrLf
                 StrVar = StrVar + "<tr> <td colspan=11>=========== Address Line2  ===========</td>"
-                StrVar = StrVar + "<td colspan=11> Unit : " & CStr(Combo1.Text) & "</td></tr>" & vbCrLf
+                StrVar = StrVar + "<td colspan=11> Unit : " & Combo1.Text & "</td></tr>" & vbCrLf
 
 
                 StrVar = StrVar & "<tr> <td  align=center>ESI No</td>"
@@ -530,7 +530,7 @@ Public Class ESIPeriodwiseForm
                 ' 20 written per row.
                 For I = 0 To 16
                     If I Mod 3 = 0 Then
-                        StrVar = StrVar + "<td colspan=3 width=5% align=center>" & CStr(MSF.Columns(3 + I).HeaderText) & "</td>"
+                        StrVar = StrVar + "<td colspan=3 width=5% align=center>" & MSF.Columns(3 + I).HeaderText & "</td>"
                     End If
                 Next
             End If
@@ -597,7 +597,7 @@ Public Class ESIPeriodwiseForm
         f = New Font("Arial", 10)
         e.Graphics.DrawString("=========== Company Name ===========", f, Brushes.Black, xPos, yPos)
         xPos = 400
-        e.Graphics.DrawString(CStr("PT MONTHLY STATEMENT"), f, Brushes.Black, xPos, yPos)
+        e.Graphics.DrawString("PT MONTHLY STATEMENT", f, Brushes.Black, xPos, yPos)
 
         yPos = yPos + 20
         xPos = 20
@@ -685,7 +685,7 @@ Public Class ESIPeriodwiseForm
         StrVar = ""
 
         xlsSheet01.Range("A1").Value = "ESI Period STATEMENT "
-        xlsSheet01.Range("A2").Value = "Month  " & CStr(Format(cmDate.Value, "MM/yyyy"))
+        xlsSheet01.Range("A2").Value = "Month  " & Format(cmDate.Value, "MM/yyyy")
 
         xlsSheet01.Range("A3").Value = "ESI No"
         xlsSheet01.Range("B3").Value = "Unit"
@@ -704,7 +704,7 @@ Public Class ESIPeriodwiseForm
                 ' Chr(65 + K) gives columns A to U for grid columns 0 to 20, and data starts on
                 ' sheet row 4, below the title, the month and the headers. Single-letter
                 ' addressing only reaches column Z.
-                StrVar = Chr(K + 65) & CStr(n1Var + 4)
+                StrVar = Chr(K + 65) & n1Var + 4
                 xlsSheet01.Range(StrVar).Value = MSF.Rows(n1Var).Cells(K).Value
             Next K
             n1Var = n1Var + 1

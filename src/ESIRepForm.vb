@@ -203,17 +203,17 @@ Public Class ESIRepForm
         End While
         If Conn.State = ConnectionState.Open Then Conn.Close()
 
-        Dim Numb As Long
+        Dim sum As Long
         MSF.Rows.Add(2)
         ' Columns 4 to 14 get totals. Days in column 3 gets none, and columns 8 and 10 are never
         ' filled, so they total 0.
         For K = 4 To 14
-            Numb = 0
+            sum = 0
             For J = 0 To I
-                Numb = Numb + Val(MSF.Rows(J).Cells(K).Value)
+                sum = sum + Val(MSF.Rows(J).Cells(K).Value)
             Next
             MSF.Rows(J).Cells(2).Value = "Total"
-            MSF.Rows(J).Cells(K).Value = Numb
+            MSF.Rows(J).Cells(K).Value = sum
         Next
     End Sub
 
@@ -260,15 +260,15 @@ Public Class ESIRepForm
         End While
         If Conn.State = ConnectionState.Open Then Conn.Close()
 
-        Dim Numb As Long
+        Dim sum As Long
         MSF.Rows.Add(2)
         For K = 4 To 14
-            Numb = 0
+            sum = 0
             For J = 0 To I
-                Numb = Numb + Val(MSF.Rows(J).Cells(K).Value)
+                sum = sum + Val(MSF.Rows(J).Cells(K).Value)
             Next
             MSF.Rows(J).Cells(2).Value = "Total"
-            MSF.Rows(J).Cells(K).Value = Numb
+            MSF.Rows(J).Cells(K).Value = sum
         Next
     End Sub
 
@@ -425,7 +425,7 @@ Public Class ESIRepForm
         For I = 0 To 14
             ' Chr(I + 65) maps grid columns 0 to 14 onto letters A to O. This mapping only gives
             ' valid cell names up to 26 columns, A to Z.
-            StrVar = Chr(I + 65) & "" & "3"
+            StrVar = Chr(I + 65) & "3"
             objSheet.Range(StrVar).Value = MSF.Columns(I).HeaderText
         Next
 
@@ -433,7 +433,7 @@ Public Class ESIRepForm
             For K = 0 To 14
                 ' Grid row n goes to sheet row n + 4, below the title, the month and the header row
                 ' in row 3.
-                StrVar = Chr(K + 65) & "" & n1Var + 4
+                StrVar = Chr(K + 65) & n1Var + 4
                 objSheet.Range(StrVar).Value = MSF.Rows(n1Var).Cells(K).Value
             Next
             n1Var = n1Var + 1

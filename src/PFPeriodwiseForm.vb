@@ -187,8 +187,8 @@ Public Class PFPeriodwiseForm
 
         Dim Cmd1, cmd2, cmd3 As SqlCommand
         Dim DR1, dr2, dr3 As SqlDataReader
-        Dim TotDays, TotSal, TotPT As Integer
-        Dim col3val As Long
+        Dim TotDays, TotSal, TotPF As Integer
+        Dim sum As Long
 
         ' Red marks the run in progress; the colour is set back to Gainsboro at the end.
         butDisDetails.BackColor = Color.Red
@@ -305,7 +305,7 @@ Public Class PFPeriodwiseForm
 
 
         For J = 0 To n1Var
-            TotDays = 0 : TotSal = 0 : TotPT = 0
+            TotDays = 0 : TotSal = 0 : TotPF = 0
             For K = 3 To 38
                 Select Case K
                     ' The three lists are the columns with K Mod 3 = 0, 1 and 2, that is the days,
@@ -315,24 +315,24 @@ Public Class PFPeriodwiseForm
                     Case 4, 7, 10, 13, 16, 19, 22, 25, 28, 31, 34, 37
                         TotSal = TotSal + Val(MSF.Rows(J).Cells(K).Value)
                     Case 5, 8, 11, 14, 17, 20, 23, 26, 29, 32, 35, 38
-                        TotPT = TotPT + Val(MSF.Rows(J).Cells(K).Value)
+                        TotPF = TotPF + Val(MSF.Rows(J).Cells(K).Value)
                 End Select
             Next
             MSF.Rows(J).Cells(45).Value = TotDays
             MSF.Rows(J).Cells(46).Value = TotSal
-            MSF.Rows(J).Cells(47).Value = TotPT
+            MSF.Rows(J).Cells(47).Value = TotPF
 
         Next
 
         For K = 3 To 48
-            col3val = 0
+            sum = 0
             For J = 0 To n1Var
-                col3val = col3val + MSF.Rows(J).Cells(K).Value
+                sum = sum + MSF.Rows(J).Cells(K).Value
             Next
             ' J has run one past n1Var here, so each column total lands in the first row below the
             ' last employee. With three employees (n1Var = 2) the totals go to row 3; with none
             ' they are zeros in row 0.
-            MSF.Rows(J).Cells(K).Value = col3val
+            MSF.Rows(J).Cells(K).Value = sum
         Next
 
 
@@ -348,8 +348,8 @@ Public Class PFPeriodwiseForm
 
         Dim Cmd1, cmd2, cmd3 As SqlCommand
         Dim DR1, dr2, dr3 As SqlDataReader
-        Dim TotDays, TotSal, TotPT As Integer
-        Dim col3val As Long
+        Dim TotDays, TotSal, TotPF As Integer
+        Dim sum As Long
 
         butDisAll.BackColor = Color.Red
         MessageBox.Show("This will take some time")
@@ -446,7 +446,7 @@ Public Class PFPeriodwiseForm
 
 
         For J = 0 To n1Var
-            TotDays = 0 : TotSal = 0 : TotPT = 0
+            TotDays = 0 : TotSal = 0 : TotPF = 0
             For K = 3 To 38
                 Select Case K
                     Case 3, 6, 9, 12, 15, 18, 21, 24, 27, 30, 33, 36
@@ -454,23 +454,23 @@ Public Class PFPeriodwiseForm
                     Case 4, 7, 10, 13, 16, 19, 22, 25, 28, 31, 34, 37
                         TotSal = TotSal + Val(MSF.Rows(J).Cells(K).Value)
                     Case 5, 8, 11, 14, 17, 20, 23, 26, 29, 32, 35, 38
-                        TotPT = TotPT + Val(MSF.Rows(J).Cells(K).Value)
+                        TotPF = TotPF + Val(MSF.Rows(J).Cells(K).Value)
                 End Select
             Next
             MSF.Rows(J).Cells(45).Value = TotDays
             MSF.Rows(J).Cells(46).Value = TotSal
-            MSF.Rows(J).Cells(47).Value = TotPT
+            MSF.Rows(J).Cells(47).Value = TotPF
 
         Next
 
         For K = 3 To 48
-            col3val = 0
+            sum = 0
             For J = 0 To n1Var
-                col3val = col3val + MSF.Rows(J).Cells(K).Value
+                sum = sum + MSF.Rows(J).Cells(K).Value
             Next
             ' As in butDisDetails_Click, J is one past n1Var, so the totals fill the row just
             ' below the last employee.
-            MSF.Rows(J).Cells(K).Value = col3val
+            MSF.Rows(J).Cells(K).Value = sum
         Next
 
         butDisAll.BackColor = Color.Gainsboro
@@ -560,66 +560,66 @@ Public Class PFPeriodwiseForm
     ''' rnoVar.
     ''' </summary>
     Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        Dim lpart As New Font("Verdana", 10)
+        Dim printFont As New Font("Verdana", 10)
 
-        Dim TopMargin, LeftMargin As Integer
+        Dim YPos, XPos As Integer
 
-        TopMargin = 0 : LeftMargin = 0
+        YPos = 0 : XPos = 0
 
-        TopMargin = TopMargin + 20 : LeftMargin = 20
+        YPos = YPos + 20 : XPos = 20
 
-        lpart = New Font("Arial", 10)
-        e.Graphics.DrawString("=========== Company Name ===========", lpart, Brushes.Black, LeftMargin, TopMargin)
+        printFont = New Font("Arial", 10)
+        e.Graphics.DrawString("=========== Company Name ===========", printFont, Brushes.Black, XPos, YPos)
 
-        LeftMargin = 400
+        XPos = 400
 
-        e.Graphics.DrawString("PT MONTHLY STATEMENT", lpart, Brushes.Black, LeftMargin, TopMargin)
+        e.Graphics.DrawString("PT MONTHLY STATEMENT", printFont, Brushes.Black, XPos, YPos)
 
-        TopMargin = TopMargin + 20 : LeftMargin = 20
+        YPos = YPos + 20 : XPos = 20
 
-        e.Graphics.DrawString("=========== Address Line1  ===========", lpart, Brushes.Black, LeftMargin, TopMargin)
+        e.Graphics.DrawString("=========== Address Line1  ===========", printFont, Brushes.Black, XPos, YPos)
 
-        LeftMargin = 400
+        XPos = 400
 
-        e.Graphics.DrawString("Month : " & Format(cmDate.Value, "MM/yyyy"), lpart, Brushes.Black, LeftMargin, TopMargin)
-
-
-        TopMargin = TopMargin + 20 : LeftMargin = 20
-
-        e.Graphics.DrawString("=========== Address Line2  ===========", lpart, Brushes.Black, LeftMargin, TopMargin)
-
-        LeftMargin = 400
-
-        e.Graphics.DrawString(Combo1.Text, lpart, Brushes.Black, LeftMargin, TopMargin)
-        TopMargin = TopMargin + 20
-
-        e.Graphics.DrawLine(Pens.Gray, 20, TopMargin, 1000, TopMargin)
-        TopMargin = TopMargin + 5
-
-        e.Graphics.DrawString("PT No", lpart, Brushes.Black, 20, TopMargin)
-        e.Graphics.DrawString("ESS No", lpart, Brushes.Black, 120, TopMargin)
-        e.Graphics.DrawString("Name", lpart, Brushes.Black, 180, TopMargin)
-
-        e.Graphics.DrawString("Days", lpart, Brushes.Black, 350, TopMargin)
-        e.Graphics.DrawString("Salary", lpart, Brushes.Black, 400, TopMargin)
-        e.Graphics.DrawString("PTAmt", lpart, Brushes.Black, 450, TopMargin)
+        e.Graphics.DrawString("Month : " & Format(cmDate.Value, "MM/yyyy"), printFont, Brushes.Black, XPos, YPos)
 
 
-        e.Graphics.DrawLine(Pens.Gray, 20, TopMargin + 15, 1000, TopMargin + 15)
+        YPos = YPos + 20 : XPos = 20
+
+        e.Graphics.DrawString("=========== Address Line2  ===========", printFont, Brushes.Black, XPos, YPos)
+
+        XPos = 400
+
+        e.Graphics.DrawString(Combo1.Text, printFont, Brushes.Black, XPos, YPos)
+        YPos = YPos + 20
+
+        e.Graphics.DrawLine(Pens.Gray, 20, YPos, 1000, YPos)
+        YPos = YPos + 5
+
+        e.Graphics.DrawString("PT No", printFont, Brushes.Black, 20, YPos)
+        e.Graphics.DrawString("ESS No", printFont, Brushes.Black, 120, YPos)
+        e.Graphics.DrawString("Name", printFont, Brushes.Black, 180, YPos)
+
+        e.Graphics.DrawString("Days", printFont, Brushes.Black, 350, YPos)
+        e.Graphics.DrawString("Salary", printFont, Brushes.Black, 400, YPos)
+        e.Graphics.DrawString("PTAmt", printFont, Brushes.Black, 450, YPos)
+
+
+        e.Graphics.DrawLine(Pens.Gray, 20, YPos + 15, 1000, YPos + 15)
 
         For I = n1Var To rnoVar - 1
-            TopMargin = TopMargin + 20
-            e.Graphics.DrawString(MSF.Rows(I).Cells(0).Value, lpart, Brushes.Black, 20, TopMargin)
-            e.Graphics.DrawString(MSF.Rows(I).Cells(1).Value, lpart, Brushes.Black, 120, TopMargin)
-            e.Graphics.DrawString(MSF.Rows(I).Cells(2).Value, lpart, Brushes.Black, 180, TopMargin)
-            e.Graphics.DrawString(MSF.Rows(I).Cells(3).Value, lpart, Brushes.Black, 350, TopMargin)
-            e.Graphics.DrawString(MSF.Rows(I).Cells(4).Value, lpart, Brushes.Black, 400, TopMargin)
-            e.Graphics.DrawString(MSF.Rows(I).Cells(5).Value, lpart, Brushes.Black, 450, TopMargin)
+            YPos = YPos + 20
+            e.Graphics.DrawString(MSF.Rows(I).Cells(0).Value, printFont, Brushes.Black, 20, YPos)
+            e.Graphics.DrawString(MSF.Rows(I).Cells(1).Value, printFont, Brushes.Black, 120, YPos)
+            e.Graphics.DrawString(MSF.Rows(I).Cells(2).Value, printFont, Brushes.Black, 180, YPos)
+            e.Graphics.DrawString(MSF.Rows(I).Cells(3).Value, printFont, Brushes.Black, 350, YPos)
+            e.Graphics.DrawString(MSF.Rows(I).Cells(4).Value, printFont, Brushes.Black, 400, YPos)
+            e.Graphics.DrawString(MSF.Rows(I).Cells(5).Value, printFont, Brushes.Black, 450, YPos)
             n1Var = n1Var + 1
             If n1Var Mod 45 = 0 Then Exit For
         Next
 
-        e.Graphics.DrawLine(Pens.Gray, 20, TopMargin, 1000, TopMargin)
+        e.Graphics.DrawLine(Pens.Gray, 20, YPos, 1000, YPos)
 
         If n1Var = rnoVar Then
             e.HasMorePages = False
