@@ -345,7 +345,7 @@ Public Class AdvAmtPaidForm
     End Sub
 
     Private Sub ButExcel_Click(sender As System.Object, e As System.EventArgs) Handles ButExcel.Click
-        Dim docFolder As String = AppDomain.CurrentDomain.BaseDirectory & "eagleExcelSheet.xlsx"
+        Dim xlsPath As String = AppDomain.CurrentDomain.BaseDirectory & "eagleExcelSheet.xlsx"
         ' Uses late-bound COM automation, so it needs Excel installed and fails at run time
         ' without it.
         Dim app1 = CreateObject("Excel.Application")
@@ -373,11 +373,11 @@ Public Class AdvAmtPaidForm
             n1Var = n1Var + 1
         End While
         app1.DisplayAlerts = False
-        wb.SaveAs(docFolder)
+        wb.SaveAs(xlsPath)
         app1.Quit()
         ' Quit releases the automation instance before the saved file is reopened in a visible
         ' Excel window.
-        Process.Start("EXCEL.EXE", """" & docFolder & """")
+        Process.Start("EXCEL.EXE", """" & xlsPath & """")
     End Sub
 
 End Class

@@ -327,48 +327,48 @@ Public Class BonusReportForm
 	End Sub
 
 	Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-		Dim Times As New Font("Verdana", 10)
+		Dim MyFont As New Font("Verdana", 10)
 		Dim r1, c1 As Integer
 
 		c1 = 0 : r1 = 0
 		r1 = r1 + 20 : c1 = 20
-		Times = New Font("Arial", 10)
-		e.Graphics.DrawString("=========== Company Name ===========", Times, Brushes.Black, c1, r1)
+		MyFont = New Font("Arial", 10)
+		e.Graphics.DrawString("=========== Company Name ===========", MyFont, Brushes.Black, c1, r1)
 		c1 = 400
-		e.Graphics.DrawString("Bonus STATEMENT", Times, Brushes.Black, c1, r1)
+		e.Graphics.DrawString("Bonus STATEMENT", MyFont, Brushes.Black, c1, r1)
 
 		r1 = r1 + 20 : c1 = 20
-		e.Graphics.DrawString("=========== Address Line1  ===========", Times, Brushes.Black, c1, r1)
+		e.Graphics.DrawString("=========== Address Line1  ===========", MyFont, Brushes.Black, c1, r1)
 		c1 = 400
-		e.Graphics.DrawString("Month : " & Format(FromDate.Value, "MM/yyyy"), Times, Brushes.Black, c1, r1)
+		e.Graphics.DrawString("Month : " & Format(FromDate.Value, "MM/yyyy"), MyFont, Brushes.Black, c1, r1)
 
 		r1 = r1 + 20 : c1 = 20
-		e.Graphics.DrawString("=========== Address Line2  ===========", Times, Brushes.Black, c1, r1)
+		e.Graphics.DrawString("=========== Address Line2  ===========", MyFont, Brushes.Black, c1, r1)
 		c1 = 400
-		e.Graphics.DrawString(Combo1.Text, Times, Brushes.Black, c1, r1)
+		e.Graphics.DrawString(Combo1.Text, MyFont, Brushes.Black, c1, r1)
 
 		r1 = r1 + 20
 		e.Graphics.DrawLine(Pens.Gray, 20, r1, 1000, r1)
 		r1 = r1 + 5
 		' As in the HTML print, the headings are the grid's own; the Summary view has three columns.
-		e.Graphics.DrawString(MSF.Columns(0).HeaderText, Times, Brushes.Black, 20, r1)
-		e.Graphics.DrawString(MSF.Columns(1).HeaderText, Times, Brushes.Black, 120, r1)
-		e.Graphics.DrawString(MSF.Columns(2).HeaderText, Times, Brushes.Black, 180, r1)
-		e.Graphics.DrawString(If(MSF.ColumnCount > 3, MSF.Columns(3).HeaderText, ""), Times, Brushes.Black, 350, r1)
-		e.Graphics.DrawString(If(MSF.ColumnCount > 4, MSF.Columns(4).HeaderText, ""), Times, Brushes.Black, 400, r1)
-		e.Graphics.DrawString(If(MSF.ColumnCount > 5, MSF.Columns(5).HeaderText, ""), Times, Brushes.Black, 450, r1)
+		e.Graphics.DrawString(MSF.Columns(0).HeaderText, MyFont, Brushes.Black, 20, r1)
+		e.Graphics.DrawString(MSF.Columns(1).HeaderText, MyFont, Brushes.Black, 120, r1)
+		e.Graphics.DrawString(MSF.Columns(2).HeaderText, MyFont, Brushes.Black, 180, r1)
+		e.Graphics.DrawString(If(MSF.ColumnCount > 3, MSF.Columns(3).HeaderText, ""), MyFont, Brushes.Black, 350, r1)
+		e.Graphics.DrawString(If(MSF.ColumnCount > 4, MSF.Columns(4).HeaderText, ""), MyFont, Brushes.Black, 400, r1)
+		e.Graphics.DrawString(If(MSF.ColumnCount > 5, MSF.Columns(5).HeaderText, ""), MyFont, Brushes.Black, 450, r1)
 		e.Graphics.DrawLine(Pens.Gray, 20, r1 + 15, 1000, r1 + 15)
 
 		' Rows from n1Var on are drawn 20 units apart below the header, 45 to a page, leaving out
 		' the grid's last row as the HTML print does.
 		Do While n1Var < rnoVar
 			r1 = r1 + 20
-			e.Graphics.DrawString(MSF.Rows(n1Var).Cells(0).Value, Times, Brushes.Black, 20, r1)
-			e.Graphics.DrawString(MSF.Rows(n1Var).Cells(1).Value, Times, Brushes.Black, 120, r1)
-			e.Graphics.DrawString(MSF.Rows(n1Var).Cells(2).Value, Times, Brushes.Black, 180, r1)
-			e.Graphics.DrawString(If(MSF.ColumnCount > 3, MSF.Rows(n1Var).Cells(3).Value, ""), Times, Brushes.Black, 350, r1)
-			e.Graphics.DrawString(If(MSF.ColumnCount > 4, MSF.Rows(n1Var).Cells(4).Value, ""), Times, Brushes.Black, 400, r1)
-			e.Graphics.DrawString(If(MSF.ColumnCount > 5, MSF.Rows(n1Var).Cells(5).Value, ""), Times, Brushes.Black, 450, r1)
+			e.Graphics.DrawString(MSF.Rows(n1Var).Cells(0).Value, MyFont, Brushes.Black, 20, r1)
+			e.Graphics.DrawString(MSF.Rows(n1Var).Cells(1).Value, MyFont, Brushes.Black, 120, r1)
+			e.Graphics.DrawString(MSF.Rows(n1Var).Cells(2).Value, MyFont, Brushes.Black, 180, r1)
+			e.Graphics.DrawString(If(MSF.ColumnCount > 3, MSF.Rows(n1Var).Cells(3).Value, ""), MyFont, Brushes.Black, 350, r1)
+			e.Graphics.DrawString(If(MSF.ColumnCount > 4, MSF.Rows(n1Var).Cells(4).Value, ""), MyFont, Brushes.Black, 400, r1)
+			e.Graphics.DrawString(If(MSF.ColumnCount > 5, MSF.Rows(n1Var).Cells(5).Value, ""), MyFont, Brushes.Black, 450, r1)
 			n1Var += 1
 			If n1Var Mod 45 = 0 Then Exit Do
 		Loop

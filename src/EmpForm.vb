@@ -346,12 +346,12 @@ Public Class EmpForm
             Text23.Text = dr(8) & ""
             TxtWA.Text = dr("WashingAllowance") & ""
             ' The bonus is worked out after Basic and DA are filled, since it depends on both.
-            cal1001()
+            CalBonus()
         End If
         If Conn.State = ConnectionState.Open Then Conn.Close()
     End Sub
 
-    Sub cal1001()
+    Sub CalBonus()
         If BAVar = "Y" Then
             ' Bonus is 8.33% of Basic plus DA, rounded to a whole amount. For example, (10000 +
             ' 2000) * 8.33 * 0.01 = 999.6, which rounds to 1000. Math.Round rounds exact halves to
@@ -371,13 +371,13 @@ Public Class EmpForm
 
     Private Sub Text13_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Text13.TextChanged
         txtTotal()
-        cal1001()
+        CalBonus()
     End Sub
 
     Private Sub TxtDAVDA_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TxtDAVDA.TextChanged
         txtTotal()
         ' A DA change also recomputes the bonus, because the bonus depends on DA.
-        cal1001()
+        CalBonus()
     End Sub
 
     Private Sub Text14_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Text14.TextChanged

@@ -119,21 +119,21 @@ Public Class EmpwiseSalRep
     Private Sub ButExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButExcel.Click
         Dim Filename As String
         Filename = System.AppDomain.CurrentDomain.BaseDirectory() & "eagleExcelSheet.xlsx"
-        Dim r As Integer, c As Integer
+        Dim r As Integer, rnoVar As Integer
         Dim ExcelObj As Object = CreateObject("Excel.Application") 'Refers to MS Excel Application
-        Dim File As Object = ExcelObj.Workbooks.Add
-        Dim Sheet As Object = File.Worksheets(1)
-        ' c excludes the grid's last row from the export.
-        r = 0 : c = MSF.RowCount - 1
+        Dim Book As Object = ExcelObj.Workbooks.Add
+        Dim Sheet As Object = Book.Worksheets(1)
+        ' rnoVar excludes the grid's last row from the export.
+        r = 0 : rnoVar = MSF.RowCount - 1
         StrVar = ""
         Sheet.Range("A1").Value = "Unitwise Salary STATEMENT "
 
         For I = 0 To 10
             ' Chr(I + 65) maps columns 0 to 10 onto sheet letters A to K.
-            StrVar = (Chr(I + 65)) & "2"
+            StrVar = Chr(I + 65) & "2"
             Sheet.Range(StrVar).Value = MSF.Columns(I).HeaderText
         Next
-        Do While r < c
+        Do While r < rnoVar
             For K = 0 To 10
                 ' Row 1 holds the title and row 2 the headers, so grid row r goes to sheet row r + 3,
                 ' for example row 0 to A3.
@@ -143,7 +143,7 @@ Public Class EmpwiseSalRep
             r = r + 1
         Loop
         ExcelObj.DisplayAlerts = False
-        File.SaveAs(Filename)
+        Book.SaveAs(Filename)
         ExcelObj.Quit()
         ' The path is quoted so a base directory with spaces reaches Excel as one argument.
         System.Diagnostics.Process.Start("EXCEL.EXE", """" & Filename & """")

@@ -112,7 +112,7 @@ Public Class SalSchemeForm
         Me.Close()
     End Sub
 
-    Private Sub CustMainForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+    Private Sub SalSchemeForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
         disRecords()
     End Sub
 

@@ -167,9 +167,9 @@ Public Class SummaryReportForm
         End While
 
         Dim MyFile As String = ".\htmlfile.htm"
-        Dim Asw3 As New System.IO.StreamWriter(MyFile)
-        Asw3.Write(StrVar)
-        Asw3.Close()
+        Dim sw As New System.IO.StreamWriter(MyFile)
+        sw.Write(StrVar)
+        sw.Close()
         MyFile = "file:///" & System.IO.Path.GetFullPath(".\htmlfile.htm")
         System.Diagnostics.Process.Start(MyFile)
     End Sub

@@ -135,8 +135,8 @@ Public Class TotalSalForm
         System.Diagnostics.Process.Start(location)
     End Sub
     Private Sub ButExcel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButExcel.Click
-        Dim a As String = AppDomain.CurrentDomain.BaseDirectory
-        a = a & "PayrollExcelSheet.xlsx"
+        Dim FileName As String = AppDomain.CurrentDomain.BaseDirectory
+        FileName = FileName & "PayrollExcelSheet.xlsx"
 
         Dim objXceL, objWb, xlWorksheets As Object
         ' Excel is driven through late-bound COM, so it must be installed on the machine.
@@ -167,9 +167,9 @@ Public Class TotalSalForm
         Loop
 
         objXceL.DisplayAlerts = False
-        objWb.SaveAs(a)
+        objWb.SaveAs(FileName)
         ' The workbook is saved and Excel closed before the saved file is opened again.
         objXceL.Quit()
-        Process.Start("EXCEL.EXE", """" & a & """")     ' Open the spreadsheet
+        Process.Start("EXCEL.EXE", """" & FileName & """")     ' Open the spreadsheet
     End Sub
 End Class
