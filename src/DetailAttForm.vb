@@ -254,10 +254,8 @@ Public Class DetailAttForm
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Dim cd As Integer
         CurrentYearVar = cmDate.Value.Year
         For I = 0 To MSF.RowCount - 2
-            cd = 1
             For J = 11 To mDays(cmDate.Value.Month) + 10
                 ' Empty cells are filled up to the month's last day. A cell never set holds
                 ' Nothing, which compares equal to "".
@@ -272,9 +270,7 @@ Public Class DetailAttForm
     ''' Clears only the day marks. Name and days columns stay.
     ''' </summary>
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        Dim cd As Integer
         For I = 0 To MSF.RowCount - 2
-            cd = 1
             For J = 11 To 41
                 MSF.Rows(I).Cells(J).Value = ""
             Next

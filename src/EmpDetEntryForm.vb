@@ -145,9 +145,7 @@ Public Class EmpDetEntryForm
     End Sub
 
     Private Sub ButtonSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ButtonSave.Click
-        Dim rNo As Integer
-        rNo = MSF.RowCount - 1
-        For I = 0 To rNo
+        For I = 0 To MSF.RowCount - 1
             If (MSF.Rows(I).Cells(10).Value = "x") Then
                 ' With no DOB in the grid (an empty cell or a null loaded from the database) the
                 ' update leaves dob out, so the stored date stays as it is.
@@ -198,12 +196,11 @@ Public Class EmpDetEntryForm
         Dim oSheet As Object
         Dim sFilename As String
         sFilename = AppDomain.CurrentDomain.BaseDirectory + "eagleExcelSheet.xlsx"
-        Dim Y, X As Integer
+        Dim Y As Integer
         Dim oExcel As Object = CreateObject("Excel.Application")
         oWb = oExcel.Workbooks.Add
         oSheet = oWb.Worksheets(1)
         Y = 0
-        X = 1
         rNoVar = MSF.RowCount - 1
         StrVar = ""
         oSheet.Range("A1").Value = "Emp List"

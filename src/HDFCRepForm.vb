@@ -399,7 +399,7 @@ Public Class HDFCRepForm
             For K = 0 To 8
                 ' Grid row n1Var goes to sheet row n1Var + 4, below the title, the month and the
                 ' headers. Grid row 3, column 5 lands in F7.
-                StrVar = Chr(K + 65) & CStr(n1Var + 4)
+                StrVar = Chr(K + 65) & n1Var + 4
                 xlWs.Range(StrVar).Value = MSF.Rows(n1Var).Cells(K).Value
             Next
             n1Var = n1Var + 1

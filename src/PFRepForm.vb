@@ -426,7 +426,7 @@ Public Class PFRepForm
             For K = 0 To 10
                 ' Sheet row is grid row plus 4, because rows 1 to 3 hold the title, the month and
                 ' the headers and Excel rows start at 1. For example, grid row 0 goes to sheet row 4.
-                StrVar = Chr(K + 65) & CStr(n1Var + 4)
+                StrVar = Chr(K + 65) & n1Var + 4
                 oSheet.Range(StrVar).Value = MSF.Rows(n1Var).Cells(K).Value
             Next K
             n1Var = n1Var + 1
