@@ -178,9 +178,9 @@ Partial Public Class AttForm
         If Conn.State = ConnectionState.Open Then Conn.Close()
 
         Dim Fname As String = ".\htmlfile.htm"
-        Dim Sr1 As New StreamWriter(Fname)
-        Sr1.Write(StrVar)
-        Sr1.Close()
+        Dim sw1 As New StreamWriter(Fname)
+        sw1.Write(StrVar)
+        sw1.Close()
         ' The file is written relative to the current directory and then opened through its full
         ' path as a file URL with the default handler.
         Fname = "file:///" & System.IO.Path.GetFullPath(".\htmlfile.htm")
