@@ -5,7 +5,7 @@ Imports PayrollMng
 ' Form T1 and the monthly PF, ESI, PT, Bonus, Insurance and NFH reports, read from salaries saved
 ' as the salary windows save them: March 2021 for units U1 (area North) and U2 (South), and
 ' February 2021 for one employee.
-Public Class ReportTests1
+Public Class MonthlyReportTests
     Public Sub New()
         FreshDatabase()
         Admin(TestDatabase, "insert into Customer(custNo, cName, uArea) values ('U1', 'Unit One', 'North'), ('U2', 'Unit Two', 'South')")

@@ -6,7 +6,7 @@ Imports PayrollMng
 ' Attn and Salary calculates them (rates: E1 Basic 10000, HRA 2000, bonus 833 a month, paid in
 ' March; E2 Basic 15000, HRA 3000, one extra OT day in January; E3 Basic 8000 and an additional
 ' sheet of 1000 in March). Employee entry saves every employee with a leaving date.
-Public Class ReportTests2
+Public Class ReportsMenuTests
     Private Main As MDIParent1
 
     Public Sub New()
