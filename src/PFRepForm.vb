@@ -142,8 +142,7 @@ Public Class PFRepForm
     ''' Lists one unit for the chosen month. Only rows with finalsal above zero are shown.
     ''' </summary>
     Private Sub butDisDetails_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butDisDetails.Click
-        Dim Pay, Pay1 As Double
-        Dim cmd2 As SqlCommand, DR2 As SqlDataReader
+        Dim Pay As Double
         Dim TV As Long
         Call MsfInit()
         I = 0
