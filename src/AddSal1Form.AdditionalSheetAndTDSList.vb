@@ -66,8 +66,8 @@ Partial Public Class AddSal1Form
         End If
         Conn.Close()
 
-        ' OtHoursPerDay is only ever 8 or 4, set from Check1 above. conv1 and TotalE1 both come from
-        ' AdOtAmt, and Esi1 and TotalD1 are the same product. FinalSal1 is AdOtAmt minus that
+        ' OtHoursPerDay is only ever 8 or 4, set from Check1 above. conv1 and TotalE1 both come
+        ' from AdOtAmt, and Esi1 and TotalD1 are the same product. FinalSal1 is AdOtAmt minus that
         ' product.
         StrSql = "select A.essNo,A.eName,A.hdfcNo,A.eDes,B.AdOTAmt as conv1 ,B.AdOtAmt as TotalE1,(B.AdOtAmt*@esiEmp) as  Esi1,(B.AdOtAmt*@esiEmp) as TotalD1,(B.AdOtAmt - (B.AdOtAmt*@esiEmp)) as FinalSal1,(B.exOTwdays * " & OtHoursPerDay & ") as exOTwdays " _
                  & "from EmpMain AS A INNER JOIN AttnSal AS B " _
